@@ -1,0 +1,57 @@
+Partial Class ObjectInspectionV2Ctrl
+    Inherits System.Windows.Forms.UserControl
+
+    Friend WithEvents UltraPanel1 As Infragistics.Win.Misc.UltraPanel
+    Friend WithEvents btnCloseInspection As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnAddDocument As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnNew As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraExplorerBar1 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar
+    Friend WithEvents UltraExplorerBarContainerControl1 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents txtInspectionDate As Infragistics.Win.UltraWinEditors.UltraDateTimeEditor
+    Friend WithEvents UltraLabel4 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel3 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel2 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel1 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtInspection As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents btnReport As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnPrint As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnToPDF As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents txtDescription As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents UltraToolTipManager1 As Infragistics.Win.UltraWinToolTip.UltraToolTipManager
+    Friend WithEvents txtInspectedBy As Infragistics.Win.UltraWinEditors.UltraComboEditor
+    Friend WithEvents btnCopy As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraExplorerBarContainerControl2 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents ListInspections As Galderia.SAM.Win.WinApp.ListCtrl
+    Friend WithEvents UltraExplorerBarContainerControl3 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents txtObjectPlaats As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel5 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel6 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtObjectDescription As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel7 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtObject As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents txtObjectWijk As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel10 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtObjectStraat As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel9 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtObjectPostcode As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel8 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents UltraLabel11 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtObjectGPSY As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel12 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtObjectGPSX As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents btnSave As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraExplorerBarContainerControl4 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents cmbSupplier As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents lblSupplier As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents cmbPersonel As Infragistics.Win.UltraWinGrid.UltraCombo
+    Friend WithEvents UltraLabel14 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents txtRemarks As Infragistics.Win.UltraWinEditors.UltraTextEditor
+    Friend WithEvents UltraLabel15 As Infragistics.Win.Misc.UltraLabel
+    Friend WithEvents btnHistorie As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents btnList As Infragistics.Win.Misc.UltraButton
+    Friend WithEvents UltraExplorerBarContainerControl5 As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+    Friend WithEvents dbtnOutput As Infragistics.Win.Misc.UltraDropDownButton
+    Friend WithEvents UltraToolbarsManager1 As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager
+    Friend WithEvents _ObjectInspectionV2Ctrl_Toolbars_Dock_Area_Left As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+    Friend WithEvents _ObjectInspectionV2Ctrl_Toolbars_Dock_Area_Right As Infragistics.Win.UltraWinToolbars.UltraToolbarsDockArea
+End Class

@@ -1,0 +1,12 @@
+Imports System.Net
+
+Class SmartWareHTTP10
+    Inherits DraviLor.SmartWare.Services.WebServices.SmartWare.SmartWare
+
+    Protected Overrides Function GetWebRequest(ByVal uri As System.Uri) As System.Net.WebRequest
+        Dim lWebRequest As HttpWebRequest = CType(MyBase.GetWebRequest(uri), HttpWebRequest)
+        lWebRequest.ProtocolVersion = HttpVersion.Version10
+        Return lWebRequest
+    End Function
+
+End Class
