@@ -11,7 +11,7 @@ Imports BelmeDex.AldeNor.Library.DraviLor.AldeNor.Services.WebServices
 Public Class Mobile
     Inherits ConnectTo
 
-    Private _ws As DraviLor.SmartWare.Services.WebServices.Mobile.Mobile
+    Private _ws As DraviLor.AldeNor.Services.WebServices.Mobile.Mobile
 
     ''' <summary>
     ''' Create instance and connect locally
@@ -30,7 +30,7 @@ Public Class Mobile
     ''' <param name="wsData">Object containing connection information</param>
     Public Sub New(ByVal wsUrl As String, ByRef wsData As WebServiceData)
         MyBase.New(wsUrl, wsData)
-        _ws = New DraviLor.SmartWare.Services.WebServices.Mobile.Mobile
+        _ws = New DraviLor.AldeNor.Services.WebServices.Mobile.Mobile
         If wsUrl.Length > 0 Then
             _ws.Url = wsUrl
         End If

@@ -37,7 +37,7 @@ Public Class PkZip
                 If Not Directory.Exists(destinationFolder) Then Directory.CreateDirectory(destinationFolder)
 
                 fileDest = Path.Combine(destinationFolder, Path.GetFileName(filename))
-                zipItem.Extract(destinationFolder, ExtractExistingFileAction.OverwriteSilently)
+                zipItem.Extract(destinationPath, ExtractExistingFileAction.OverwriteSilently)
                 File.SetLastWriteTime(fileDest, lastWrite)
             Next
         End Using

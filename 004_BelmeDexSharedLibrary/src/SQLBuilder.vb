@@ -10,6 +10,9 @@ Public Class SQLBuilder
         stUpdate = 2
         stInsert = 3
         stDelete = 4
+        Update = stUpdate
+        Insert = stInsert
+        Delete = stDelete
     End Enum
 
     Public Enum JoinTypes

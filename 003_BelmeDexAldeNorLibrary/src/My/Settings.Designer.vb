@@ -48,9 +48,9 @@ Namespace My
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
          Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:49700/SmartWare.asmx")>  _
-        Public ReadOnly Property DraviLor_SmartWare_Libraries_v3_5_DraviLor_SmartWare_Services_WebService_SmartWare() As String
+        Public ReadOnly Property DraviLor_AldeNor_Libraries_v3_5_DraviLor_AldeNor_Services_WebService_AldeNor() As String
             Get
-                Return CType(Me("DraviLor_SmartWare_Libraries_v3_5_DraviLor_SmartWare_Services_WebService_SmartWare"),String)
+                Return CType(Me("DraviLor_AldeNor_Libraries_v3_5_DraviLor_AldeNor_Services_WebService_AldeNor"),String)
             End Get
         End Property
         
@@ -58,9 +58,9 @@ Namespace My
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.SpecialSettingAttribute(Global.System.Configuration.SpecialSetting.WebServiceUrl),  _
          Global.System.Configuration.DefaultSettingValueAttribute("http://localhost:2547/WebService/Mobile.asmx")>  _
-        Public ReadOnly Property DraviLor_SmartWare_Library_v3_5_DraviLor_SmartWare_Services_WebService1_Mobile() As String
+        Public ReadOnly Property DraviLor_AldeNor_Library_v3_5_DraviLor_AldeNor_Services_WebService1_Mobile() As String
             Get
-                Return CType(Me("DraviLor_SmartWare_Library_v3_5_DraviLor_SmartWare_Services_WebService1_Mobile"),String)
+                Return CType(Me("DraviLor_AldeNor_Library_v3_5_DraviLor_AldeNor_Services_WebService1_Mobile"),String)
             End Get
         End Property
     End Class

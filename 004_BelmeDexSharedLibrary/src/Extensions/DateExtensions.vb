@@ -1,4 +1,5 @@
 Imports System.Globalization
+Imports System.Runtime.CompilerServices
 
 Namespace Extensions
 
@@ -9,6 +10,7 @@ Namespace Extensions
     ''' </summary>
     ''' <param name="dtPassed"><see cref="DateTime" /> to get the week number from</param>
     ''' <returns>Returns the week of the year for current culture of given date</returns>
+    <Extension()>
     Public Function WeekNumber(ByVal dtPassed As DateTime) As Integer
       Dim cltr As CultureInfo = CultureInfo.CurrentCulture
       ' Only the calendar comes from the current culture. Weeks here start on Monday, but
@@ -22,6 +24,7 @@ Namespace Extensions
     ''' </summary>
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 00:00:00 based on the first day of the week based on the passed value</param>
     ''' <remarks><para>First day of the week is Sunday.</para></remarks>
+    <Extension()>
     Public Function WeekStart(ByVal dtPassed As DateTime) As DateTime
       ' DayOfWeek counts from Sunday as 0, so this steps back to Sunday; a Wednesday (3) moves
       ' back three days. Dates in the first days of year 1 throw, because that Sunday is before
@@ -33,6 +36,7 @@ Namespace Extensions
     ''' Gets the end of the week based on the <see cref="DateTime" /> value
     ''' </summary>
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 23:59:59 of the last day of the week</param>
+    <Extension()>
     Public Function WeekEnd(ByVal dtPassed As DateTime) As DateTime
       ' The week ends on Saturday at 23:59:59; the final week of year 9999 throws.
       Dim dt As DateTime = WeekStart(dtPassed).AddDays(7).AddSeconds(-1)
@@ -44,6 +48,7 @@ Namespace Extensions
     ''' </summary>
     ''' <param name="dtPassed"><see cref="DateTime" /> to get the quarter number from</param>
     ''' <returns>Returns the quarter of the year for given date</returns>
+    <Extension()>
     Public Function QuarterNumber(ByVal dtPassed As DateTime) As Integer
       ' VB "/" divides as Double, so the rounding up works; May gives 5 / 3 = 1.67, which rounds
       ' up to 2.
@@ -55,6 +60,7 @@ Namespace Extensions
     ''' Gets the start of the quarter based on the <see cref="DateTime" /> value
     ''' </summary>
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 00:00:00 based on the first day of the quarter based on the passed value</param>
+    <Extension()>
     Public Function QuarterStart(ByVal dtPassed As DateTime) As DateTime
       ' A quarter starts in month 3q - 2; quarter 2 starts in April.
       Return New DateTime(dtPassed.Year, (3 * QuarterNumber(dtPassed)) - 2, 1, 0, 0, 0, dtPassed.Kind)
@@ -64,6 +70,7 @@ Namespace Extensions
     ''' Gets the end of the quarter based on the <see cref="DateTime" /> value
     ''' </summary>
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 23:59:59 of the last day of the quarter</param>
+    <Extension()>
     Public Function QuarterEnd(ByVal dtPassed As DateTime) As DateTime
       Dim wkStart As DateTime = QuarterStart(dtPassed)
       ' Three months on from the 1st is always the next quarter's 1st, so month length never
@@ -71,6 +78,7 @@ Namespace Extensions
       Return wkStart.AddMonths(3).AddSeconds(-1)
     End Function
 
+    <Extension()>
     Public Function FormatQuarterName(ByVal dtPassed As DateTime, ByVal format As String) As String
       ' Every case-sensitive "qt" is replaced before formatting, even inside quoted text; "'Q'qt"
       ' for a May date becomes "'Q'2". A Nothing format throws.
@@ -78,6 +86,7 @@ Namespace Extensions
     End Function
 
     'misspelled version...for backwards compatible reasons
+    <Extension()>
     Public Function FormatQuaterName(ByVal dtPassed As DateTime, ByVal format As String) As String
       Return FormatQuarterName(dtPassed, format)
     End Function
@@ -86,6 +95,7 @@ Namespace Extensions
     ''' Gets the start of the year based on the <see cref="DateTime" /> value
     ''' </summary>
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 00:00:00 based on the first day of the year based on the passed value</param>
+    <Extension()>
     Public Function YearStart(ByVal dtPassed As DateTime) As DateTime
       Return New DateTime(dtPassed.Year, 1, 1, 0, 0, 0, dtPassed.Kind)
     End Function
@@ -94,6 +104,7 @@ Namespace Extensions
     ''' Gets the end of the year based on the <see cref="DateTime" /> value
     ''' </summary>
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 23:59:59 of the last day of the year</param>
+    <Extension()>
     Public Function YearEnd(ByVal dtPassed As DateTime) As DateTime
       Dim dt As DateTime = YearStart(dtPassed)
       ' Year 9999 throws, because the next year is out of range.

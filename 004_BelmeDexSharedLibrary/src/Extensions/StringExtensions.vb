@@ -31,6 +31,14 @@ Public Module StringExtensions
     End Function
 
     ''' <summary>
+    ''' Replaces every occurrence of f in s by r, as VB's Replace does.
+    ''' </summary>
+    <Extension()> _
+    Public Function Replace(ByVal s As String, ByVal f As String, ByVal r As String) As String
+        Return Strings.Replace(s, f, r)
+    End Function
+
+    ''' <summary>
     ''' Get the AsciiCode of the string's first character
     ''' </summary>
     ''' <param name="s">String to send</param>
@@ -533,6 +541,14 @@ Public Module StringExtensions
     End Function
 
     ''' <summary>
+    ''' Return all tokens but the last of a path (Ex. C:\Data\inspections.xml gives C:\Data)
+    ''' </summary>
+    <Extension()> _
+    Public Function GetFirstTokens(ByVal tokens As String) As String
+        Return firstTokens(tokens, -1, "\"c)
+    End Function
+
+    ''' <summary>
     ''' Return the specified number of elements at the begining of a list of separated tokens
     ''' </summary>
     ''' <param name="tokens">List of separated tokens (Ex. Italy;Hungary;Japan)</param>
@@ -609,6 +625,14 @@ Public Module StringExtensions
     <Extension()> _
     Public Function GetLastTokens(ByVal tokens As String, ByVal number As Integer, ByVal separator As Char) As String
         Return lastTokens(tokens, number, separator)
+    End Function
+
+    ''' <summary>
+    ''' Return all tokens but the first of a space separated text (Ex. 12 Vuilwaterpomp gives Vuilwaterpomp)
+    ''' </summary>
+    <Extension()> _
+    Public Function GetLastTokens(ByVal tokens As String) As String
+        Return lastTokens(tokens, -1, " "c)
     End Function
 
     ''' <summary>

@@ -500,4 +500,56 @@ Namespace DraviLor.AldeNor.Services.WebServices.Mobile
             End Get
         End Property
     End Class
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetMobileEntryCompletedEventHandler(ByVal sender As Object, ByVal e As GetMobileEntryCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetMobileGridCompletedEventHandler(ByVal sender As Object, ByVal e As GetMobileGridCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub SaveMobileDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveMobileDataCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetMobileMenuCompletedEventHandler(ByVal sender As Object, ByVal e As GetMobileMenuCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetDataDBCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataDBCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetDataSysCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataSysCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetDataDDCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataDDCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetDataFromQueryCompletedEventHandler(ByVal sender As Object, ByVal e As GetDataFromQueryCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub SaveDataCompletedEventHandler(ByVal sender As Object, ByVal e As SaveDataCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub TestWebserviceCompletedEventHandler(ByVal sender As Object, ByVal e As TestWebserviceCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub GetDatabasesCompletedEventHandler(ByVal sender As Object, ByVal e As GetDatabasesCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub ExecuteDDCompletedEventHandler(ByVal sender As Object, ByVal e As ExecuteDDCompletedEventArgs)
+    
+    '''<remarks/>
+    <System.CodeDom.Compiler.GeneratedCodeAttribute("System.Web.Services", "4.6.1038.0")>  _
+    Public Delegate Sub ExecuteUserDDCompletedEventHandler(ByVal sender As Object, ByVal e As ExecuteUserDDCompletedEventArgs)
 End Namespace

@@ -1,7 +1,7 @@
 Imports System.Net
 
-Class SmartWareHTTP10
-    Inherits DraviLor.SmartWare.Services.WebServices.SmartWare.SmartWare
+Class AldeNorHTTP10
+    Inherits DraviLor.AldeNor.Services.WebServices.AldeNor.AldeNor
 
     Protected Overrides Function GetWebRequest(ByVal uri As System.Uri) As System.Net.WebRequest
         Dim lWebRequest As HttpWebRequest = CType(MyBase.GetWebRequest(uri), HttpWebRequest)
