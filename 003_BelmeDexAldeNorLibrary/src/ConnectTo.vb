@@ -483,7 +483,7 @@ Public Class ConnectTo
 	''' <summary>
 	''' Returns only the first row. An empty result sets [error] and returns False.
 	''' </summary>
-	Public Function GetDataDB(ByRef dataRow As DataRow, ByVal sql As String, ByVal fromTableName As String, Optional ByRef [error] As String = "") As Boolean
+	Public Function GetDataDB(ByRef dataRow As DataRow, ByVal sql As String, Optional ByVal fromTableName As String = "", Optional ByRef [error] As String = "") As Boolean
 		Dim dataTable As DataTable
 
 		dataTable = Nothing

@@ -4,8 +4,8 @@
 ''' </summary>
 Public Class SWRecord
 
-    Private dataTable As Data.DataTable
-    Private dataRow As Data.DataRow
+    Private dataTable As System.Data.DataTable
+    Private dataRow As System.Data.DataRow
     Private connectTo As ConnectTo
     Private tableName As String
     Private formName As String
@@ -85,7 +85,7 @@ Public Class SWRecord
         End If
     End Function
 
-    Public Function Save(ByRef [error] As String) As Boolean
+    Public Function Save(Optional ByRef [error] As String = "") As Boolean
         If connectTo.SaveData(dataTable, tableName, formName, [error]) Then
             ' Row 0 is read again because SaveData may replace the table by reference.
             dataRow = dataTable.Rows(0)

@@ -337,11 +337,15 @@ Namespace Infragistics.Win
             Return defaultAlign
         End Function
 
-        ''' <summary>Applies the colours and font to a control.</summary>
+        ' Applies the colours and font to a control (a colour the control cannot show is left out).
         Public Sub ApplyTo(ctl As Control)
-            If Not _backColor.IsEmpty Then ctl.BackColor = _backColor
+            Try
+                If Not _backColor.IsEmpty Then ctl.BackColor = _backColor
+            Catch ex As ArgumentException
+            End Try
             If Not _foreColor.IsEmpty Then ctl.ForeColor = _foreColor
-            If ctl.Parent IsNot Nothing Then ctl.Font = _fontData.ApplyTo(ctl.Parent.Font) Else ctl.Font = _fontData.ApplyTo(ctl.Font)
+            Dim f = _fontData.ApplyTo(ctl.Font)
+            If f IsNot ctl.Font Then ctl.Font = f
         End Sub
     End Class
 
@@ -556,5 +560,44 @@ Namespace Infragistics.Win
         End Sub
         Public ReadOnly Property Element As UIElement
     End Class
+
+    ' Holds a control's Appearance (made on first read) and calls the control back whenever it or its values change.
+    Friend Class AppearanceSlot
+        Private _value As Appearance
+        Private ReadOnly _apply As Action(Of Appearance)
+
+        Public Sub New(apply As Action(Of Appearance))
+            _apply = apply
+        End Sub
+
+        Public Property Value As Appearance
+            Get
+                If _value Is Nothing Then Value = New Appearance()
+                Return _value
+            End Get
+            Set(value As Appearance)
+                If _value IsNot Nothing Then RemoveHandler _value.Changed, AddressOf OnChanged
+                _value = value
+                If _value IsNot Nothing Then
+                    AddHandler _value.Changed, AddressOf OnChanged
+                    _apply(_value)
+                End If
+            End Set
+        End Property
+
+        Private Sub OnChanged(sender As Object, e As EventArgs)
+            _apply(_value)
+        End Sub
+    End Class
+
+    Friend Module ImageTools
+        ' A copy of the image with the given colour made transparent (the image itself when no colour is given).
+        Public Function WithTransparentColor(img As Image, transparent As Color) As Image
+            If img Is Nothing OrElse transparent.IsEmpty OrElse Not TypeOf img Is Bitmap Then Return img
+            Dim bmp As New Bitmap(img)
+            bmp.MakeTransparent(transparent)
+            Return bmp
+        End Function
+    End Module
 
 End Namespace
