@@ -105,7 +105,7 @@ Namespace Infragistics.UltraChart.Resources.Appearance
             Else
                 c = Palette(index Mod Palette.Length)
             End If
-            Return Color.FromArgb(Math.Max(CInt(AlphaLevel), 160), c)
+            Return Color.FromArgb(AlphaLevel, c)
         End Function
     End Class
 
@@ -122,6 +122,7 @@ Namespace Infragistics.UltraChart.Resources.Appearance
     End Class
 
     Public Class LegendAppearance
+        Public Property Visible As Boolean = True
         Public Property BackgroundColor As Color = Color.Transparent
         Public Property BorderThickness As Integer
         Public Property Font As Font = Control.DefaultFont

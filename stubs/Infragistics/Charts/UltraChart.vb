@@ -155,7 +155,7 @@ Namespace Infragistics.Win.UltraWinChart
             End If
 
             Dim legendWidth As Integer = 0
-            If numeric.Count > 1 Then
+            If numeric.Count > 1 AndAlso Legend.Visible Then
                 legendWidth = CInt(names.Max(Function(n) g.MeasureString(n, Legend.Font).Width)) + 30
                 DrawLegend(g, New Rectangle(Width - legendWidth, 10, legendWidth - 6, Height - 20), names, colors, Legend.FontColor)
             End If
@@ -199,8 +199,11 @@ Namespace Infragistics.Win.UltraWinChart
             Dim total As Double = values.Where(Function(v) v > 0).Sum()
             Dim colors As List(Of Color) = Enumerable.Range(0, values.Length).Select(Function(i) ColorModel.ColorOf(i, values.Length)).ToList()
             Dim names As List(Of String) = Enumerable.Range(0, values.Length).Select(Function(i) String.Format("{0}: {1:0.##}", labels(i), values(i))).ToList()
-            Dim legendWidth As Integer = CInt(names.Max(Function(n) g.MeasureString(n, Legend.Font).Width)) + 30
-            DrawLegend(g, New Rectangle(Width - legendWidth, 10, legendWidth - 6, Height - 20), names, colors, Legend.FontColor)
+            Dim legendWidth As Integer = 0
+            If Legend.Visible Then
+                legendWidth = CInt(names.Max(Function(n) g.MeasureString(n, Legend.Font).Width)) + 30
+                DrawLegend(g, New Rectangle(Width - legendWidth, 10, legendWidth - 6, Height - 20), names, colors, Legend.FontColor)
+            End If
             Dim size As Integer = Math.Min(Width - legendWidth, Height) - 20
             If total <= 0 OrElse size <= 0 Then Return
             Dim angle As Single = -90

@@ -263,7 +263,7 @@ Namespace Infragistics.Win.Misc
         Private ReadOnly _stateButton As New Button()
         Private ReadOnly _closeButton As New Button()
         Private ReadOnly _settings As New UltraTileSettings()
-        Private _control As Control
+        Private _control As System.Windows.Forms.Control
         Private _state As TileState = TileState.Normal
 
         Public Sub New(caption As String)
@@ -295,11 +295,11 @@ Namespace Infragistics.Win.Misc
             End Get
         End Property
 
-        Public Property Control As Control
+        Public Property Control As System.Windows.Forms.Control
             Get
                 Return _control
             End Get
-            Set(value As Control)
+            Set(value As System.Windows.Forms.Control)
                 If _control IsNot Nothing Then Controls.Remove(_control)
                 _control = value
                 If value IsNot Nothing Then
@@ -465,9 +465,9 @@ Namespace Infragistics.Win.FormattedLinkLabel
             Set(value As Object)
                 _value = value
                 Dim s = If(value Is Nothing OrElse TypeOf value Is DBNull, "", value.ToString())
-                s = Text.RegularExpressions.Regex.Replace(s, "<br\s*/?>|</p>", vbCrLf, Text.RegularExpressions.RegexOptions.IgnoreCase)
-                s = Text.RegularExpressions.Regex.Replace(s, "<[^>]+>", "")
-                Text = Net.WebUtility.HtmlDecode(s)
+                s = System.Text.RegularExpressions.Regex.Replace(s, "<br\s*/?>|</p>", vbCrLf, System.Text.RegularExpressions.RegexOptions.IgnoreCase)
+                s = System.Text.RegularExpressions.Regex.Replace(s, "<[^>]+>", "")
+                Text = System.Net.WebUtility.HtmlDecode(s)
             End Set
         End Property
     End Class
