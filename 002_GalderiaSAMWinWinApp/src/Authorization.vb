@@ -15,4 +15,10 @@ Public Enum Authorization
     addDocuments = 1024
     deleteDocuments = 2048
     exportData = 4096
+    Viewed = view
+    Changed = edit
+    Added = add
+    Deleted = delete
+    DocumentAdded = querymanagement
+    Classified = viewdocuments
 End Enum

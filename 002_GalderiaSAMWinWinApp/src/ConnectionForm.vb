@@ -112,7 +112,7 @@ Public Class ConnectionForm
         Me.txtChkByPassUrl.Text = BelmeDex.Shared.Library.Registry.Functions.ReadCUString("Software\GaldeRia systems\SAM\WinApp\Proxy", "ByPassUrlList", bypassUrlList)
         ' The web service URL is fixed on every load. OK_Click does not save it, so edits to it
         ' apply only to tests in this session.
-        Me.txtWebserviceUrl.Text = "http://services1.example/webservice/smartware.asmx"
+        Me.txtWebserviceUrl.Text = My.Settings.WebServiceUrl
 
         TestConnections()
     End Sub

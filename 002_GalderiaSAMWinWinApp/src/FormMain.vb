@@ -1498,7 +1498,7 @@ Public Class FormMain
     ''' owner is late-bound and must offer refreshRibbon(RibbonTab) and ToolClick(tool). An unknown
     ''' key throws inside the Try, which leaves both tabs hidden.
     ''' </summary>
-    Public Sub SetRibbonVisible(ByVal ribbonKey As String, ByRef owner As Object)
+    Public Sub SetRibbonVisible(ByVal ribbonKey As String, Optional ByRef owner As Object = Nothing)
         UltraToolbarsManager1.Ribbon.Tabs("Station").Visible = False
         UltraToolbarsManager1.Ribbon.Tabs("Inspection").Visible = False
         Try

@@ -131,7 +131,11 @@ Public Class MapControl
         ZoomAndCenterPoint(center, Zoomlevel)
     End Sub
 
-    Public Sub ZoomAndCenterPoint(ByRef point As PointLatLng, Zoomlevel As Integer)
+    Public Sub ZoomAndCenterMarker(marker As GMap.NET.WindowsForms.GMapMarker)
+        ZoomAndCenterPoint(marker.Position)
+    End Sub
+
+    Public Sub ZoomAndCenterPoint(ByRef point As PointLatLng, Optional Zoomlevel As Integer = ZoomCorrection.Subtract)
         Map.Position = point
         ' A negative level counts down from MaxZoom: with MaxZoom 17, -2 gives zoom 15.
         If Zoomlevel < 0 Then

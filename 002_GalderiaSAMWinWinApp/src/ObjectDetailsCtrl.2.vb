@@ -60,8 +60,8 @@ Partial Public Class ObjectDetailsCtrl
             btnAddStraat.Visible = False
 
             'BUGID20101227-1 inject the markerOverlay
-            markersOvl = New GMapOverlay(MapControl1.MapInstance, "markers")
-            MapControl1.MapInstance.Overlays.Add(markersOvl)
+            markersOvl = New GMapOverlay(MapControl1.l, "markers")
+            MapControl1.l.Overlays.Add(markersOvl)
 
             ' Button bindings are registered only at run time; in the designer the overlay, hidden
             ' buttons and context menu are still set up.

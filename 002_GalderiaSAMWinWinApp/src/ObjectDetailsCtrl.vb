@@ -103,5 +103,6 @@ Partial Public Class ObjectDetailsCtrl
     ''' check.
     ''' </summary>
     Public Event DataChanged As DataChangedEventHandler
+    Public Delegate Sub DataChangedEventHandler(key As String)
 
 End Class

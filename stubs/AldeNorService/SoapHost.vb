@@ -40,9 +40,11 @@ Public Class SoapHost
                 input.Add(member)
                 If p.ParameterType.IsByRef Then output.Add(member)
             Next
-            Dim maps = XmlSerializer.FromMappings(New XmlMapping() {
-                importer.ImportMembersMapping(m.Name, ns, input.ToArray, True),
-                importer.ImportMembersMapping(m.Name & "Response", ns, output.ToArray, True)})
+            Dim request = importer.ImportMembersMapping(m.Name, ns, input.ToArray, True)
+            Dim response = importer.ImportMembersMapping(m.Name & "Response", ns, output.ToArray, True)
+            request.SetKey(ns & m.Name & ":Request")
+            response.SetKey(ns & m.Name & ":Response")
+            Dim maps = XmlSerializer.FromMappings(New XmlMapping() {request, response})
             _operations(ns & m.Name) = New Operation With {.Target = target, .Method = m, .Request = maps(0), .Response = maps(1)}
         Next
     End Sub

@@ -36,4 +36,35 @@ Namespace AquaViewService
         <System.ServiceModel.OperationContractAttribute(Action:="http://tempuri.org/IAquaViewWCF/GetStations", ReplyAction:="http://tempuri.org/IAquaViewWCF/GetStationsResponse")>  _
         Function GetStations() As String
     End Interface
+    
+    ''' <summary>
+    ''' The client for IAquaViewWCF. AquaViewConnection builds it with its own binding and
+    ''' address, so no configuration is read.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.ServiceModel", "4.0.0.0")>  _
+    Partial Public Class AquaViewWCFClient
+        Inherits System.ServiceModel.ClientBase(Of GaldeRia.SAM.Library.AquaViewService.IAquaViewWCF)
+        Implements GaldeRia.SAM.Library.AquaViewService.IAquaViewWCF
+        
+        Public Sub New(ByVal binding As System.ServiceModel.Channels.Binding, ByVal remoteAddress As System.ServiceModel.EndpointAddress)
+            MyBase.New(binding, remoteAddress)
+        End Sub
+        
+        Public Function IsAlive() As Boolean Implements GaldeRia.SAM.Library.AquaViewService.IAquaViewWCF.IsAlive
+            Return MyBase.Channel.IsAlive
+        End Function
+        
+        Public Function GetActiveAlarms() As String Implements GaldeRia.SAM.Library.AquaViewService.IAquaViewWCF.GetActiveAlarms
+            Return MyBase.Channel.GetActiveAlarms
+        End Function
+        
+        Public Function GetAlarmHistory(ByVal fromDate As Date) As String Implements GaldeRia.SAM.Library.AquaViewService.IAquaViewWCF.GetAlarmHistory
+            Return MyBase.Channel.GetAlarmHistory(fromDate)
+        End Function
+        
+        Public Function GetStations() As String Implements GaldeRia.SAM.Library.AquaViewService.IAquaViewWCF.GetStations
+            Return MyBase.Channel.GetStations
+        End Function
+    End Class
 End Namespace

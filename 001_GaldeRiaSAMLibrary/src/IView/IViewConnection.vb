@@ -164,7 +164,7 @@ Namespace IView
             ' after today returns an empty collection.
             Do While selectedDate <= Date.Today
                 Dim vals = iView.GetHistoricData(_iViewKey, _prefix, oi.Key, si.Key, selectedDate.Day, selectedDate.Month, selectedDate.Year)
-                For Each val In vals
+                For Each val As iViewService.HistoricData In vals
                     vic.Add(New ValueInfo(val))
                 Next
                 selectedDate = selectedDate.AddDays(1)
@@ -203,7 +203,7 @@ Namespace IView
             Dim myValueInfo As ValueInfo
             Do While selectedDate <= Till
                 Dim vals = iView.GetHistoricData(_iViewKey, prefix, StationID, SensorId, selectedDate.Day, selectedDate.Month, selectedDate.Year)
-                For Each val In vals
+                For Each val As iViewService.HistoricData In vals
                     myValueInfo = New ValueInfo(val)
                     'Because the day is already enotely downloaded only the ones above the last update should be taken
                     If myValueInfo.TimeStamp > selectedDate Then

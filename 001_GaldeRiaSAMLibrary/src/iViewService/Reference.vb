@@ -634,6 +634,53 @@ Namespace iViewService
     End Class
     
     ''' <summary>
+    ''' Customer is one entry of GetCustomers: the prefix that every other call takes.
+    ''' </summary>
+    <System.Diagnostics.DebuggerStepThroughAttribute(),  _
+     System.CodeDom.Compiler.GeneratedCodeAttribute("System.Runtime.Serialization", "4.0.0.0"),  _
+     System.Runtime.Serialization.DataContractAttribute(Name:="Customer", [Namespace]:="http://schemas.datacontract.org/2004/07/iViewWCFLibrary"),  _
+     System.SerializableAttribute()>  _
+    Public Class Customer
+        Inherits Object
+        Implements System.Runtime.Serialization.IExtensibleDataObject, System.ComponentModel.INotifyPropertyChanged
+        
+        <System.NonSerializedAttribute()>  _
+        Private extensionDataField As System.Runtime.Serialization.ExtensionDataObject
+        
+        <System.Runtime.Serialization.OptionalFieldAttribute()>  _
+        Private CustomerPrefixField As String
+        
+        <Global.System.ComponentModel.BrowsableAttribute(false)>  _
+        Public Property ExtensionData() As System.Runtime.Serialization.ExtensionDataObject Implements System.Runtime.Serialization.IExtensibleDataObject.ExtensionData
+            Get
+                Return Me.extensionDataField
+            End Get
+            Set
+                Me.extensionDataField = value
+            End Set
+        End Property
+        
+        <System.Runtime.Serialization.DataMemberAttribute()>  _
+        Public Property CustomerPrefix() As String
+            Get
+                Return Me.CustomerPrefixField
+            End Get
+            Set
+                If (Object.ReferenceEquals(Me.CustomerPrefixField, value) <> true) Then
+                    Me.CustomerPrefixField = value
+                    Me.RaisePropertyChanged("CustomerPrefix")
+                End If
+            End Set
+        End Property
+        
+        Public Event PropertyChanged As System.ComponentModel.PropertyChangedEventHandler Implements System.ComponentModel.INotifyPropertyChanged.PropertyChanged
+        
+        Protected Sub RaisePropertyChanged(ByVal propertyName As String)
+            RaiseEvent PropertyChanged(Me, New System.ComponentModel.PropertyChangedEventArgs(propertyName))
+        End Sub
+    End Class
+    
+    ''' <summary>
     ''' The client sends every call through ClientBase.Channel and blocks until the reply arrives. A
     ''' service fault or transport error surfaces as an exception. After such an error the channel
     ''' is faulted and this instance cannot make further calls, so Abort it and create a new client.

@@ -26,6 +26,15 @@ Namespace My
                 Return CType(Me("WebServiceUrl"),String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://localhost/galderiasam/")>  _
+        Public ReadOnly Property UpdateServerUrl() As String
+            Get
+                Return CType(Me("UpdateServerUrl"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 

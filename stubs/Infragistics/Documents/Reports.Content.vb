@@ -189,7 +189,7 @@ Namespace Infragistics.Documents.Reports.Report
 
         Public Property Height As Single Implements ISectionHeader.Height, ISectionFooter.Height
         Public Property Repeat As Boolean Implements ISectionHeader.Repeat, ISectionFooter.Repeat
-        Public ReadOnly Texts As New List(Of KeyValuePair(Of PointF, ReportText))
+        Public ReadOnly Texts As New List(Of KeyValuePair(Of System.Drawing.PointF, ReportText))
         Public ReadOnly Lines As New List(Of ReportLine)
 
         Public ReadOnly Property Shapes As IShapes Implements ISectionHeader.Shapes, ISectionFooter.Shapes
@@ -200,7 +200,7 @@ Namespace Infragistics.Documents.Reports.Report
 
         Public Function AddText(x As Single, y As Single) As IText Implements ISectionHeader.AddText, ISectionFooter.AddText
             Dim text As New ReportText
-            Texts.Add(New KeyValuePair(Of PointF, ReportText)(New PointF(x, y), text))
+            Texts.Add(New KeyValuePair(Of System.Drawing.PointF, ReportText)(New System.Drawing.PointF(x, y), text))
             Return text
         End Function
 

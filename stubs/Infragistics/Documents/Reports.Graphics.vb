@@ -37,9 +37,9 @@ Namespace Infragistics.Documents.Reports.Graphics
     End Class
 
     Public Structure Color
-        Public ReadOnly R As Byte
-        Public ReadOnly G As Byte
-        Public ReadOnly B As Byte
+        Friend ReadOnly R As Byte
+        Friend ReadOnly G As Byte
+        Friend ReadOnly B As Byte
 
         Public Sub New(red As Integer, green As Integer, blue As Integer)
             R = CByte(red)
@@ -53,7 +53,7 @@ Namespace Infragistics.Documents.Reports.Graphics
     End Class
 
     Public Class Brush
-        Public ReadOnly Property Color As Color
+        Friend ReadOnly Property Color As Color
 
         Public Sub New(color As Color)
             Me.Color = color
@@ -69,8 +69,8 @@ Namespace Infragistics.Documents.Reports.Graphics
     End Class
 
     Public Class Pen
-        Public ReadOnly Property Color As Color
-        Public ReadOnly Property Width As Single
+        Friend ReadOnly Property Color As Color
+        Friend ReadOnly Property Width As Single
 
         Public Sub New(color As Color, width As Single)
             Me.Color = color

@@ -21,8 +21,8 @@ Namespace Infragistics.Documents.Reports.Report
 
     ''' <summary>A page size in points.</summary>
     Public Class PageSize
-        Public ReadOnly Property Width As Single
-        Public ReadOnly Property Height As Single
+        Friend ReadOnly Property Width As Single
+        Friend ReadOnly Property Height As Single
 
         Public Sub New(width As Single, height As Single)
             Me.Width = width
@@ -35,7 +35,7 @@ Namespace Infragistics.Documents.Reports.Report
     End Class
 
     Public MustInherit Class Width
-        Public ReadOnly Property Value As Single
+        Friend ReadOnly Property Value As Single
 
         Protected Sub New(value As Single)
             Me.Value = value
@@ -61,7 +61,7 @@ Namespace Infragistics.Documents.Reports.Report
     End Class
 
     Public Class FixedHeight
-        Public ReadOnly Property Value As Single
+        Friend ReadOnly Property Value As Single
 
         Public Sub New(value As Single)
             Me.Value = value
@@ -69,7 +69,7 @@ Namespace Infragistics.Documents.Reports.Report
     End Class
 
     Public Class Background
-        Public ReadOnly Property Color As Color
+        Friend ReadOnly Property Color As Color
 
         Public Sub New(color As Color)
             Me.Color = color
@@ -81,7 +81,7 @@ Namespace Infragistics.Documents.Reports.Report
     End Class
 
     Public Class Borders
-        Public ReadOnly Property Pen As Pen
+        Friend ReadOnly Property Pen As Pen
 
         Public Sub New(pen As Pen)
             Me.Pen = pen
@@ -150,14 +150,21 @@ Namespace Infragistics.Documents.Reports.Report
             Return section
         End Function
 
+        ''' <summary>PDFsharp's fonts are shared by the whole process, so one report is drawn at a time.</summary>
+        Private Shared ReadOnly drawing As New Object
+
         ''' <summary>Writes the report to fileName as a PDF.</summary>
         Public Sub Publish(fileName As String, format As FileFormat)
-            ReportRenderer.WritePdf(Me, ReportLayout.Paginate(Me), fileName)
+            SyncLock drawing
+                ReportRenderer.WritePdf(Me, ReportLayout.Paginate(Me), fileName)
+            End SyncLock
         End Sub
 
         ''' <summary>Sends the report to the named printer.</summary>
         Public Sub Print(printerName As String)
-            ReportRenderer.Print(Me, ReportLayout.Paginate(Me), printerName)
+            SyncLock drawing
+                ReportRenderer.Print(Me, ReportLayout.Paginate(Me), printerName)
+            End SyncLock
         End Sub
     End Class
 

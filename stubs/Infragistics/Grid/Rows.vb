@@ -352,7 +352,7 @@ Namespace Infragistics.Win.UltraWinGrid
         ''' <summary>The rows at this level that are not filtered out.</summary>
         Public ReadOnly Property FilteredInRowCount As Integer
             Get
-                Return Items.Count(Function(r) Not r.IsFilteredOut)
+                Return Items.Where(Function(r) Not r.IsFilteredOut).Count()
             End Get
         End Property
 

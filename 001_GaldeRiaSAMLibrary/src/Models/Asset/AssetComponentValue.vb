@@ -173,7 +173,7 @@ Namespace Models.Asset
                 xmlListValues = xmlValues.OwnerDocument.CreateElement("listvalues")
                 xmlValue.AppendChild(xmlListValues)
 
-                For Each val In ValueItems
+                For Each val As baseModelValueItem In ValueItems
                     xmlListValue = xmlValues.OwnerDocument.CreateElement("listvalue")
                     xmlListValues.AppendChild(xmlListValue)
                     xmlListValue.SetAttribute("id", val.Id.ToString)

@@ -6,7 +6,7 @@ Imports GaldeRia.SAM.Library.Models.Asset
 
 Namespace Models.Asset
     Public Class AssetModel
-        Inherits baseModel
+        Inherits BaseModel.baseModel
 
 #Region "Private variables"
         Private _xmlDocument As Xml.XmlDocument
@@ -753,7 +753,7 @@ Namespace Models.Asset
                         ' Save errors are kept in _lastError and raised as ErrorOccured with code
                         ' -2; a failed record.Add raises nothing.
                         Me._lastError = [error]
-                        Dim args As New baseModel.ErrorOccuredEventArgs(-2, Me._lastError)
+                        Dim args As New BaseModel.baseModel.ErrorOccuredEventArgs(-2, Me._lastError)
                         Me.RaiseErrorOccured(args)
                     End If
                 End If
@@ -773,8 +773,8 @@ Namespace Models.Asset
             '**** Fields to be stored in XMLDoc ****
             Dim xmlFieldsElement As Xml.XmlElement = xmlAssetElement.OwnerDocument.CreateElement("fields")
             xmlAssetElement.AppendChild(xmlFieldsElement)
-            baseModel.AddXMLReadOnlyField(xmlFieldsElement, "id", _id.ToString)
-            baseModel.AddXMLReadOnlyField(xmlFieldsElement, "key", Me._key)
+            BaseModel.baseModel.AddXMLReadOnlyField(xmlFieldsElement, "id", _id.ToString)
+            BaseModel.baseModel.AddXMLReadOnlyField(xmlFieldsElement, "key", Me._key)
             Me._description.Save2XML(xmlFieldsElement)
             Me._constructionYear.Save2XML(xmlFieldsElement)
             Me._assetType.Save2XML(xmlFieldsElement)

@@ -8,7 +8,7 @@ Namespace Models.Asset
     ''' in XML.
     ''' </summary>
     Public Class AssetPump
-        Inherits baseModel
+        Inherits BaseModel.baseModel
 
 #Region "Private members"
         Private _description As String

@@ -1,3 +1,6 @@
+' The program's models (Inspection*) derive from baseModel and use its Protected Friend members.
+<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("GalderiaSAMWinWinApp")>
+Namespace Models.BaseModel
 ''' <summary>
 ''' Base for models over one SmartWare record: field changes are written into _xmlElement and,
 ''' outside offline and cache mode, saved straight to the database.
@@ -87,6 +90,8 @@ Public MustInherit Class baseModel
     Protected _copyMode As Boolean
     'Last error occured
     Protected _lastError As String
+    'Connection to the SmartWare data; a model that is handed none uses the program's own
+    Protected _server As Server = Server.Current
 
     Protected _fields As New Dictionary(Of String, baseModelField)
 
@@ -303,7 +308,7 @@ Public MustInherit Class baseModel
         'Alleen als de pc online en niet in cache-mode is saven, anders niets doen
         If Not (_offlineMode Or _cacheMode) Then
 
-            With Main.SW.GetRecord(_table, "")
+            With _server.GetRecord(_table, "")
 
                 If .Load(_id) Then
 
@@ -336,7 +341,7 @@ Public MustInherit Class baseModel
     Protected Function saveField2DB(ByRef [field] As baseModelField, Optional startAsync As Boolean = False) As Boolean
 
         If saveFieldToDB([field].DBField, [field].DBValue) Then
-            Main.Cache.ClearWithTag(table)
+            _server.Cache.ClearWithTag(table)
             RaiseEvent ValueChanged(Me, New ValueChangedEventArgs([field]))
             Return True
         End If
@@ -416,3 +421,4 @@ Public MustInherit Class baseModel
 #End Region
 
 End Class
+End Namespace
