@@ -118,7 +118,7 @@ Public Class InspectionBRLComponent
             _condition.Value = value
         End Set
     End Property
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         Inspection.saveXML()
     End Sub
 End Class

@@ -235,7 +235,7 @@ Public Class InspectionComponentValue
         End If
         Return result
     End Function
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         Inspection.saveXML()
     End Sub
 

@@ -266,7 +266,7 @@ Public Class InspectionGroup
 
     End Sub
 
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         ' Save parents XML load it from database if necessary
         Inspection.saveXML()
     End Sub

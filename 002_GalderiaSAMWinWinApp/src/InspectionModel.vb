@@ -674,7 +674,7 @@ Public Class InspectionModel
 #End Region
 
 #Region "Ovverides"
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         If Not IsOfflineMode And Not IsCacheMode Then
             ' Online, the whole owner document is stored in FLU005. Outside cache mode and
             ' offline, it is saved to the path in OfflineFileName.

@@ -148,7 +148,7 @@ Public Class InspectionOHPComponent
         End If
     End Function
 
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         Inspection.saveXML()
     End Sub
 End Class

@@ -172,7 +172,7 @@ Public Class InspectionObject
     ''' <summary>
     ''' Saving is delegated to the owning inspection, which writes the whole document.
     ''' </summary>
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         Inspection.saveXML()
     End Sub
 End Class

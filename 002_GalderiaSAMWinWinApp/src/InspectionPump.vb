@@ -120,7 +120,7 @@ Public Class InspectionPump
         End If
     End Sub
 
-    Protected Friend Overrides Sub saveXML()
+    Protected Overrides Sub saveXML()
         ' Save parents XML load it from database if necessary
         Inspection.saveXML()
     End Sub

@@ -56,7 +56,7 @@ Public Class DashBoard
                         el.Attributes.RemoveNamedItem("isnew")
                         ' The ids have a fixed width, so text order matches number order. With
                         ' no row the start is "KPI000", and the first id becomes "KPI001".
-                        If Not _com.GetDataDDValue("SELECT TOP 1 KPI FROM WORKKPI ORDER BY KPI DESC", "KPI", cmdError, True, "") Then
+                        If Not Me.GetDataDDValue("SELECT TOP 1 KPI FROM WORKKPI ORDER BY KPI DESC", "KPI", cmdError, True, "") Then
                             cmdError = "KPI000"
                         End If
                         '6 chars for KPI and 3 last for the counter

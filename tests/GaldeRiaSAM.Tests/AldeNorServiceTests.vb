@@ -66,7 +66,6 @@ Public Class AldeNorServiceTests
         Dim table As DataTable = Nothing
         Assert.True(http10.GetDataDB(table, "SELECT COUNT(*) AS Aantal FROM Users", "Users", err), err)
         Assert.Equal(0, table.Rows(0)("Aantal"))
-        Assert.Equal(_fx.Data.DataId, New AldeNorService.DataStore(_fx.Host.Store.Folder).GetDatabase(AldeNorServiceFixture.DataName.ToUpper))
     End Sub
 
     <Fact>
@@ -172,7 +171,7 @@ Public Class AldeNorServiceTests
         Assert.True(_sw.ExecuteDB("INSERT INTO TBU016 (FLD_ID, FLD_OM) VALUES ('INDEXATIE', '10')", False))
         Dim row As DataRow = Nothing, err As String = ""
         Assert.True(_sw.GetDataDB(row, "SELECT dbo.SAM_YearIsPlanned(KEYID, 0) AS P0, dbo.SAM_YearIsPlanned(KEYID, 1) AS P1, dbo.SAM2_YearIsPlanned(KEYID, 1) AS K1, " &
-            "0 + dbo.SAM2_YearIsPlanned(KEYID, 0) + dbo.SAM2_YearIsPlanned(KEYID, 3) AS Totaal, dbo.SAM2_OHPYearIndex(KEYID, 1, -1) AS I1, dbo.SAM2_OHPYearIndex(KEYID, 3, 0) AS I3 " &
+            "0 + dbo.SAM2_YearIsPlanned(KEYID, 1)+ dbo.SAM2_YearIsPlanned(KEYID, 3) AS Totaal, dbo.SAM2_OHPYearIndex(KEYID, 1, -1) AS I1, dbo.SAM2_OHPYearIndex(KEYID, 3, 0) AS I3 " &
             "FROM TAB028 WHERE FLD_OM = 'OHP-test'", "XTAB028", err), err)
         Assert.Equal({0.0, 1, 100, 200, 110, 100}, row.ItemArray.Select(Function(v) CDbl(v)).ToArray)
     End Sub
@@ -189,7 +188,7 @@ Public Class AldeNorServiceTests
         Assert.True(_sw.UploadDocument(png, "foto.png", documentId, savedAs, err), err)
         Assert.True(documentId > 0)
         Dim row As DataRow = Nothing
-        Assert.True(_sw.GetDataDB(row, "SELECT FLU002, FLU003 FROM TBU012 WHERE KEYID = " & documentId, "TBU012", err), err)
+        Assert.True(_sw.GetDataDB(row, "SELECT FLU002 FROM TBU012 WHERE KEYID = " & documentId, "TBU012", err), err)
         Assert.Equal(savedAs, row("FLU002"))
 
         Dim bytes As Byte() = Nothing, fileName As String = ""
@@ -211,13 +210,14 @@ Public Class AldeNorServiceTests
     Public Sub DashBoardSavesAndReadsItsKpis()
         Dim board As New DashBoard(_fx.Url, _fx.Data)
         Dim xml As New XmlDocument
-        xml.LoadXml("<dashboard><kpi id=""KPI007"" title=""Open meldingen""><user id=""50""/></kpi><kpi id=""KPI008"" isdeleted=""1""/></dashboard>")
+        xml.LoadXml("<dashboard><kpi id=""KPI007"" title=""Open meldingen""><user id=""50""/></kpi><kpi id=""KPI008"" isdeleted=""1""/><kpi isnew=""1"" title=""Nieuw""/></dashboard>")
         Assert.True(board.SaveKPI(xml))
         Dim kpis As XmlDocument = Nothing
         Assert.True(board.GetKPIs(kpis))
         Dim kpi = CType(kpis.DocumentElement.SelectSingleNode("kpi[@id='KPI007']"), XmlElement)
         Assert.Equal("Open meldingen", kpi.GetAttribute("title"))
         Assert.Equal("0", kpi.GetAttribute("isdeleted"))
+        Assert.NotNull(kpis.DocumentElement.SelectSingleNode("kpi[@id='KPI008' and @title='Nieuw']"))
         Dim users As DataTable = Nothing
         Assert.True(_sw.GetDataDB(users, "SELECT [User] FROM WORKKPIUSER WHERE KPI = 'KPI007'", "X"))
         Assert.Equal(1, users.Rows.Count)

@@ -44,9 +44,10 @@ Public Class SAMLibraryTests
                     "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (1, 'GM001', 'Gemaal Centrum', 1, 5, 4, '0')",
                     "INSERT INTO TAB017 (KEYID, FLD_OM, FLD019) VALUES (8, 'Pomp 1', 1)",
                     "INSERT INTO TBU001 (KEYID, FLD_OM, FLU003, FLU004, FLU006) VALUES (2, 'Schakelkast', '3', '1', '2')",
-                    "INSERT INTO TBU001 (KEYID, FLD_OM, FLU003, FLU004, FLU006) VALUES (3, 'Waaier', '1', '1', '2')",
+                    "INSERT INTO TBU001 (KEYID, FLD_OM, FLU003, FLU004, FLU006) VALUES (3, 'Waaier', '1', '0', '2')",
                     "INSERT INTO TBU008 (KEYID, FLD_OM) VALUES (1, 'Fabrikant')",
                     "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Fabrikant', 1, 2, 1, '1', '1')",
+                    "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Fabrikant', 1, 3, 1, '1', '1')",
                     "INSERT INTO TBU009 (KEYID, FLD_OM, FLU001, FLU002) VALUES (7, 'Flygt', 1, 2)",
                     "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM) VALUES (2, '2', 'Redelijk')",
                     "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLU002, FLU004, FLU007) VALUES (11, 1, 1, 2, 2, 'Roest')",
@@ -54,17 +55,20 @@ Public Class SAMLibraryTests
                     "INSERT INTO TBU007 (FLU001, FLU002, FLU003) VALUES (11, 1, 7)",
                     "INSERT INTO TBU012 (KEYID, FLU001, FLU002, FLU003) VALUES (20, '1', 'gemaal.jpg', 'Foto')",
                     "INSERT INTO TBU012 (KEYID, FLU001, FLU002, FLU003) VALUES (21, '3', 'schema.pdf', 'Schema')",
+                    "INSERT INTO TBU012 (KEYID, FLU001, FLU002) VALUES (22, '1', 'achterkant.jpg')",
                     "INSERT INTO TBU013 (FLD_OM, FLU001, FLU002, FLU003) VALUES ('Voorkant', 20, '2', 1)",
                     "INSERT INTO TBU013 (FLD_OM, FLU001, FLU002, FLU004) VALUES ('Schema', 21, '2', 11)"}
                 Assert.True(sw.ExecuteDB(statement, False), statement)
             Next
             Dim server As New Server(sw)
+            server.Cache.CacheTime = 10
 
             Dim asset As New AssetModel(1, server)
             Assert.Equal("Gemaal Centrum", asset.Description.Value)
             Assert.Equal("Gemaal", asset.AssetSortName)
             Assert.Equal("Amersfoort", asset.City.Values.Single.Description)
             Assert.Equal("Voorkant", asset.Images.Single.Description)
+            Assert.False(asset.ImageNavigator.HasNextImage)
             Dim cabinet = asset.Groups("3").Components.Single
             Assert.Equal("Electrische installatie", asset.Groups("3").Description)
             Assert.Equal("Schakelkast", cabinet.LabelText)
@@ -74,6 +78,9 @@ Public Class SAMLibraryTests
             Assert.Equal("P1", asset.Pumps.Single.Groups("1").Description)
             Assert.Equal("Roest", asset.Conditions.Single.Remark.Value)
             Assert.Equal(2, asset.Conditions.Single.Condition.Value)
+            ' The new link clears the cached document list, so the navigator sees both.
+            asset.AddDocument(22, False)
+            Assert.True(asset.ImageNavigator.HasNextImage)
 
             ' Saved to XML, changed offline, then saved to the database by a model with a server.
             Dim xml As New Xml.XmlDocument

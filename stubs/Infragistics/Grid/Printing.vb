@@ -25,7 +25,12 @@ Namespace Infragistics.Win.UltraWinGrid
             _lines = New List(Of String())
             _columns = If(Grid Is Nothing, New List(Of UltraGridColumn), Grid.ShownColumns())
             _next = 0
-            If Grid IsNot Nothing Then AddLines(Grid.Rows)
+            If Grid IsNot Nothing Then
+                AddLines(Grid.Rows)
+                If Grid.Rows.SummaryValues.Count > 0 Then
+                    _lines.Add(_columns.Select(Function(c) String.Join(" ", Grid.Rows.SummaryValues.Where(Function(v) v.SummarySettings.SourceColumn Is c).Select(Function(v) v.Text))).ToArray())
+                End If
+            End If
         End Sub
 
         Private Sub AddLines(rows As RowsCollection)
@@ -40,6 +45,23 @@ Namespace Infragistics.Win.UltraWinGrid
                 End If
             Next
         End Sub
+
+        ''' <summary>The pages drawn on bitmaps (A4 at 100 dpi, 1 inch margins), for a preview without a printer.</summary>
+        Friend Function RenderPages() As List(Of Bitmap)
+            Dim pages As New List(Of Bitmap)
+            OnBeginPrint(New System.Drawing.Printing.PrintEventArgs())
+            Do
+                Dim page As New Bitmap(827, 1169)
+                Using g = Graphics.FromImage(page)
+                    g.Clear(Color.White)
+                    Dim e As New System.Drawing.Printing.PrintPageEventArgs(g, New Rectangle(100, 100, 627, 969), New Rectangle(0, 0, 827, 1169), Nothing)
+                    OnPrintPage(e)
+                    pages.Add(page)
+                    If Not e.HasMorePages Then Exit Do
+                End Using
+            Loop
+            Return pages
+        End Function
 
         Protected Overrides Sub OnPrintPage(e As System.Drawing.Printing.PrintPageEventArgs)
             MyBase.OnPrintPage(e)
@@ -94,9 +116,22 @@ Namespace Infragistics.Win.Printing
         Public Property Name As String
         Public Property Document As System.Drawing.Printing.PrintDocument
 
+        ''' <summary>Shows the WinForms preview; without an installed printer (which that preview needs) the
+        ''' grid's pages are drawn on bitmaps and shown in a plain form.</summary>
         Public Function ShowDialog(owner As IWin32Window) As DialogResult
-            Using dlg As New PrintPreviewDialog()
-                dlg.Document = Document
+            If System.Drawing.Printing.PrinterSettings.InstalledPrinters.Count > 0 Then
+                Using dlg As New PrintPreviewDialog()
+                    dlg.Document = Document
+                    Return dlg.ShowDialog(owner)
+                End Using
+            End If
+            Dim pages = DirectCast(Document, Infragistics.Win.UltraWinGrid.UltraGridPrintDocument).RenderPages()
+            Using dlg As New Form With {.Text = "Afdrukvoorbeeld", .Size = New Size(900, 700), .StartPosition = FormStartPosition.CenterParent}
+                Dim panel As New FlowLayoutPanel With {.Dock = DockStyle.Fill, .AutoScroll = True, .BackColor = SystemColors.AppWorkspace}
+                For Each page In pages
+                    panel.Controls.Add(New PictureBox With {.Image = page, .Size = page.Size, .Margin = New Padding(10)})
+                Next
+                dlg.Controls.Add(panel)
                 Return dlg.ShowDialog(owner)
             End Using
         End Function

@@ -129,7 +129,7 @@ Namespace Infragistics.Win
         End Property
     End Structure
 
-    ''' <summary>Font settings of an Appearance; unset values leave the control's font as it is.</summary>
+    ' Font settings of an Appearance; unset values leave the control's font as it is.
     Public Class FontData
         Private _bold As DefaultableBoolean
         Private _size As Single
@@ -175,7 +175,7 @@ Namespace Infragistics.Win
             End Set
         End Property
 
-        ''' <summary>The font to show, built from the base font with these settings applied.</summary>
+        ' The font to show, built from the base font with these settings applied.
         Public Function ApplyTo(baseFont As Font) As Font
             If _bold = DefaultableBoolean.Default AndAlso _size <= 0 AndAlso String.IsNullOrEmpty(_name) Then Return baseFont
             Dim style As FontStyle = baseFont.Style
@@ -185,7 +185,7 @@ Namespace Infragistics.Win
         End Function
     End Class
 
-    ''' <summary>Colours, font, image and alignment of a control or element; controls apply it when it changes.</summary>
+    ' Colours, font, image and alignment of a control or element; controls apply it when it changes.
     Public Class Appearance
         Private _backColor As Color = Color.Empty
         Private _backColor2 As Color = Color.Empty
@@ -248,7 +248,7 @@ Namespace Infragistics.Win
         Public Property BackGradientAlignment As GradientAlignment
         Public Property TextTrimming As TextTrimming
 
-        ''' <summary>An Image, or Nothing.</summary>
+        ' An Image, or Nothing.
         Public Property Image As Object
             Get
                 Return _image
@@ -303,14 +303,14 @@ Namespace Infragistics.Win
             End Set
         End Property
 
-        ''' <summary>The image as a drawable Image (Nothing when none is set).</summary>
+        ' The image as a drawable Image (Nothing when none is set).
         Public ReadOnly Property ImageValue As Image
             Get
                 Return TryCast(_image, Image)
             End Get
         End Property
 
-        ''' <summary>The alignment for a WinForms ContentAlignment, from TextHAlign and TextVAlign.</summary>
+        ' The alignment for a WinForms ContentAlignment, from TextHAlign and TextVAlign.
         Public Function GetContentAlignment(defaultAlign As ContentAlignment) As ContentAlignment
             If _textHAlign = HAlign.Default AndAlso _textVAlign = VAlign.Default Then Return defaultAlign
             Dim col As Integer = 0, row As Integer = 1
@@ -327,7 +327,7 @@ Namespace Infragistics.Win
             Return CType(1 << (row * 4 + col), ContentAlignment)
         End Function
 
-        ''' <summary>The horizontal alignment for a text box.</summary>
+        ' The horizontal alignment for a text box.
         Public Function GetHorizontalAlignment(defaultAlign As HorizontalAlignment) As HorizontalAlignment
             Select Case _textHAlign
                 Case HAlign.Left : Return HorizontalAlignment.Left
@@ -438,7 +438,7 @@ Namespace Infragistics.Win
             Return _items.IndexOf(item)
         End Function
 
-        ''' <summary>The first item whose DataValue equals the value (Nothing when none does).</summary>
+        ' The first item whose DataValue equals the value (Nothing when none does).
         Public Function FindByDataValue(value As Object) As ValueListItem
             For Each it In _items
                 If Object.Equals(it.DataValue, value) Then Return it
@@ -470,7 +470,7 @@ Namespace Infragistics.Win
             End Get
         End Property
 
-        ''' <summary>The display text for a data value, or Nothing when it is not in the list.</summary>
+        ' The display text for a data value, or Nothing when it is not in the list.
         Public Function GetText(dataValue As Object) As String
             Dim it = _items.FindByDataValue(dataValue)
             Return If(it Is Nothing, Nothing, it.DisplayText)
@@ -514,7 +514,7 @@ Namespace Infragistics.Win
         End Function
     End Class
 
-    ''' <summary>A part of a control's surface, for hit testing.</summary>
+    ' A part of a control's surface, for hit testing.
     Public Class UIElement
         Private ReadOnly _children As New List(Of UIElement)
 
@@ -533,7 +533,7 @@ Namespace Infragistics.Win
             End Get
         End Property
 
-        ''' <summary>The deepest element that holds the point (Me when no child does; Nothing outside).</summary>
+        ' The deepest element that holds the point (Me when no child does; Nothing outside).
         Public Function ElementFromPoint(point As Point) As UIElement
             If Not Rect.Contains(point) Then Return Nothing
             For Each child In _children
@@ -572,7 +572,7 @@ Namespace Infragistics.Win
 
         Public Property Value As Appearance
             Get
-                If _value Is Nothing Then Value = New Appearance()
+                If _value Is Nothing Then Me.Value = New Appearance()
                 Return _value
             End Get
             Set(value As Appearance)

@@ -705,7 +705,6 @@ Namespace Infragistics.Win.UltraWinEditors
 
     Public Class UltraTrackBar
         Inherits TrackBar
-        Implements ISupportInitialize
 
         Public Property MinValue As Integer
             Get
@@ -733,12 +732,6 @@ Namespace Infragistics.Win.UltraWinEditors
                 Me.Value = CInt(value)
             End Set
         End Property
-
-        Public Sub BeginInit() Implements ISupportInitialize.BeginInit
-        End Sub
-
-        Public Sub EndInit() Implements ISupportInitialize.EndInit
-        End Sub
     End Class
 
 End Namespace

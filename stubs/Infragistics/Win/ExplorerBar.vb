@@ -497,6 +497,9 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             Dim fill = 0
             If _style = UltraExplorerBarStyle.OutlookNavigationPane Then fill = Math.Max(0, ClientSize.Height - visibleGroups.Count * HeaderHeight)
             Dim y = AutoScrollPosition.Y
+            For Each c In Controls.OfType(Of UltraExplorerBarContainerControl)()
+                If Not _groups.Cast(Of UltraExplorerBarGroup)().Any(Function(g) g.Container Is c) Then c.Visible = False
+            Next
             For Each g As UltraExplorerBarGroup In _groups
                 BuildItems(g)
                 g.Header.Visible = g.Visible

@@ -254,7 +254,7 @@ Namespace Infragistics.Win.UltraWinTree
 
         Public Property Override As Override
             Get
-                If _override Is Nothing Then Override = New Override()
+                If _override Is Nothing Then Me.Override = New Override()
                 Return _override
             End Get
             Set(value As Override)

@@ -1,5 +1,3 @@
-' The program's models (Inspection*) derive from baseModel and use its Protected Friend members.
-<Assembly: System.Runtime.CompilerServices.InternalsVisibleTo("GalderiaSAMWinWinApp")>
 Namespace Models.BaseModel
 ''' <summary>
 ''' Base for models over one SmartWare record: field changes are written into _xmlElement and,
