@@ -3,7 +3,7 @@
 set -euo pipefail
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
-dotnet build GaldeRiaSAM.sln -nologo -v q
+dotnet build GaldeRiaSAM.sln -nologo -v q -clp:ErrorsOnly
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 set +e
 xvfb-run -a mono "$runner" tests/GaldeRiaSAM.Tests/bin/Debug/net48/GaldeRiaSAM.Tests.dll -noshadow -parallel none | tee /tmp/xunit-out.txt

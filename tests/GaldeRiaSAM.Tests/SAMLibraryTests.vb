@@ -34,11 +34,9 @@ Public Class SAMLibraryTests
 
     <Fact>
     Public Sub AssetModelLoadsThroughServerAndSavesAnOfflineChange()
-        Dim host As New AldeNorService.SoapHost(49721, Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N")))
-        host.Start()
-        Try
+        Using fx As New AldeNorServiceFixture
             Dim err As String = ""
-            Dim sw As New ConnectTo("http://127.0.0.1:49721/SmartWare.asmx", Nothing, "Test", 1, False, err)
+            Dim sw = fx.Connect()
             For Each statement In {"INSERT INTO TBU016 (FLD_ID, FLD_OM) VALUES ('BASEADMIN', '1')",
                     "INSERT INTO TAB002 (KEYID, FLD_OM) VALUES (4, 'Gemaal')", "INSERT INTO TAB023 (KEYID, FLD_OM) VALUES (5, 'Amersfoort')",
                     "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (1, 'GM001', 'Gemaal Centrum', 1, 5, 4, '0')",
@@ -93,9 +91,7 @@ Public Class SAMLibraryTests
             Assert.Equal("Gemaal Centrum", New AssetModel(1, server).Description.Value)
             Assert.True(New AssetModel(assetXml, server).Save(err))
             Assert.Equal("Gemaal Noord", New AssetModel(1, server).Description.Value)
-        Finally
-            host.Stop()
-        End Try
+        End Using
     End Sub
 
     <Fact>
@@ -111,6 +107,8 @@ Public Class SAMLibraryTests
             "<sensor number=""2"" text=""Niveau"" unit=""m"" hasLogs=""true"" value=""1.25"">" &
             "<value time=""" & t(yesterday, "10:00:00") & """>1.20</value><value time=""" & t(today, "00:00:15") & """>1.22</value></sensor>" &
             "</station><station referenceNumber=""124"" name=""Gemaal 2""/></customer></iview>")
+        ' Mono keeps an empty copy of this section once a client's settings (My.Settings) have been read.
+        Configuration.ConfigurationManager.RefreshSection("system.serviceModel/client")
         Dim clients = CType(Configuration.ConfigurationManager.GetSection("system.serviceModel/client"), ServiceModel.Configuration.ClientSection)
         Dim host = iViewStub.iViewData.Start(clients.Endpoints(0).Address.Port, dataFile)
         Try

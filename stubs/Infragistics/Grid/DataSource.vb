@@ -1,5 +1,6 @@
 ' Stand-in for the Infragistics UltraDataSource (Infragistics.Win.UltraWinDataSource), not available
-' here: columns and rows kept in a DataTable, which grids and combos bind through IListSource.
+' here: columns and rows kept in a DataTable, which grids and combos bind through IListSource. Issue 10
+' finishes its behaviour where something is left.
 Namespace Infragistics.Win.UltraWinDataSource
 
     Public Class UltraDataSource

@@ -40,6 +40,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private _activeRow As UltraGridRow
         Private _syncing As Boolean
         Private _syncPending As Boolean
+        Private _dragColumn As UltraGridColumn
 
         ''' <summary>A DataGridView that paints without flicker.</summary>
         Private Class GridView
@@ -78,6 +79,12 @@ Namespace Infragistics.Win.UltraWinGrid
             AddHandler _view.CellPainting, AddressOf View_CellPainting
             AddHandler _view.RowPostPaint, AddressOf View_RowPostPaint
             AddHandler _view.DataError, Sub(s, e) e.ThrowException = False
+            AddHandler _view.CellMouseDown, Sub(s, e) _dragColumn = If(e.RowIndex = -1 AndAlso e.Button = MouseButtons.Left, ColumnAt(e.ColumnIndex), Nothing)
+            AddHandler _view.MouseUp, Sub(s, e) _dragColumn = Nothing
+            AddHandler _view.MouseMove, AddressOf View_MouseMove
+            _groupBox.AllowDrop = True
+            AddHandler _groupBox.DragOver, Sub(s, e) e.Effect = If(e.Data.GetDataPresent(GetType(UltraGridColumn)), DragDropEffects.Move, DragDropEffects.None)
+            AddHandler _groupBox.DragDrop, Sub(s, e) SortBy(DirectCast(e.Data.GetData(GetType(UltraGridColumn)), UltraGridColumn), False, True)
         End Sub
 
         ''' <summary>The row the user or the code made active (data, group-by or filter row).</summary>
@@ -337,6 +344,14 @@ Namespace Infragistics.Win.UltraWinGrid
             If en Is Nothing OrElse en.Kind = EntryKind.Summary OrElse en.Row Is _activeRow Then Return
             Dim target = en.Row
             If Not SetActiveRow(target) Then BeginInvoke(New MethodInvoker(Sub() SelectEntryOf(_activeRow)))
+        End Sub
+
+        ''' <summary>A header dragged up out of the grid can be dropped on the group-by box to group by its column.</summary>
+        Private Sub View_MouseMove(sender As Object, e As MouseEventArgs)
+            If _dragColumn Is Nothing OrElse e.Button <> MouseButtons.Left OrElse e.Y >= 0 OrElse Not _groupBox.Visible Then Return
+            Dim col = _dragColumn
+            _dragColumn = Nothing
+            _view.DoDragDrop(col, DragDropEffects.Move)
         End Sub
 
         Private Sub View_CellClick(sender As Object, e As DataGridViewCellEventArgs)
