@@ -66,7 +66,9 @@ Public Module Main
             Exit Sub
         End If
 
-        UserSettings = New XMLSettings(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData).EndWithSlash & "GaldeRia SAM", "UserSettings.xml"))
+        Dim settingsFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "GaldeRia SAM")
+        Directory.CreateDirectory(settingsFolder)
+        UserSettings = New XMLSettings(Path.Combine(settingsFolder, "UserSettings.xml"))
         MainPG = New ProgressForm
         MainForm = New FormMain
         Application.Run(MainForm)

@@ -96,6 +96,17 @@ Public Class SAMLibraryTests
 
     <Fact>
     Public Sub IViewConnectionReadsStationsSensorValuesAndAlarms()
+        ' Under Mono the data service's SOAP client puts System.Web's configuration system in place, which
+        ' hides this config's client endpoints from WCF; a fresh AppDomain reads them as the program does.
+        Dim domain = AppDomain.CreateDomain("iView", Nothing, AppDomain.CurrentDomain.SetupInformation)
+        Try
+            domain.DoCallBack(AddressOf IViewJob)
+        Finally
+            AppDomain.Unload(domain)
+        End Try
+    End Sub
+
+    Private Shared Sub IViewJob()
         Dim today = Date.UtcNow.Date, yesterday = today.AddDays(-1)
         Dim dataFile = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N") & ".xml")
         Dim t = Function(d As Date, time As String) d.ToString("yyyy-MM-dd") & "T" & time & "Z"
@@ -107,8 +118,6 @@ Public Class SAMLibraryTests
             "<sensor number=""2"" text=""Niveau"" unit=""m"" hasLogs=""true"" value=""1.25"">" &
             "<value time=""" & t(yesterday, "10:00:00") & """>1.20</value><value time=""" & t(today, "00:00:15") & """>1.22</value></sensor>" &
             "</station><station referenceNumber=""124"" name=""Gemaal 2""/></customer></iview>")
-        ' Mono keeps an empty copy of this section once a client's settings (My.Settings) have been read.
-        Configuration.ConfigurationManager.RefreshSection("system.serviceModel/client")
         Dim clients = CType(Configuration.ConfigurationManager.GetSection("system.serviceModel/client"), ServiceModel.Configuration.ClientSection)
         Dim host = iViewStub.iViewData.Start(clients.Endpoints(0).Address.Port, dataFile)
         Try
@@ -141,6 +150,9 @@ Public Class SAMLibraryTests
             Assert.True(alarms(1).InActive And alarms(1).Confirmed)
             Assert.Same(station, alarms(1).Object)
             Assert.Equal("Hoogwater", alarms(1).Sensor.Description)
+        Catch ex As Exception
+            ' Xunit's exceptions cannot cross the AppDomain boundary.
+            Throw New Exception(ex.ToString)
         Finally
             host.Close()
             File.Delete(dataFile)

@@ -142,7 +142,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         Private _visible As Boolean = True
         Private _enabled As Boolean = True
         Private _expanded As Boolean = True
-        Private _container As UltraExplorerBarContainerControl
+        Friend _container As UltraExplorerBarContainerControl
         Friend Bar As UltraExplorerBar
         Friend Header As Button
         Friend ItemPanel As FlowLayoutPanel
@@ -209,8 +209,10 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             End Set
         End Property
 
+        ' A group that has no container yet gets one when it is first asked for.
         Public Property Container As UltraExplorerBarContainerControl
             Get
+                If _container Is Nothing Then Me.Container = New UltraExplorerBarContainerControl()
                 Return _container
             End Get
             Set(value As UltraExplorerBarContainerControl)
@@ -431,13 +433,13 @@ Namespace Infragistics.Win.UltraWinExplorerBar
                 AddHandler g.Header.Click, Sub() HeaderClicked(g)
             End If
             Controls.Add(g.Header)
-            If g.Container IsNot Nothing AndAlso g.Container.Parent IsNot Me Then Controls.Add(g.Container)
+            If g._container IsNot Nothing AndAlso g._container.Parent IsNot Me Then Controls.Add(g._container)
             If g.ItemPanel IsNot Nothing Then Controls.Add(g.ItemPanel)
         End Sub
 
         Friend Sub Detach(g As UltraExplorerBarGroup)
             Controls.Remove(g.Header)
-            If g.Container IsNot Nothing Then Controls.Remove(g.Container)
+            If g._container IsNot Nothing Then Controls.Remove(g._container)
             If g.ItemPanel IsNot Nothing Then Controls.Remove(g.ItemPanel)
             g.Bar = Nothing
         End Sub
@@ -498,14 +500,14 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             If _style = UltraExplorerBarStyle.OutlookNavigationPane Then fill = Math.Max(0, ClientSize.Height - visibleGroups.Count * HeaderHeight)
             Dim y = AutoScrollPosition.Y
             For Each c In Controls.OfType(Of UltraExplorerBarContainerControl)()
-                If Not _groups.Cast(Of UltraExplorerBarGroup)().Any(Function(g) g.Container Is c) Then c.Visible = False
+                If Not _groups.Cast(Of UltraExplorerBarGroup)().Any(Function(g) g._container Is c) Then c.Visible = False
             Next
             For Each g As UltraExplorerBarGroup In _groups
                 BuildItems(g)
                 g.Header.Visible = g.Visible
                 g.Header.Text = If(g.Expanded, "▾ ", "▸ ") & g.Text
                 g.Header.Enabled = g.Enabled
-                Dim body As Control = If(CType(g.Container, Control), g.ItemPanel)
+                Dim body As Control = If(CType(g._container, Control), g.ItemPanel)
                 If Not g.Visible Then
                     If body IsNot Nothing Then body.Visible = False
                     Continue For
