@@ -1,0 +1,144 @@
+Imports System.IO
+Imports System.Threading
+Imports BelmeDex.AldeNor.Library
+Imports Galderia.SAM.Win.WinApp
+
+''' <summary>
+''' Runs the program as its user does: the data stand-in (stubs/AldeNorService) on this machine at the
+''' address in the program's settings (App.config), and Main.Main on a thread of its own. The tests
+''' work the screens on that thread through OnUi.
+''' </summary>
+Public Class ProgramFixture
+    Implements IDisposable
+
+    Public ReadOnly Service As AldeNorService.SoapHost
+    ''' <summary>The tester's own connection, to put data in place and to check what the program wrote.</summary>
+    Public ReadOnly Data As ConnectTo
+    Private _ui As Thread
+
+    Public Sub New()
+        ' As in the program, its iView connection and its settings are read before any web service
+        ' call: under Mono, the first one puts System.Web's configuration in place of App.config.
+        Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(Main).TypeHandle)
+        Dim url As String = Galderia.SAM.Win.WinApp.My.MySettings.Default.WebServiceUrl
+        Service = New AldeNorService.SoapHost(New Uri(url).Port, Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N")))
+        Service.Start()
+        Dim err As String = ""
+        Data = New ConnectTo(url, Nothing, "GaldeRia SAM test", 0, False, err)
+        Assert.Equal("", err)
+        For Each statement In {"INSERT INTO Admins ([Key], Name, Description, Dirty) VALUES (1, 'test', 'Gemeente Test', 0)",
+                         "INSERT INTO Users ([Key], Name, Description, [Type], Password) VALUES (1, 'System', 'Systeem', 1, '')",
+                         "INSERT INTO Users ([Key], Name, Description, [Type], Password) VALUES (2, 'beheer', 'Bea Beheer', 1, 'welkom')",
+                         "INSERT INTO Users ([Key], Name, Description, [Type], Password) VALUES (360, 'Configuration', 'Applicatiebeheerder', 2, '')",
+                         "INSERT INTO UserRole ([User], [Role]) VALUES (2, 360)",
+                         "INSERT INTO Authorizations (Admin, UserRole, [Application], Granted, Denied) VALUES (1, 2, 1, 1, 0)",
+                         "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRA033', 8191, 0)",
+                         "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU005', 8191, 0)",
+                         "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRA057', 8191, 0)"}
+            Assert.True(Data.ExecuteDB(statement, False), statement)
+        Next
+    End Sub
+
+    ''' <summary>Starts the program and gives its login window.</summary>
+    Public Function Start() As LoginForm
+        _ui = New Thread(Sub() Main.Main())
+        _ui.SetApartmentState(ApartmentState.STA)
+        _ui.IsBackground = True
+        _ui.Start()
+        Return WaitFor(Of LoginForm)()
+    End Function
+
+    ''' <summary>Fills in the login window and presses OK, as the user does.</summary>
+    Public Sub SignIn(ByVal login As LoginForm, ByVal user As String, ByVal password As String)
+        Press(login, Sub()
+                        login.OrgCombo.Text = "test"
+                        login.UserNameTextBox.Text = user
+                        login.PassWordTextBox.Text = password
+                        login.Ok.PerformClick()
+                    End Sub)
+    End Sub
+
+    ''' <summary>The running main window, after starting the program and signing in when needed.</summary>
+    Public Function MainWindow() As FormMain
+        If Main.MainForm Is Nothing OrElse Main.MainForm.IsDisposed Then SignIn(Start(), "beheer", "welkom")
+        Return WaitFor(Of FormMain)()
+    End Function
+
+    Public Function WaitFor(Of T As Form)(Optional ByVal seconds As Integer = 30) As T
+        Dim until = Date.Now.AddSeconds(seconds)
+        Do
+            Dim found = OpenForms.OfType(Of T).FirstOrDefault(Function(f) f.IsHandleCreated AndAlso f.Visible)
+            If found IsNot Nothing Then Return found
+            Thread.Sleep(100)
+        Loop While Date.Now < until
+        Throw New TimeoutException("Geen venster " & GetType(T).Name & ", wel: " & String.Join(", ", OpenForms.Select(Function(f) f.GetType.Name & " " & f.Text)))
+    End Function
+
+    ''' <summary>Waits for a message box, gives its text and presses its first button (OK or Ja).</summary>
+    Public Function AnswerMessage(Optional ByVal seconds As Integer = 30) As String
+        Dim box As Form = WaitFor(Of Form)(seconds, Function(f) f.GetType.Name = "MessageBoxForm")
+        Dim text As String = ""
+        OnUi(box, Sub()
+                      ' Mono's message box draws its text itself and keeps it in this field.
+                      text = box.Text & ": " & CStr(box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
+                  End Sub)
+        Press(box, Sub() box.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).First.PerformClick())
+        Return text
+    End Function
+
+    Private Function WaitFor(Of T As Form)(ByVal seconds As Integer, ByVal match As Func(Of Form, Boolean)) As Form
+        Dim until = Date.Now.AddSeconds(seconds)
+        Do
+            Dim found = OpenForms.FirstOrDefault(Function(f) match(f) AndAlso f.IsHandleCreated)
+            If found IsNot Nothing Then Return found
+            Thread.Sleep(100)
+        Loop While Date.Now < until
+        Throw New TimeoutException("Geen melding")
+    End Function
+
+    ''' <summary>A control of a screen by its name, also where the screen keeps it private.</summary>
+    Public Shared Function Find(Of T As Control)(ByVal screen As Control, ByVal name As String) As T
+        Return screen.Controls.Find(name, True).OfType(Of T).First
+    End Function
+
+    Private Shared Function OpenForms() As List(Of Form)
+        Try
+            Return Application.OpenForms.Cast(Of Form).ToList
+        Catch ex As InvalidOperationException
+            Return New List(Of Form)
+        End Try
+    End Function
+
+    ''' <summary>Runs work on the program's thread, as an event of the screen would.</summary>
+    Public Sub OnUi(ByVal control As Control, ByVal work As Action)
+        Dim failure As Exception = Nothing
+        control.Invoke(Sub()
+                           Try
+                               work()
+                           Catch ex As Exception
+                               failure = ex
+                           End Try
+                       End Sub)
+        If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
+    End Sub
+
+    ''' <summary>Starts work on the program's thread without waiting for it, for a click that may open a dialog.</summary>
+    Public Sub Press(ByVal control As Control, ByVal work As Action)
+        control.BeginInvoke(work)
+    End Sub
+
+    Public Function OnUi(Of T)(ByVal control As Control, ByVal work As Func(Of T)) As T
+        Dim result As T
+        OnUi(control, Sub() result = work())
+        Return result
+    End Function
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Service.Stop()
+    End Sub
+End Class
+
+<CollectionDefinition("Programma")>
+Public Class ProgramCollection
+    Implements ICollectionFixture(Of ProgramFixture)
+End Class
