@@ -20,8 +20,14 @@ Public Class ProgramFixture
         ' As in the program, its iView connection and its settings are read before any web service
         ' call: under Mono, the first one puts System.Web's configuration in place of App.config.
         Runtime.CompilerServices.RuntimeHelpers.RunClassConstructor(GetType(Main).TypeHandle)
-        Dim url As String = Galderia.SAM.Win.WinApp.My.MySettings.Default.WebServiceUrl
-        Service = New AldeNorService.SoapHost(New Uri(url).Port, Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N")))
+        Dim probe As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        probe.Start()
+        Dim port = CType(probe.LocalEndpoint, Net.IPEndPoint).Port
+        probe.Stop()
+        ' The program's setting points at the stand-in on this machine, on a port that is free.
+        Dim url As String = String.Format("http://localhost:{0}/SmartWare.asmx", port)
+        Galderia.SAM.Win.WinApp.My.MySettings.Default("WebServiceUrl") = url
+        Service = New AldeNorService.SoapHost(port, Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N")))
         Service.Start()
         Dim err As String = ""
         Data = New ConnectTo(url, Nothing, "GaldeRia SAM test", 0, False, err)
