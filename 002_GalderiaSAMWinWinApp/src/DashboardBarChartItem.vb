@@ -5,7 +5,7 @@
 Public Class DashboardBarChartItem
     Inherits UserControl
 
-    Private ReadOnly UltraChart1 As New Infragistics.Win.UltraWinChart.UltraChart With {.Dock = DockStyle.Fill, .ChartType = Infragistics.UltraChart.Shared.Styles.ChartType.ColumnChart}
+    Protected ReadOnly UltraChart1 As New Infragistics.Win.UltraWinChart.UltraChart With {.Dock = DockStyle.Fill, .ChartType = Infragistics.UltraChart.Shared.Styles.ChartType.ColumnChart}
 
     Public Sub New()
         UltraChart1.Legend.Visible = False
