@@ -494,7 +494,7 @@ Public Class ObjectForm
 
         ' This only runs when leaving the Inspection tab for another tab. Answering Yes cancels
         ' the switch, and No is the default button.
-        If Not MainTabStrip.SelectedTab Is Nothing AndAlso Not e.Tab.Key = "Inspection" And MainTabStrip.SelectedTab.Key = "Inspection" Then
+        If Not MainTabStrip.SelectedTab Is Nothing AndAlso Not e.Tab.Key = "Inspection" AndAlso MainTabStrip.SelectedTab.Key = "Inspection" Then
 
             If Not ObjectInspectionV2Ctrl1.Inspection Is Nothing AndAlso ObjectInspectionV2Ctrl1.Inspection.IsChanged = True Then
                 If MsgBox("De inspectie is nog NIET opgeslagen, wilt u teruggaan om de gegevens alsnog op te slaan?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2) = vbYes Then

@@ -172,7 +172,9 @@ Namespace Infragistics.Win.UltraWinGrid
                 (TypeOf b IsNot String AndAlso CompareValues(a, b) = 0)
         End Function
 
+        ''' <summary>A DBNull value clears the combo: its Value is then Nothing, as when the text is emptied.</summary>
         Private Sub SetValueCore(value As Object)
+            If TypeOf value Is DBNull Then value = Nothing
             If _selectedRow IsNot Nothing OrElse value Is Nothing OrElse TypeOf value Is DBNull Then _lastValidValue = value
             If Object.Equals(_value, value) Then Return
             _value = value
