@@ -1,7 +1,6 @@
 ' Stand-in for the Infragistics grid Excel exporter (Infragistics.Win.UltraWinGrid.ExcelExport), not
 ' available here: writes the grid's header, group-by rows, data rows (filtered out rows left out)
 ' and summaries into a Workbook of the Documents.Excel stand-in, raising the exporter's events.
-' Issue 10 finishes the behaviour where something is left.
 Namespace Infragistics.Win.UltraWinGrid.ExcelExport
 
     Public Enum BandSpacing

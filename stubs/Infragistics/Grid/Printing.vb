@@ -1,7 +1,7 @@
 ' Stand-in for the grid printing of Infragistics (UltraGridPrintDocument in
 ' Infragistics.Win.UltraWinGrid, UltraPrintPreviewDialog in Infragistics.Win.Printing), not
 ' available here: a PrintDocument that prints the grid's visible columns and the rows that show,
-' and the WinForms print preview dialog. Issue 10 finishes the behaviour where something is left.
+' and the WinForms print preview dialog (without a printer: the pages drawn as pictures).
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraGridPrintDocument
