@@ -1,0 +1,145 @@
+Imports System.IO
+Imports System.Xml
+Imports Microsoft.Win32
+Imports Galderia.SAM.Win.WinApp
+
+''' <summary>
+''' Jobs 105-112: offline inspections (prepare, work offline, return, reset), the i-View and AquaView
+''' tabs of an object and the outside web services that cannot be reached here.
+''' </summary>
+<Collection("Programma")>
+Public Class OfflineIViewTests
+    Implements IDisposable
+
+    Private Const OrgKey As String = "Software\GaldeRia systems\SAM\WinApp\test"
+    Private ReadOnly _program As ProgramFixture
+    Private ReadOnly _offlineFile As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "test", "inspections.xml")
+    Private ReadOnly _savedRegistry As New Dictionary(Of String, Object)
+    Private ReadOnly _savedFile As Byte()
+
+    Public Sub New(ByVal program As ProgramFixture)
+        _program = program
+        ' The registry and the offline file belong to everyone on this machine: they are put back.
+        Using key = Registry.CurrentUser.OpenSubKey(OrgKey)
+            For Each name In {"HasOfflineData", "OfflineFileName"}
+                _savedRegistry(name) = If(key Is Nothing, Nothing, key.GetValue(name))
+            Next
+        End Using
+        If File.Exists(_offlineFile) Then _savedFile = File.ReadAllBytes(_offlineFile)
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Using key = Registry.CurrentUser.CreateSubKey(OrgKey)
+            For Each pair In _savedRegistry
+                If pair.Value Is Nothing Then key.DeleteValue(pair.Key, False) Else key.SetValue(pair.Key, pair.Value)
+            Next
+        End Using
+        If _savedFile IsNot Nothing Then
+            File.WriteAllBytes(_offlineFile, _savedFile)
+        ElseIf File.Exists(_offlineFile) Then
+            File.Delete(_offlineFile)
+        End If
+    End Sub
+
+#Region "Helpers"
+
+    Private Function Key(ByVal table As String, ByVal where As String) As Integer
+        Dim row As DataRow = Nothing
+        Assert.True(_program.Data.GetDataDB(row, "SELECT KEYID FROM " & table & " WHERE " & where, "X"), table & " " & where)
+        Return CInt(row("KEYID"))
+    End Function
+
+    Private Function Value(ByVal sql As String) As Object
+        Dim row As DataRow = Nothing
+        Assert.True(_program.Data.GetDataDB(row, sql, "X"), sql)
+        Return row(0)
+    End Function
+
+    Private Sub Execute(ByVal ParamArray statements As String())
+        For Each statement In statements
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+    End Sub
+
+    ''' <summary>An object of its own type and city with one open inspection; gives the inspection's key.</summary>
+    Private Function SeedInspection(ByVal code As String, ByVal typeCode As String) As Integer
+        Dim existing As DataRow = Nothing
+        If Not _program.Data.GetDataDB(existing, "SELECT KEYID FROM TAB002 WHERE FLD_ID = '" & typeCode & "'", "X") Then
+            Execute("INSERT INTO TAB002 (FLD_ID, FLD_OM, FLD001, FLD_AD) VALUES ('" & typeCode & "', 'Gemaal " & typeCode & "', 'Gemalen " & typeCode & "', 1)",
+                    "INSERT INTO TAB023 (FLD_ID, FLD_OM, FLD_AD) VALUES ('" & typeCode & "', 'Dorp " & typeCode & "', 1)")
+        End If
+        Execute(String.Format("INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLD006, FLD001, FLU060) VALUES ('{0}', 'Gemaal {0}', 1, {1}, {2}, '1')",
+                              code, Key("TAB002", "FLD_ID = '" & typeCode & "'"), Key("TAB023", "FLD_ID = '" & typeCode & "'")))
+        Dim objectKey = Key("TAB033", "FLD_ID = '" & code & "'")
+        Execute(String.Format("INSERT INTO TBU004 (GUID, FLD_ID, FLD_OM, FLD_AD, FLU001, FLU003) VALUES ('{0}', '{1}', 'Inspectie {1}', 1, {2}, '1')", Guid.NewGuid, code, objectKey))
+        Return Key("TBU004", "FLU001 = " & objectKey)
+    End Function
+
+    ''' <summary>All controls of a type under a control, also in closed tabs.</summary>
+    Private Shared Function FindAll(Of T As Control)(ByVal parent As Control) As List(Of T)
+        Dim found As New List(Of T)
+        For Each child As Control In parent.Controls
+            If TypeOf child Is T Then found.Add(DirectCast(child, T))
+            found.AddRange(FindAll(Of T)(child))
+        Next
+        Return found
+    End Function
+
+    ''' <summary>Clicks, as the user does, the cell in column of the list row that shows text.</summary>
+    Private Sub ClickCell(ByVal list As ListCtrl, ByVal text As String, ByVal column As String)
+        Dim view = FindAll(Of DataGridView)(list.UltraGrid1).First
+        _program.OnUi(list, Sub()
+                                Dim row = view.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = text))
+                                GetType(DataGridView).GetMethod("OnCellClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                                    Invoke(view, {New DataGridViewCellEventArgs(view.Columns(column).Index, row.Index)})
+                            End Sub)
+    End Sub
+
+    ''' <summary>Opens the group "Beheer &amp; configuratie" of the navigator and clicks one of its buttons.</summary>
+    Private Sub ClickManagement(ByVal main As FormMain, ByVal button As Button)
+        Dim navigator = ProgramFixture.Find(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)(main, "NavigatorBar")
+        _program.OnUi(main, Sub() navigator.Groups.Item("Management").Expanded = True)
+        Assert.True(_program.OnUi(main, Function() button.Visible), button.Name)
+        _program.OnUi(main, Sub() button.PerformClick())
+    End Sub
+
+    ''' <summary>Waits for the progress window to offer its close button, gives its message and closes it.</summary>
+    Private Function CloseProgress() As String
+        Dim until = Date.Now.AddSeconds(20)
+        Do
+            Dim progress = Application.OpenForms.OfType(Of FormProgress).FirstOrDefault(Function(f) f.Visible AndAlso f.btnClose.Visible AndAlso f.btnClose.Text = "Sluiten")
+            If progress IsNot Nothing Then
+                Dim message = _program.OnUi(progress, Function() progress.lblText.Text)
+                _program.OnUi(progress, Sub() progress.btnClose.PerformClick())
+                Return message
+            End If
+            Threading.Thread.Sleep(100)
+        Loop While Date.Now < until
+        Throw New TimeoutException("Geen voortgangsvenster; " & _program.AnswerMessage(1))
+    End Function
+
+#End Region
+
+    <Fact>
+    Public Sub PreparesInspectionsForOfflineUse()
+        Dim first = SeedInspection("OFL-105A", "OFL")
+        Dim second = SeedInspection("OFL-105B", "OFL")
+        Dim main = _program.MainWindow()
+        ClickManagement(main, main.btnOfflineData)
+        Dim list = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("L-OFFLINEINSPECTIONS"), ListCtrl))
+        ClickCell(list, "OFL-105A", "CheckBox")
+        ClickCell(list, "OFL-105B", "CheckBox")
+        _program.Press(main, Sub() list.btnAction.PerformClick())
+        If CInt(If(_savedRegistry("HasOfflineData"), 0)) = 2 Then Assert.Contains("overschreven", _program.AnswerMessage())
+        Assert.Contains("Er zijn 2 inspecties opgehaald voor offline gebruik", CloseProgress())
+        _program.OnUi(main, Sub() main.windowContainer.CloseWindow("L-OFFLINEINSPECTIONS"))
+
+        Assert.Equal(2, CInt(Registry.CurrentUser.OpenSubKey(OrgKey).GetValue("HasOfflineData")))
+        Dim xml As New XmlDocument
+        xml.Load(CStr(Registry.CurrentUser.OpenSubKey(OrgKey).GetValue("OfflineFileName")))
+        Assert.Equal("2", xml.DocumentElement.GetAttribute("version"))
+        Assert.Equal({first.ToString, second.ToString}, xml.SelectNodes("inspections/inspection/fields/field[@name='id']").Cast(Of XmlElement).Select(Function(f) f.InnerText).ToArray)
+        Assert.Equal("Gemalen OFL", xml.SelectSingleNode("inspections/inspection/object/fields/field[@name='soortdesc']").InnerText)
+    End Sub
+
+End Class
