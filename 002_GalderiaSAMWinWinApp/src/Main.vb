@@ -60,8 +60,10 @@ Public Module Main
         Dim login As New LoginForm
         AddHandler login.CheckCredentials, AddressOf checkCredentials
         login.ShowDialog()
-        If login.IsOffline Then
-            _isInOfflineMode = True
+        _isInOfflineMode = login.IsOffline
+        If IsInOfflineMode Then
+            ' The main window reads the user through SW in both modes; offline that read may fail.
+            connect(SAMConfig.CurrentOrganisation.Name, 0, "")
         ElseIf Not login.IsLoginOK Then
             Exit Sub
         End If
@@ -183,9 +185,12 @@ Public Module Main
     End Function
 
     ''' <summary>
-    ''' The rights of the user on a form are asked once per session.
+    ''' The rights of the user on a form are asked once per session. Offline there is no user and
+    ''' no server to ask: the inspections in the offline file were taken out by a user with the
+    ''' rights, and the offline screens offer only their editing.
     ''' </summary>
     Public Function HasWinAuthorizationFromCache(ByVal authorization As Integer, ByVal formName As String) As Boolean
+        If IsInOfflineMode Then Return True
         If Not authorizations.ContainsKey(formName) Then authorizations(formName) = SW.GetAuthorization(1, formName)
         Return authorizations(formName).BitWiseAnd(authorization)
     End Function

@@ -118,6 +118,29 @@ Public Class OfflineIViewTests
         Throw New TimeoutException("Geen voortgangsvenster; " & _program.AnswerMessage(1))
     End Function
 
+    ''' <summary>Puts the inspections in the offline file, as job 105 does.</summary>
+    Private Function TakeOffline(ByVal main As FormMain, ByVal ParamArray inspections As Integer()) As String
+        Registry.CurrentUser.CreateSubKey(OrgKey).SetValue("HasOfflineData", 0)
+        _program.Press(main, Sub() InspectionModel.SaveInspectionsToOfflineMap(New ArrayList(inspections)))
+        Assert.Contains("opgehaald voor offline gebruik", CloseProgress())
+        Return CStr(Registry.CurrentUser.OpenSubKey(OrgKey).GetValue("OfflineFileName"))
+    End Function
+
+    ''' <summary>Closes the main window as the user does, answering its question.</summary>
+    Private Sub CloseProgram(ByVal main As FormMain)
+        _program.Press(main, Sub() main.Close())
+        Assert.Contains("SAM sluiten?", _program.AnswerMessage())
+        Dim until = Date.Now.AddSeconds(30)
+        Do While Not main.IsDisposed AndAlso Date.Now < until
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>Runs the protected event method of a control, as the user's action does.</summary>
+    Private Sub Raise(ByVal control As Control, ByVal method As String, ByVal e As EventArgs)
+        _program.OnUi(control, Sub() GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {e}))
+    End Sub
+
 #End Region
 
     <Fact>
@@ -140,6 +163,50 @@ Public Class OfflineIViewTests
         Assert.Equal("2", xml.DocumentElement.GetAttribute("version"))
         Assert.Equal({first.ToString, second.ToString}, xml.SelectNodes("inspections/inspection/fields/field[@name='id']").Cast(Of XmlElement).Select(Function(f) f.InnerText).ToArray)
         Assert.Equal("Gemalen OFL", xml.SelectSingleNode("inspections/inspection/object/fields/field[@name='soortdesc']").InnerText)
+    End Sub
+
+    <Fact>
+    Public Sub WorksOfflineAndSavesTheInspectionInTheFile()
+        Dim inspection = SeedInspection("OFL-106", "OFL6")
+        Dim offlineFile = TakeOffline(_program.MainWindow(), inspection)
+        CloseProgram(_program.MainWindow())
+
+        Dim login = _program.Start()
+        Assert.True(_program.OnUi(login, Function() login.btnOffline.Visible))
+        _program.Press(login, Sub() login.btnOffline.PerformClick())
+        Dim main = _program.WaitFor(Of FormMain)()
+        Try
+            Assert.True(Galderia.SAM.Win.WinApp.Main.IsInOfflineMode)
+            Assert.Contains("test (Offline)", _program.OnUi(main, Function() main.Text))
+            ' The navigator has a group per kind of object, with the places and the objects of the file.
+            Dim navigator = ProgramFixture.Find(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)(main, "NavigatorBar")
+            Dim group = _program.OnUi(main, Function() navigator.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).Single(Function(g) g.Text = "Gemalen OFL6"))
+            Dim tree = DirectCast(_program.OnUi(main, Function() group.Container.Controls(0)), TreeView)
+            _program.OnUi(main, Sub()
+                                    group.Expanded = True
+                                    tree.ExpandAll()
+                                End Sub)
+            Dim node = _program.OnUi(main, Function() tree.Nodes(0).Nodes.Cast(Of TreeNode).Single(Function(n) n.Text = "OFL-106 - Gemaal OFL-106"))
+            Assert.Equal("Dorp OFL6", _program.OnUi(main, Function() node.Parent.Text))
+            Dim bounds = _program.OnUi(main, Function() node.Bounds)
+            Raise(tree, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, bounds.X + 2, bounds.Y + 2, 0))
+
+            ' The inspection opens from the file; a remark is entered and saved back to the file.
+            Dim page = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("I" & inspection), ObjectInspectionV2Ctrl))
+            Assert.Equal("OFL-106", _program.OnUi(main, Function() page.txtObject.Text))
+            Assert.False(_program.OnUi(main, Function() page.btnCloseInspection.Visible))
+            _program.OnUi(main, Sub() page.txtRemarks.Value = "Pomp 2 maakt lawaai")
+            Raise(page.txtRemarks, "OnValidated", EventArgs.Empty)
+            _program.OnUi(main, Sub() page.btnSave.PerformClick())
+            Dim xml As New XmlDocument
+            xml.Load(offlineFile)
+            Dim remarks = DirectCast(xml.SelectSingleNode("inspections/inspection[fields/field[@name='id']='" & inspection & "']/fields/field[@name='remarks']"), XmlElement)
+            Assert.Equal("Pomp 2 maakt lawaai", remarks.InnerText)
+            Assert.Equal("1", remarks.GetAttribute("changed"))
+            Assert.True(IsDBNull(Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & inspection)), "offline blijft de database zoals hij was")
+        Finally
+            CloseProgram(main)
+        End Try
     End Sub
 
 End Class

@@ -447,8 +447,9 @@ Namespace Infragistics.Win
             Return Nothing
         End Function
 
+        ' The items as they were when the loop began, so a loop may remove the item it is at.
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
+            Return _items.ToArray().GetEnumerator()
         End Function
     End Class
 
