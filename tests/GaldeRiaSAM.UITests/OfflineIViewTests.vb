@@ -209,4 +209,32 @@ Public Class OfflineIViewTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ReturnsTheOfflineInspectionsToTheDatabase()
+        Dim changed = SeedInspection("OFL-107A", "OFL7")
+        Dim untouched = SeedInspection("OFL-107B", "OFL7")
+        Dim offlineFile = TakeOffline(_program.MainWindow(), changed, untouched)
+        ' The file as the offline program leaves it: a remark and a meter reading entered for one inspection.
+        Dim xml As New XmlDocument
+        xml.Load(offlineFile)
+        Dim inspection = xml.SelectSingleNode("inspections/inspection[fields/field[@name='id']='" & changed & "']")
+        Dim remarks = DirectCast(inspection.SelectSingleNode("fields/field[@name='remarks']"), XmlElement)
+        remarks.SetAttribute("changed", "1")
+        remarks.SelectSingleNode("value").InnerText = "Vlotter vervangen"
+        DirectCast(inspection.SelectSingleNode("measurements/general/measurement[@unitid='KWH1']"), XmlElement).SetAttribute("value", "1234")
+        xml.Save(offlineFile)
+
+        ' The button to return them shows after a new start, once the file is there.
+        CloseProgram(_program.MainWindow())
+        Dim main = _program.MainWindow()
+        ClickManagement(main, main.btnSaveOfflineData)
+        Assert.Contains("Er zijn 1 inspecties opgeslagen", CloseProgress())
+        Assert.Equal("Vlotter vervangen", Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & changed))
+        Assert.True(IsDBNull(Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & untouched)))
+        Assert.Equal("1234", Value("SELECT FLD_OM FROM TBU025 WHERE FLU003 = 'KWH1' AND FLU005 = '" & changed & "'").ToString)
+        ' The file is kept.
+        xml.Load(offlineFile)
+        Assert.Equal(2, xml.SelectNodes("inspections/inspection").Count)
+    End Sub
+
 End Class
