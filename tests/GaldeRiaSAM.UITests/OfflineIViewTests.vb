@@ -237,4 +237,27 @@ Public Class OfflineIViewTests
         Assert.Equal(2, xml.SelectNodes("inspections/inspection").Count)
     End Sub
 
+    <Fact>
+    Public Sub ResetsOfflineInspections()
+        Dim first = SeedInspection("OFL-108A", "OFL8")
+        Dim second = SeedInspection("OFL-108B", "OFL8")
+        Execute("UPDATE TBU004 SET FLU003 = '4', FLU002 = '2024-05-01 00:00:00' WHERE KEYID IN (" & first & ", " & second & ")")
+        Dim main = _program.MainWindow()
+        ClickManagement(main, main.btnConfigInspections)
+        Dim config = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("CONFIG3"), ConfigForm))
+        _program.OnUi(main, Sub() config.MainTabStrip.Tabs("ResetInspections").Selected = True)
+        Dim list = _program.OnUi(main, Function() FindAll(Of ListInspectionsCtrl)(config).Single(Function(l) l.Visible))
+        ClickCell(list, "OFL-108A", "CheckBox")
+        ClickCell(list, "OFL-108B", "CheckBox")
+        _program.Press(main, Sub() list.btnAction.PerformClick())
+        Assert.Contains("Er zijn 2 offline inspecties hersteld", CloseProgress())
+        For Each inspection In {first, second}
+            Assert.Equal("1", Value("SELECT FLU003 FROM TBU004 WHERE KEYID = " & inspection))
+            Assert.True(IsDBNull(Value("SELECT FLU002 FROM TBU004 WHERE KEYID = " & inspection)))
+        Next
+        ' The list shows what is still offline: with nothing left, "no records" instead of the grid.
+        Assert.True(_program.OnUi(main, Function() Not list.UltraGrid1.Visible OrElse Not FindAll(Of DataGridView)(list).First.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "OFL-108A"))))
+        _program.OnUi(main, Sub() main.windowContainer.CloseWindow("CONFIG3"))
+    End Sub
+
 End Class
