@@ -5,9 +5,10 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build GaldeRiaSAM.sln -nologo -v q -clp:ErrorsOnly
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
+out=$(mktemp)
 set +e
-xvfb-run -a mono "$runner" tests/GaldeRiaSAM.Tests/bin/Debug/net48/GaldeRiaSAM.Tests.dll \
-    tests/GaldeRiaSAM.UITests/bin/Debug/net48/GaldeRiaSAM.UITests.dll -noshadow -parallel none | tee /tmp/xunit-out.txt
+timeout 2400 xvfb-run -a mono "$runner" tests/GaldeRiaSAM.Tests/bin/Debug/net48/GaldeRiaSAM.Tests.dll \
+    tests/GaldeRiaSAM.UITests/bin/Debug/net48/GaldeRiaSAM.UITests.dll -noshadow -parallel none | tee "$out"
 rc=${PIPESTATUS[0]}
 set -e
 total=0; failed=0; skipped=0
@@ -15,6 +16,6 @@ while read -r line; do
     total=$(( total + $(sed -E 's/.*Total: +([0-9]+).*/\1/' <<<"$line") ))
     failed=$(( failed + $(sed -E 's/.*Errors: +([0-9]+).*/\1/' <<<"$line") + $(sed -E 's/.*Failed: +([0-9]+).*/\1/' <<<"$line") ))
     skipped=$(( skipped + $(sed -E 's/.*Skipped: +([0-9]+).*/\1/' <<<"$line") ))
-done < <(grep -E "^ +GaldeRiaSAM\.[A-Za-z]+ +Total: +[0-9]+" /tmp/xunit-out.txt | sort -u)
+done < <(grep -aE "^ +GaldeRiaSAM\.[A-Za-z]+ +Total: +[0-9]+" "$out" | sort -u)
 echo "$(( total - failed - skipped )) passed, $failed failed, $skipped skipped"
 exit $rc

@@ -9,6 +9,7 @@ Imports Infragistics.Win.UltraWinGrid
 ''' </summary>
 <Collection("Programma")>
 Public Class ListTests
+    Implements IClassFixture(Of ProgramFixture)
 
     Private ReadOnly _program As ProgramFixture
     Private Shared _seeded As Boolean

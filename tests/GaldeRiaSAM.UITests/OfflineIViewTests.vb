@@ -9,6 +9,7 @@ Imports Galderia.SAM.Win.WinApp
 ''' </summary>
 <Collection("Programma")>
 Public Class OfflineIViewTests
+    Implements IClassFixture(Of ProgramFixture)
     Implements IDisposable
 
     Private Const OrgKey As String = "Software\GaldeRia systems\SAM\WinApp\test"

@@ -139,12 +139,22 @@ Public Class ProgramFixture
         Return result
     End Function
 
+    ''' <summary>Closes the program as its user does, so that its thread ends with the tests.</summary>
     Public Sub Dispose() Implements IDisposable.Dispose
+        Dim main = Galderia.SAM.Win.WinApp.Main.MainForm
+        If main IsNot Nothing AndAlso Not main.IsDisposed AndAlso _ui IsNot Nothing AndAlso _ui.IsAlive Then
+            Press(main, Sub() main.Close())
+            AnswerMessage()
+            _ui.Join(TimeSpan.FromSeconds(30))
+        End If
         Service.Stop()
     End Sub
 End Class
 
+''' <summary>
+''' The program's test classes run one after another. Each class has a program of its own
+''' (IClassFixture(Of ProgramFixture)): its own data and a fresh start, closed at the end of the class.
+''' </summary>
 <CollectionDefinition("Programma")>
 Public Class ProgramCollection
-    Implements ICollectionFixture(Of ProgramFixture)
 End Class

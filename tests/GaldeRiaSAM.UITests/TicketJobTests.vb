@@ -3,6 +3,7 @@ Imports Galderia.SAM.Win.WinApp
 ''' <summary>Jobs 56-73: tickets, jobs, maintenance plan, meter readings, energy and failures of an object.</summary>
 <Collection("Programma")>
 Public Class TicketJobTests
+    Implements IClassFixture(Of ProgramFixture)
 
     Private ReadOnly _program As ProgramFixture
     Private Shared _seeded As Boolean
