@@ -60,8 +60,10 @@ Public Module Main
         Dim login As New LoginForm
         AddHandler login.CheckCredentials, AddressOf checkCredentials
         login.ShowDialog()
-        If login.IsOffline Then
-            _isInOfflineMode = True
+        _isInOfflineMode = login.IsOffline
+        If IsInOfflineMode Then
+            ' The main window reads the user through SW in both modes; offline that read may fail.
+            connect(SAMConfig.CurrentOrganisation.Name, 0, "")
         ElseIf Not login.IsLoginOK Then
             Exit Sub
         End If
@@ -322,7 +324,7 @@ Public Module Main
     End Sub
 
     Public Sub OpenConnectionForm()
-        Using frm As New ConnectionForm
+        Using frm As New ConnectionForm With {.org = SAMConfig.CurrentOrganisation.Name, .userid = SAMConfig.CurrentUser.Id}
             frm.ShowDialog(MainForm)
         End Using
     End Sub
