@@ -327,7 +327,7 @@ Public Module Main
     End Sub
 
     Public Sub OpenConnectionForm()
-        Using frm As New ConnectionForm
+        Using frm As New ConnectionForm With {.org = SAMConfig.CurrentOrganisation.Name, .userid = SAMConfig.CurrentUser.Id}
             frm.ShowDialog(MainForm)
         End Using
     End Sub
