@@ -12,6 +12,7 @@ Imports Infragistics.Win.UltraWinTree
 ''' <summary>Jobs 2 and 5-16: start offline, the main window's settings, ribbon, navigator, search, lists and tabs.</summary>
 <Collection("Programma")>
 Public Class MainWindowTests
+    Implements IClassFixture(Of ProgramFixture)
 
     Private Const AppKey As String = "Software\GaldeRia systems\SAM\WinApp"
     Private ReadOnly _program As ProgramFixture
