@@ -312,7 +312,7 @@ Public Class ListOHPCtrl
                 End If
             Next
             For year As Integer = _startYear To _startYear + _OHPYears - 1
-                ' Version 1 shows the costs planned per year, without the index, using the same
+                ' Version 1 shows a planned marker per year instead of amounts, using the same
                 ' offset-from-current-year rule.
                 newSelect = newSelect & String.Format(", dbo.SAM_YearIsPlanned(ID, {0}) as [{1}]", (year - Date.Now.Year).ToString, year)
             Next

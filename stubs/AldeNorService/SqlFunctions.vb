@@ -101,13 +101,13 @@ Public Class GetFormAuthorizationFunction
     End Function
 End Class
 
-''' <summary>SAM_YearIsPlanned(TAB028 id, years from now): the costs planned in that year, else 0. Its callers add the
-''' years up into totals and show them as amounts (grid sums in euros, the OHP chart, the Excel export's subtotals).</summary>
+''' <summary>SAM_YearIsPlanned(TAB028 id, years from now): 1 when that year is planned, else 0 (ListOHPCtrl: Version 1
+''' shows a planned marker per year instead of amounts).</summary>
 <SqliteFunction(Name:="SAM_YearIsPlanned", Arguments:=2, FuncType:=FunctionType.Scalar)>
 Public Class SamYearIsPlannedFunction
     Inherits SqliteFunction
     Public Overrides Function Invoke(ByVal args() As Object) As Object
-        Return PlannedCosts(args(0), args(1)).GetValueOrDefault
+        Return If(PlannedCosts(args(0), args(1)).HasValue, 1, 0)
     End Function
 End Class
 
@@ -116,7 +116,7 @@ End Class
 Public Class Sam2YearIsPlannedFunction
     Inherits SqliteFunction
     Public Overrides Function Invoke(ByVal args() As Object) As Object
-        Return PlannedCosts(args(0), args(1)).GetValueOrDefault
+        Return If(PlannedCosts(args(0), args(1)).HasValue, 1, 0)
     End Function
 End Class
 

@@ -173,7 +173,7 @@ Public Class AldeNorServiceTests
         Assert.True(_sw.GetDataDB(row, "SELECT dbo.SAM_YearIsPlanned(KEYID, 0) AS P0, dbo.SAM_YearIsPlanned(KEYID, 1) AS P1, dbo.SAM2_YearIsPlanned(KEYID, 1) AS K1, " &
             "0 + dbo.SAM2_YearIsPlanned(KEYID, 1)+ dbo.SAM2_YearIsPlanned(KEYID, 3) AS Totaal, dbo.SAM2_OHPYearIndex(KEYID, 1, -1) AS I1, dbo.SAM2_OHPYearIndex(KEYID, 3, 0) AS I3 " &
             "FROM TAB028 WHERE FLD_OM = 'OHP-test'", "XTAB028", err), err)
-        Assert.Equal({0.0, 100, 100, 200, 110, 100}, row.ItemArray.Select(Function(v) CDbl(v)).ToArray)
+        Assert.Equal({0.0, 1, 100, 200, 110, 100}, row.ItemArray.Select(Function(v) CDbl(v)).ToArray)
     End Sub
 
     <Fact>

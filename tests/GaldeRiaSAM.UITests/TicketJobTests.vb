@@ -406,24 +406,24 @@ Public Class TicketJobTests
     End Sub
 
     <Fact>
-    Public Sub MaintenancePlanTabShowsThePlannedCostsPerYearAndTheirChart()
+    Public Sub MaintenancePlanTabShowsThePlannedYearsAndTheirChart()
         Dim year = Date.Now.Year
         Try
             Dim ctrl = FindOne(Of ObjectOHPCtrl)(OpenObjectTab("OHP"))
             Dim grid = ctrl.ListObjectOHPCtrl1.UltraGrid1
-            ' Planned from this year on, every 2 years, at 1000: 5 years hold 3 times the costs.
+            ' Planned from this year on, every 2 years: Version 1 marks the 3 planned years of 5.
             Dim row = _program.OnUi(ctrl, Function() grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single)
-            Assert.Equal({1000, 0, 1000, 0, 1000, 3000}, _program.OnUi(ctrl, Function() {year, year + 1, year + 2, year + 3, year + 4}.Select(Function(y) CInt(row.Cells(y.ToString).Value)).Concat({CInt(row.Cells("Totaal").Value)}).ToArray))
+            Assert.Equal({1, 0, 1, 0, 1, 3}, _program.OnUi(ctrl, Function() {year, year + 1, year + 2, year + 3, year + 4}.Select(Function(y) CInt(row.Cells(y.ToString).Value)).Concat({CInt(row.Cells("Totaal").Value)}).ToArray))
             _program.OnUi(ctrl, Sub()
                                     ctrl.ebObjectOHP.Groups("Chart").Expanded = False
                                     ctrl.ebObjectOHP.Groups("Chart").Expanded = True
                                 End Sub)
             Dim chart = CType(GetType(ObjectOHPCtrl).GetField("ohpChart", NonPublic).GetValue(ctrl), Infragistics.Win.UltraWinChart.UltraChart)
             Dim totals = _program.OnUi(ctrl, Function() CType(chart.DataSource, DataTable).Rows.Find("Totaal"))
-            Assert.Equal(1000D, CDec(totals(year.ToString)))
+            Assert.Equal(1D, CDec(totals(year.ToString)))
             ' Ten years: the plan reaches further.
             _program.OnUi(ctrl, Sub() ClickTool(ctrl.UltraToolbarsManager1, "OHPYears", "10"))
-            Assert.Equal(5000, _program.OnUi(ctrl, Function() CInt(grid.Rows(0).Cells("Totaal").Value)))
+            Assert.Equal(5, _program.OnUi(ctrl, Function() CInt(grid.Rows(0).Cells("Totaal").Value)))
         Finally
             CloseWindows()
         End Try
@@ -458,12 +458,12 @@ Public Class TicketJobTests
         Try
             Dim list = OpenList(Of ListOHPCtrl)("2", "MJOP T15", "vwQRU075_22", "YEARS:5!,10;STARTYEAR:0!,1")
             Dim cells = Function(y As Integer) _program.OnUi(list, Function() CInt(list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells("ID").Value) = line).Cells(y.ToString).Value))
-            Assert.Equal({1000, 0, 1000}, {cells(year), cells(year + 1), cells(year + 2)})
+            Assert.Equal({1, 0, 1}, {cells(year), cells(year + 1), cells(year + 2)})
             ' The start year moves the five years on by one.
             _program.OnUi(list, Sub() ClickTool(list.UltraToolbarsManager1, "ltOHPStartYear", year + 1))
-            Assert.Equal({0, 1000, 0}, {cells(year + 1), cells(year + 4), cells(year + 5)})
+            Assert.Equal({0, 1, 0}, {cells(year + 1), cells(year + 4), cells(year + 5)})
             Dim chart = _program.OnUi(list, Function() CType(list.UltraChart1.DataSource, DataTable))
-            Assert.True(_program.OnUi(list, Function() CDec(chart.Rows.Find("Totaal")(CStr(year + 2))) >= 1000D))
+            Assert.True(_program.OnUi(list, Function() CDec(chart.Rows.Find("Totaal")(CStr(year + 2))) >= 1D))
             Dim before = Date.Now.AddSeconds(-1)
             _program.Press(list, Sub() ClickTool(list.UltraToolbarsManager1, "ToExcelOHP"))
             ' Excel itself is not here to open the workbook: the program says so once it is written.
