@@ -6,16 +6,20 @@ export MONO_IOMAP=all
 dotnet build GaldeRiaSAM.sln -nologo -v q -clp:ErrorsOnly
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 out=$(mktemp)
+run() { timeout 1200 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none | tee -a "$out"; return "${PIPESTATUS[0]}"; }
 set +e
-timeout 2400 xvfb-run -a mono "$runner" tests/GaldeRiaSAM.Tests/bin/Debug/net48/GaldeRiaSAM.Tests.dll \
-    tests/GaldeRiaSAM.UITests/bin/Debug/net48/GaldeRiaSAM.UITests.dll -noshadow -parallel none | tee "$out"
-rc=${PIPESTATUS[0]}
+rc=0
+run tests/GaldeRiaSAM.Tests/bin/Debug/net48/GaldeRiaSAM.Tests.dll || rc=1
+# Each class of program tests runs the program in a process of its own.
+for class in $(grep -ho "^Public Class [A-Za-z]*Tests" tests/GaldeRiaSAM.UITests/*.vb | awk '{print $3}' | sort); do
+    run tests/GaldeRiaSAM.UITests/bin/Debug/net48/GaldeRiaSAM.UITests.dll -class "GaldeRiaSAM.UITests.$class" || rc=1
+done
 set -e
 total=0; failed=0; skipped=0
 while read -r line; do
     total=$(( total + $(sed -E 's/.*Total: +([0-9]+).*/\1/' <<<"$line") ))
     failed=$(( failed + $(sed -E 's/.*Errors: +([0-9]+).*/\1/' <<<"$line") + $(sed -E 's/.*Failed: +([0-9]+).*/\1/' <<<"$line") ))
     skipped=$(( skipped + $(sed -E 's/.*Skipped: +([0-9]+).*/\1/' <<<"$line") ))
-done < <(grep -aE "^ +GaldeRiaSAM\.[A-Za-z]+ +Total: +[0-9]+" "$out" | sort -u)
+done < <(grep -aE "^ +GaldeRiaSAM\.[A-Za-z]+ +Total: +[0-9]+" "$out")
 echo "$(( total - failed - skipped )) passed, $failed failed, $skipped skipped"
 exit $rc

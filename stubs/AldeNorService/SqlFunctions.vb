@@ -116,7 +116,7 @@ End Class
 Public Class Sam2YearIsPlannedFunction
     Inherits SqliteFunction
     Public Overrides Function Invoke(ByVal args() As Object) As Object
-        Return If(PlannedCosts(args(0), args(1)).HasValue, 1, 0)
+        Return PlannedCosts(args(0), args(1)).GetValueOrDefault
     End Function
 End Class
 
