@@ -1,0 +1,257 @@
+Imports Galderia.SAM.Win.WinApp
+Imports Infragistics.Win.UltraWinTabControl
+
+''' <summary>Jobs 17-38: the passport of an object (Version 1 ObjectForm, Version 2 ObjectFormCiviel).</summary>
+<Collection("Programma")>
+Public Class ObjectTests
+
+    Private ReadOnly _program As ProgramFixture
+    Private Shared _seeded As Boolean
+
+    Public Sub New(ByVal program As ProgramFixture)
+        _program = program
+        If _seeded Then Exit Sub
+        ' Keys 13001 and up are this class's own: kinds, types, places, two objects, two pumps, component
+        ' types with their field layout, components, values, conditions and postcodes.
+        For Each statement In {
+            "INSERT INTO TAB002 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'GEM', 'Gemaal', 1)",
+            "INSERT INTO TAB002 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13002, 'PUT', 'Put', 1)",
+            "INSERT INTO TAB035 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'RG', 'Rioolgemaal', 1)",
+            "INSERT INTO TAB023 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'TST', 'Teststad', 1)",
+            "INSERT INTO TAB009 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'CEN', 'Centrum', 1)",
+            "INSERT INTO TAB008 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'DRP', 'Dorpsstraat', 1)",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD003, FLD005, FLD006, FLU001, FLU003, FLU004, FLU006, FLU060) VALUES (13001, 'I13-01', 'Gemaal Dorpsstraat', 1, 13001, 13001, 13001, 13001, '7', '52,1', '5,1', '1234AB', '1')",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13002, 'I13-02', 'Put Kerkpad', 1, 13001, 13001, 13002, '1')",
+            "INSERT INTO TAB017 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD019) VALUES (13001, 'P1', 'Pomp 1', 1, 13001)",
+            "INSERT INTO TAB017 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD019) VALUES (13002, 'P2', 'Pomp 2', 1, 13001)",
+            "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLU003, FLU004, FLU006, FLU008) VALUES (13001, 'SK1', 'Schakelkast', 1, 'Elektra', '1', '2', 'Schakelkast')",
+            "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLU003, FLU006, FLU008) VALUES (13002, 'PP1', 'Pompmotor', 1, '1', '2', 'Pompmotor')",
+            "INSERT INTO TBU008 (KEYID, FLD_OM, FLD_AD) VALUES (13001, 'Merk', 1)",
+            "INSERT INTO TBU008 (KEYID, FLD_OM, FLD_AD) VALUES (13002, 'Vermogen', 1)",
+            "INSERT INTO TBU009 (KEYID, FLD_OM, FLD_AD, FLU001) VALUES (13001, 'ABB', 1, 13001)",
+            "INSERT INTO TBU009 (KEYID, FLD_OM, FLD_AD, FLU001) VALUES (13002, 'Siemens', 1, 13001)",
+            "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Merk', 1, 13001, 13001, '1', '1')",
+            "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Vermogen', 1, 13001, 13002, '2', '2')",
+            "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Vermogen', 1, 13002, 13002, '2', '1')",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLU004) VALUES (13001, 1, 13001, 13001)",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU004) VALUES (13002, 1, 13001, 13001, 13002)",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU004) VALUES (13003, 1, 13001, 13002, 13002)",
+            "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU003) VALUES (13001, 1, 13001, 13001, 13001)",
+            "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU004) VALUES (13002, 1, 13002, 13002, '15 kW')",
+            "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, '1', 'Goed', 1)",
+            "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13002, '3', 'Matig', 1)",
+            "INSERT INTO TBU019 (FLU001, FLU004, FLU005, FLU007, FLU008) VALUES ('1234AB', 'Dorpsstraat', 'Teststad', '52,2', '5,2')",
+            "INSERT INTO TBU019 (FLU001, FLU004, FLU005, FLU007, FLU008) VALUES ('9999ZZ', 'Nieuwe Weg', 'Nieuwdorp', '53,1', '6,1')",
+            "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) SELECT 1, 2, 1, f, 8191, 0 FROM (SELECT 'FRA008' AS f UNION SELECT 'FRA009' UNION SELECT 'FRA023' UNION SELECT 'FRA034')"}
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+        _seeded = True
+    End Sub
+
+    ''' <summary>The first control of a type within a screen, also where it was made in code.</summary>
+    Private Shared Function Part(Of T As Control)(ByVal screen As Control, Optional ByVal match As Func(Of T, Boolean) = Nothing) As T
+        For Each c As Control In screen.Controls
+            If TypeOf c Is T AndAlso (match Is Nothing OrElse match(CType(c, T))) Then Return CType(c, T)
+            Dim found = Part(Of T)(c, match)
+            If found IsNot Nothing Then Return found
+        Next
+        Return Nothing
+    End Function
+
+    ''' <summary>Opens the object's passport as the navigator does and gives its screen.</summary>
+    Private Function OpenPassport(ByVal main As FormMain, ByVal key As String) As ObjectForm
+        _program.OnUi(main, Sub() main.OpenObject(key))
+        Return _program.OnUi(main, Function() Part(Of ObjectForm)(main.windowContainer, Function(f) f.Visible AndAlso f.GetTitle.Contains(If(key = "", "toevoegen", "I13"))))
+    End Function
+
+    ''' <summary>The user leaves a field: its Validating and Validated handlers run.</summary>
+    Private Shared Sub Leave(ByVal field As Control)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        GetType(Control).GetMethod("OnValidating", flags).Invoke(field, {New ComponentModel.CancelEventArgs})
+        GetType(Control).GetMethod("OnValidated", flags).Invoke(field, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>A value from the database, once it is there (a dialog's work may still be finishing).</summary>
+    Private Function Field(ByVal sql As String, Optional ByVal expected As String = Nothing) As String
+        Dim row As DataRow = Nothing
+        Dim until = Date.Now.AddSeconds(10)
+        Do
+            If _program.Data.GetDataDB(row, sql, "X", "") AndAlso (expected Is Nothing OrElse row(0).ToString = expected) Then Return row(0).ToString
+            Threading.Thread.Sleep(100)
+        Loop While Date.Now < until
+        Return If(row Is Nothing, Nothing, row(0).ToString)
+    End Function
+
+    <Fact>
+    Public Sub OpensAPassportWithItsTabsFieldsAndPumps()
+        Dim main = _program.MainWindow()
+        Dim form = OpenPassport(main, "13001")
+        Dim details = form.ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                Assert.Equal("Gemaal: I13-01 - Gemaal Dorpsstraat", form.GetTitle)
+                                Assert.Equal("I13-01", details.txtKey.Text)
+                                Assert.Equal("Teststad", details.cmbGemeente.Text)
+                                Assert.Equal("Dorpsstraat", details.cmbStraat.Text)
+                                ' Rights FRU005 and FRA057 show Inspection and Actions; FRA028 (OHP) is not granted.
+                                Assert.True(form.MainTabStrip.Tabs("Inspection").Visible)
+                                Assert.True(form.MainTabStrip.Tabs("Actions").Visible)
+                                Assert.False(form.MainTabStrip.Tabs("OHP").Visible)
+                                Assert.Equal({"Pomp 1", "Pomp 2"}, details.ebPassPort.Groups("Pumps").Container.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).Select(Function(b) b.Text).Take(2).ToArray)
+                            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub AddsANewObjectFromTheNavigatorButton()
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.btnNew.PerformClick())
+        Dim form = _program.OnUi(main, Function() Part(Of ObjectForm)(main.windowContainer, Function(f) f.Visible AndAlso f.GetTitle = "Voorziening toevoegen"))
+        Dim details = form.ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                Assert.True(details.IsAddMode)
+                                details.txtKey.Text = "I13-03"
+                                details.txtDescription.Text = "Gemaal Nieuwbouw"
+                                details.cmbObjectType.Value = 13001
+                                details.cmbObjectSoort.Value = 13001
+                                details.cmbGemeente.Value = 13001
+                                details.txtHuisnr.Text = "12"
+                                details.btnSave.PerformClick()
+                            End Sub)
+        Dim key = Field("SELECT KEYID FROM TAB033 WHERE FLD_ID = 'I13-03'")
+        Assert.Equal("Gemaal Nieuwbouw|13001|12|1", Field("SELECT FLD_OM || '|' || FLD006 || '|' || FLU001 || '|' || FLU060 FROM TAB033 WHERE KEYID = " & key))
+        _program.OnUi(main, Sub()
+                                Assert.False(details.IsAddMode)
+                                Assert.Equal("Gemaal: I13-03 - Gemaal Nieuwbouw", form.GetTitle)
+                            End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub EditsTheMainFieldsEachSavedAtOnce()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.btnEditStart.PerformClick()
+                                details.txtDescription.Text = "Gemaal Dorpsstraat Noord"
+                                Leave(details.txtDescription)
+                                details.cmbWijk.Value = 13001
+                            End Sub)
+        Assert.Equal("Gemaal Dorpsstraat Noord|13001", Field("SELECT FLD_OM || '|' || FLD002 FROM TAB033 WHERE KEYID = 13001"))
+        _program.OnUi(main, Sub()
+                                details.btnEditFinish.PerformClick()
+                                Assert.False(details.IsEditMode)
+                                Assert.True(details.txtDescription.ReadOnly)
+                            End Sub)
+    End Sub
+
+    ''' <summary>A known postcode fills street, city and position; an unknown one changes nothing else; one whose
+    ''' street and city are not in the lists yet asks to add them (CheckPostcode).</summary>
+    <Fact>
+    Public Sub PostcodeFillsTheAddressOrAsksToAddStreetAndCity()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13002").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.btnEditStart.PerformClick()
+                                details.txtPostcode.Text = "1234 ab"
+                                Leave(details.txtPostcode)
+                                Assert.Equal("Dorpsstraat", details.cmbStraat.Text)
+                            End Sub)
+        Assert.Equal("1234 ab|13001|13001|52,2|5,2", Field("SELECT FLU006 || '|' || FLD003 || '|' || FLD001 || '|' || FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13002"))
+        _program.OnUi(main, Sub()
+                                details.txtPostcode.Text = "0000XX"
+                                Leave(details.txtPostcode)
+                            End Sub)
+        Assert.Equal("0000XX|13001", Field("SELECT FLU006 || '|' || FLD003 FROM TAB033 WHERE KEYID = 13002"))
+        _program.Press(main, Sub()
+                                 details.txtPostcode.Text = "9999ZZ"
+                                 Leave(details.txtPostcode)
+                             End Sub)
+        Dim check = _program.WaitFor(Of CheckPostcode)()
+        _program.OnUi(check, Sub() CType(check.AcceptButton, Button).PerformClick())
+        Dim street = Field("SELECT KEYID FROM TAB008 WHERE FLD_OM = 'Nieuwe Weg'")
+        Dim city = Field("SELECT KEYID FROM TAB023 WHERE FLD_OM = 'Nieuwdorp'")
+        Assert.Equal(street & "|" & city, Field("SELECT FLD003 || '|' || FLD001 FROM TAB033 WHERE KEYID = 13002", street & "|" & city))
+        _program.OnUi(main, Sub()
+                                Assert.Equal("Nieuwdorp", details.cmbGemeente.Text)
+                                details.btnEditFinish.PerformClick()
+                            End Sub)
+    End Sub
+
+    ''' <summary>A street is added from the passport (ShowSubRecord); an existing code is refused first.</summary>
+    <Fact>
+    Public Sub AddsAStreetWhileEditing()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13002").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.ebPassPort.Groups(1).Expanded = True
+                                details.btnEditStart.PerformClick()
+                            End Sub)
+        _program.Press(main, Sub() details.btnAddStraat.PerformClick())
+        Dim dialog = _program.WaitFor(Of ShowSubRecord)()
+        _program.OnUi(dialog, Sub()
+                                  Assert.Equal("Straat toevoegen", dialog.Text)
+                                  dialog.txtKey.Value = "DRP"
+                                  dialog.txtDescription.Value = "Kerkpad"
+                              End Sub)
+        _program.Press(dialog, Sub() dialog.Ok.PerformClick())
+        Assert.Contains("Code bestaat al.", _program.AnswerMessage())
+        _program.OnUi(dialog, Sub()
+                                  dialog.txtKey.Value = "KRK"
+                                  dialog.Ok.PerformClick()
+                              End Sub)
+        Dim street = Field("SELECT KEYID FROM TAB008 WHERE FLD_ID = 'KRK' AND FLD_OM = 'Kerkpad'")
+        Assert.Equal(street, Field("SELECT FLD003 FROM TAB033 WHERE KEYID = 13002", street))
+        _program.OnUi(main, Sub()
+                                Assert.Equal("Kerkpad", details.cmbStraat.Text)
+                                details.btnEditFinish.PerformClick()
+                            End Sub)
+    End Sub
+
+    ''' <summary>Component values in the passport (TBU007): a list value changed, a free value added.</summary>
+    <Fact>
+    Public Sub EditsComponentValues()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        Dim group = _program.OnUi(main, Function() details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text.StartsWith("Elektra")))
+        Dim brand As Infragistics.Win.UltraWinGrid.UltraCombo = Nothing
+        Dim power As Infragistics.Win.UltraWinEditors.UltraTextEditor = Nothing
+        _program.OnUi(main, Sub()
+                                details.btnEditStart.PerformClick()
+                                group.Expanded = True
+                                brand = Part(Of Infragistics.Win.UltraWinGrid.UltraCombo)(group.Container)
+                                power = Part(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(group.Container)
+                                Assert.Equal("ABB", brand.Text)
+                                brand.Value = 13002
+                            End Sub)
+        ' Without a replacement price (TAB001) for the new combination the user is told so.
+        _program.Press(main, Sub() Leave(brand))
+        Assert.Contains("vervangingsprijs", _program.AnswerMessage())
+        Assert.Equal("13002", Field("SELECT FLU003 FROM TBU007 WHERE KEYID = 13001"))
+        _program.OnUi(main, Sub()
+                                power.Text = "22 kW"
+                                Leave(power)
+                                details.btnEditFinish.PerformClick()
+                            End Sub)
+        Assert.Equal("22 kW", Field("SELECT FLU004 FROM TBU007 WHERE FLU001 = 13001 AND FLU002 = 13002"))
+    End Sub
+
+    ''' <summary>The condition of a component (TAB052) and its remark, saved in TAB034.</summary>
+    <Fact>
+    Public Sub EditsConditionsInThePassport()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        Dim group = _program.OnUi(main, Function() details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Algehele beoordelingen"))
+        _program.OnUi(main, Sub()
+                                group.Expanded = True
+                                details.btnEditStart.PerformClick()
+                                Dim condition = Part(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(group.Container)
+                                Dim remark = Part(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(group.Container)
+                                Assert.Equal(2, condition.Items.Count)
+                                condition.Value = 13002
+                                Assert.Equal(Today, CDate(Part(Of Infragistics.Win.UltraWinEditors.UltraDateTimeEditor)(group.Container).Value))
+                                remark.Text = "Deur klemt"
+                                Leave(remark)
+                                details.btnEditFinish.PerformClick()
+                            End Sub)
+        Assert.Equal("13002|Deur klemt", Field("SELECT FLU002 || '|' || FLU007 FROM TAB034 WHERE KEYID = 13001"))
+    End Sub
+
+End Class
