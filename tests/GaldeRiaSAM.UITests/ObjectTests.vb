@@ -34,8 +34,10 @@ Public Class ObjectTests
             "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Vermogen', 1, 13001, 13002, '2', '2')",
             "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Vermogen', 1, 13002, 13002, '2', '1')",
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLU004) VALUES (13001, 1, 13001, 13001)",
-            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU004) VALUES (13002, 1, 13001, 13001, 13002)",
-            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU004) VALUES (13003, 1, 13001, 13002, 13002)",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13002, 1, 13001, 13001, 'Pomp 1', 13002)",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13003, 1, 13001, 13002, 'Pomp 2', 13002)",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13003, 'I13-04', 'Oude put', 1, 13001, 13001, 13002, '1')",
+            "INSERT INTO TBU036 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002) VALUES (13001, 'Loost op', 1, 'Gemaal', 'Ontvangende put')",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU003) VALUES (13001, 1, 13001, 13001, 13001)",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU004) VALUES (13002, 1, 13002, 13002, '15 kW')",
             "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, '1', 'Goed', 1)",
@@ -58,10 +60,13 @@ Public Class ObjectTests
         Return Nothing
     End Function
 
-    ''' <summary>Opens the object's passport as the navigator does and gives its screen.</summary>
+    ''' <summary>Opens the object's passport afresh, as the navigator does, and gives its screen.</summary>
     Private Function OpenPassport(ByVal main As FormMain, ByVal key As String) As ObjectForm
-        _program.OnUi(main, Sub() main.OpenObject(key))
-        Return _program.OnUi(main, Function() Part(Of ObjectForm)(main.windowContainer, Function(f) f.Visible AndAlso f.GetTitle.Contains(If(key = "", "toevoegen", "I13"))))
+        _program.OnUi(main, Sub()
+                                If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O" & key) Then main.CloseObjectWindow(key)
+                                main.OpenObject(key)
+                            End Sub)
+        Return _program.OnUi(main, Function() Part(Of ObjectForm)(main.windowContainer, Function(f) f.Visible))
     End Function
 
     ''' <summary>The user leaves a field: its Validating and Validated handlers run.</summary>
@@ -70,6 +75,17 @@ Public Class ObjectTests
         GetType(Control).GetMethod("OnValidating", flags).Invoke(field, {New ComponentModel.CancelEventArgs})
         GetType(Control).GetMethod("OnValidated", flags).Invoke(field, {EventArgs.Empty})
     End Sub
+
+    ''' <summary>What the screen shows once its work on the program's thread is done (a dialog loads, or its caller
+    ''' goes on after it closes).</summary>
+    Private Function Soon(Of T As Class)(ByVal screen As Control, ByVal look As Func(Of T)) As T
+        For i = 1 To 100
+            Dim found = _program.OnUi(screen, look)
+            If found IsNot Nothing Then Return found
+            Threading.Thread.Sleep(100)
+        Next
+        Return Nothing
+    End Function
 
     ''' <summary>A value from the database, once it is there (a dialog's work may still be finishing).</summary>
     Private Function Field(ByVal sql As String, Optional ByVal expected As String = Nothing) As String
@@ -252,6 +268,134 @@ Public Class ObjectTests
                                 details.btnEditFinish.PerformClick()
                             End Sub)
         Assert.Equal("13002|Deur klemt", Field("SELECT FLU002 || '|' || FLU007 FROM TAB034 WHERE KEYID = 13001"))
+    End Sub
+
+    <Fact>
+    Public Sub CopiesAnObject()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13002").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.btnCopy.PerformClick()
+                                Assert.True(details.IsAddMode)
+                                Assert.Equal("", details.txtKey.Text)
+                                details.txtKey.Text = "I13-05"
+                                details.txtDescription.Text = "Put Kerkpad (kopie)"
+                                details.btnSave.PerformClick()
+                            End Sub)
+        Assert.Equal("13002|13001|1", Field("SELECT FLD006 || '|' || FLD001 || '|' || FLU060 FROM TAB033 WHERE FLD_ID = 'I13-05' AND FLD_OM = 'Put Kerkpad (kopie)'"))
+        Assert.Equal("Put Kerkpad", Field("SELECT FLD_OM FROM TAB033 WHERE KEYID = 13002"))
+    End Sub
+
+    <Fact>
+    Public Sub DeletesAnObjectByMarkingIt()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13003").ObjectDetailsCtrl1
+        _program.Press(main, Sub() details.btnDelete.PerformClick())
+        Assert.Contains("wilt verwijderen", _program.AnswerMessage())
+        Assert.Equal("2", Field("SELECT FLU060 FROM TAB033 WHERE KEYID = 13003", "2"))
+        Assert.False(_program.OnUi(main, Function() main.windowContainer.WindowExists("O13003")))
+        ' A removed object no longer opens.
+        _program.Press(main, Sub() main.OpenObject("13003"))
+        Assert.Contains("Deze voorziening is verwijderd.", _program.AnswerMessage())
+    End Sub
+
+    ''' <summary>Selecting a pump shows its groups; its values are copied to the other pump (the same pump twice
+    ''' is refused first); its BRL name is renamed.</summary>
+    <Fact>
+    Public Sub SelectsCopiesAndRenamesPumps()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        Dim pumps = _program.OnUi(main, Function() details.ebPassPort.Groups("Pumps").Container)
+        _program.OnUi(main, Sub()
+                                pumps.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Text = "Pomp 2").PerformClick()
+                                Assert.Equal(13002, CInt(details.btnPumpBRL.Tag))
+                                Assert.Contains(details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup), Function(g) g.Text = "Pomp 2")
+                                pumps.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Text = "Kopieer pomp").PerformClick()
+                                Dim kind = ProgramFixture.Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(pumps, "comboCopy")
+                                Assert.True(kind.Visible)
+                                kind.SelectedIndex = 0
+                                ProgramFixture.Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(pumps, "comboFrom").Value = 13001
+                                ProgramFixture.Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(pumps, "comboTo").Value = 13001
+                            End Sub)
+        Dim copy = _program.OnUi(main, Function() pumps.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Text = "Kopieer" AndAlso b.Visible))
+        _program.Press(main, Sub() copy.PerformClick())
+        Assert.Contains("moeten verschillend zijn", _program.AnswerMessage())
+        _program.OnUi(main, Sub()
+                                ProgramFixture.Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(pumps, "comboTo").Value = 13002
+                                copy.PerformClick()
+                            End Sub)
+        Assert.Equal("15 kW", Field("SELECT FLU004 FROM TBU007 WHERE FLU001 = 13003 AND FLU002 = 13002"))
+        _program.Press(main, Sub() details.btnPumpBRL.PerformClick())
+        Dim rename = _program.WaitFor(Of RenameBRLPump)()
+        _program.OnUi(rename, Sub()
+                                  Assert.Equal("Pomp 2", rename.txtPumpName.Text)
+                                  rename.txtBRLName.Value = "Hoofdpomp B"
+                                  rename.Ok.PerformClick()
+                              End Sub)
+        Assert.Equal("Hoofdpomp B", Field("SELECT FLD016 FROM TAB017 WHERE KEYID = 13002", "Hoofdpomp B"))
+    End Sub
+
+    ''' <summary>A relation to another object is added, opened and deleted (TBU037).</summary>
+    <Fact>
+    Public Sub AddsOpensAndDeletesARelation()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        _program.Press(main, Sub() details.btnAddRelation.PerformClick())
+        Dim dialog = _program.WaitFor(Of AddObjectRelation)()
+        Soon(dialog, Function() CType(dialog.txtObject1, ComboBox).DataSource)
+        _program.OnUi(dialog, Sub()
+                                  Assert.Equal(13001, CInt(dialog.txtObject1.Value))
+                                  dialog.txtRelationType.Value = 13001
+                                  dialog.txtObject2.Value = 13002
+                                  dialog.Ok.PerformClick()
+                              End Sub)
+        Dim relation = Field("SELECT KEYID FROM TBU037 WHERE FLU001 = 13001 AND FLU002 = 13002 AND FLU003 = 13001")
+        Dim button = Soon(main, Function() Part(Of Infragistics.Win.Misc.UltraButton)(details.UltraExplorerBarContainerControl4, Function(b) b.Text = "Ontvangende put: I13-02"))
+        _program.OnUi(main, Sub()
+                                details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Container Is details.UltraExplorerBarContainerControl4).Expanded = True
+                                button.PerformClick()
+                            End Sub)
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("O13002")))
+        _program.OnUi(main, Sub() main.OpenObject("13001"))
+        ' The context menu of the button knows the button it was opened on.
+        Dim menu = _program.OnUi(main, Function() button.ContextMenu)
+        GetType(ContextMenu).GetField("src_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(menu, button)
+        Dim delete = menu.MenuItems(0)
+        _program.Press(main, Sub() delete.PerformClick())
+        Assert.Contains("relatie wilt verwijderen", _program.AnswerMessage().Replace("realtie", "relatie"))
+        Assert.Equal("0", Field("SELECT COUNT(*) FROM TBU037 WHERE KEYID = " & relation, "0"))
+        Assert.False(_program.OnUi(main, Function() button.Visible))
+    End Sub
+
+    <Fact>
+    Public Sub KeepsServiceDeskNotes()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.txtNotesServiceDesk.Text = "Sleutel bij buurman"
+                                Leave(details.txtNotesServiceDesk)
+                                details.txtNotesServiceDesk.Text = "Sleutel bij buurman, nr. 9"
+                                Leave(details.txtNotesServiceDesk)
+                            End Sub)
+        Assert.Equal("1|Sleutel bij buurman, nr. 9", Field("SELECT COUNT(*) || '|' || MAX(FLU002) FROM TBU045 WHERE FLU001 = 13001"))
+    End Sub
+
+    ''' <summary>While the passport is edited no other tab can be chosen; afterwards it can.</summary>
+    <Fact>
+    Public Sub KeepsThePassportTabWhileEditing()
+        Dim main = _program.MainWindow()
+        Dim form = OpenPassport(main, "13001")
+        _program.OnUi(main, Sub() form.ObjectDetailsCtrl1.btnEditStart.PerformClick())
+        _program.Press(main, Sub() form.MainTabStrip.Tabs("Actions").Selected = True)
+        Assert.Contains("eerst worden opgeslagen", _program.AnswerMessage())
+        _program.OnUi(main, Sub()
+                                Assert.Equal("Main", form.MainTabStrip.SelectedTab.Key)
+                                form.ObjectDetailsCtrl1.btnEditFinish.PerformClick()
+                                form.MainTabStrip.Tabs("Actions").Selected = True
+                                Assert.Equal("Actions", form.MainTabStrip.SelectedTab.Key)
+                                form.MainTabStrip.Tabs("Main").Selected = True
+                                Assert.True(form.ObjectDetailsCtrl1.Visible)
+                            End Sub)
     End Sub
 
 End Class

@@ -179,6 +179,8 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Sub New()
             AddHandler _valueList.ValueListItems.Changed, AddressOf ItemsChanged
+            ' Its own binding context: two combos on one DataSource keep their own selection.
+            BindingContext = New BindingContext()
         End Sub
 
         Public Shadows ReadOnly Property Items As ValueListItemsCollection
