@@ -4,6 +4,7 @@ Imports Infragistics.Win.UltraWinTabControl
 ''' <summary>Jobs 17-38: the passport of an object (Version 1 ObjectForm, Version 2 ObjectFormCiviel).</summary>
 <Collection("Programma")>
 Public Class ObjectTests
+    Implements IClassFixture(Of ProgramFixture)
 
     Private ReadOnly _program As ProgramFixture
     Private Shared _seeded As Boolean
