@@ -398,4 +398,174 @@ Public Class ObjectTests
                             End Sub)
     End Sub
 
+    ''' <summary>Answers the program's file dialog (open or save) with a file.</summary>
+    Private Sub ChooseFile(ByVal path As String)
+        Dim dialog As Form = Nothing
+        For i = 1 To 100
+            dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.FullName.Contains("CommonDialog") AndAlso f.Visible)
+            If dialog IsNot Nothing Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.True(dialog IsNot Nothing, String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.FullName)))
+        _program.Press(dialog, Sub()
+                                   Part(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible).Text = path
+                                   Part(Of Button)(dialog, Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
+                               End Sub)
+    End Sub
+
+    ''' <summary>A folder of this class's own files: the file dialogs list it quickly.</summary>
+    Private Shared ReadOnly Property Folder As String
+        Get
+            Return IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath, "i13-paspoort")).FullName
+        End Get
+    End Property
+
+    Private Shared Function Jpeg(ByVal name As String, ByVal color As Drawing.Color) As String
+        Dim file = IO.Path.Combine(Folder, name)
+        Using picture As New Drawing.Bitmap(1600, 1200)
+            Using g = Drawing.Graphics.FromImage(picture)
+                g.Clear(color)
+                For i = 0 To 1600 Step 7
+                    g.DrawLine(New Drawing.Pen(Drawing.Color.FromArgb(i Mod 255, 90, 200 - i Mod 150)), i, 0, 1600 - i, 1200)
+                Next
+            End Using
+            picture.Save(file, Drawing.Imaging.ImageFormat.Jpeg)
+        End Using
+        Return file
+    End Function
+
+    ''' <summary>Two pictures are added (JPGs are made smaller), browsed, one made the default, viewed and saved;
+    ''' a file over 10 MB is refused.</summary>
+    <Fact>
+    Public Sub AddsBrowsesAndKeepsObjectImages()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        Dim first = Jpeg("i13-voor.jpg", Drawing.Color.SteelBlue), second = Jpeg("i13-achter.jpg", Drawing.Color.DarkOrange)
+        Dim big = IO.Path.Combine(Folder, "i13-groot.png")
+        IO.File.WriteAllBytes(big, New Byte(10000000) {})
+        For Each file In {first, second}
+            _program.Press(main, Sub() details.btnAddImage.PerformClick())
+            ChooseFile(file)
+            Assert.Contains("1 bestand(en) geupload", _program.AnswerMessage())
+        Next
+        _program.Press(main, Sub() details.btnAddImage.PerformClick())
+        ChooseFile(big)
+        Assert.Contains("groter zijn dan 10MB", _program.AnswerMessage())
+        Dim documents = Field("SELECT GROUP_CONCAT(TBU012.FLD_OM || ':' || TBU013.FLU002, ',') FROM TBU013 INNER JOIN TBU012 ON TBU013.FLU001 = TBU012.KEYID WHERE TBU013.FLU003 = 13001")
+        ' The name is the path after its last backslash: here, where paths use slashes, the whole path.
+        Assert.Equal(first & ":1," & second & ":2", documents)
+        Dim firstId = CInt(Field("SELECT TBU012.KEYID FROM TBU012 WHERE FLD_OM LIKE '%i13-voor.jpg'"))
+        _program.OnUi(main, Sub()
+                                Assert.NotNull(details.UltraPictureBox1.Image)
+                                Assert.True(details.btnNext.Visible)
+                                details.btnNext.PerformClick()
+                                Assert.Equal(firstId, CInt(details.UltraPictureBox1.Tag))
+                                details.btnDefault.PerformClick()
+                                Assert.Equal(firstId, CInt(details.UltraPictureBox1.Tag))
+                                GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(details.UltraPictureBox1, {EventArgs.Empty})
+                                Assert.True(main.windowContainer.WindowExists("D" & firstId))
+                            End Sub)
+        Assert.Equal("2", Field("SELECT TBU013.FLU002 FROM TBU013 WHERE FLU001 = " & firstId))
+        Dim copy = IO.Path.Combine(Folder, "i13-kopie.jpg")
+        IO.File.Delete(copy)
+        _program.Press(main, Sub() details.UltraPictureBox1.ContextMenu.MenuItems(0).PerformClick())
+        ChooseFile(copy)
+        Assert.Equal("Image", Soon(main, Function() If(IO.File.Exists(copy), "Image", Nothing)))
+        Assert.InRange(New IO.FileInfo(copy).Length, 1, 500 * 1024)
+    End Sub
+
+    ''' <summary>A document is added to a component in the passport and opened from its button.</summary>
+    <Fact>
+    Public Sub AddsAndOpensAComponentDocument()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        Dim file = IO.Path.Combine(Folder, "i13-schema.pdf")
+        IO.File.WriteAllText(file, "%PDF-1.4 schema")
+        Dim group = _program.OnUi(main, Function() details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text.StartsWith("Elektra")))
+        Dim add = _program.OnUi(main, Function()
+                                          group.Expanded = True
+                                          details.btnAddDocuments.PerformClick()
+                                          Return Part(Of Infragistics.Win.Misc.UltraButton)(group.Container, Function(b) b.Text = "+" AndAlso b.Visible)
+                                      End Function)
+        _program.Press(main, Sub() add.PerformClick())
+        ChooseFile(file)
+        Assert.Contains("1 bestand(en) geupload", _program.AnswerMessage())
+        Dim document = Field("SELECT TBU013.FLU001 FROM TBU013 INNER JOIN TBU012 ON TBU013.FLU001 = TBU012.KEYID WHERE TBU013.FLU004 = 13001 AND TBU012.FLD_OM LIKE '%i13-schema.pdf' AND TBU012.FLU001 = '5'")
+        Dim open = _program.OnUi(main, Function() Part(Of Infragistics.Win.Misc.UltraButton)(group.Container, Function(b) document.Equals(b.Tag)))
+        _program.OnUi(main, Sub()
+                                open.PerformClick()
+                                Assert.True(main.windowContainer.WindowExists("D" & document))
+                                details.btnAddDocumentsFinish.PerformClick()
+                                Assert.False(add.Visible)
+                            End Sub)
+    End Sub
+
+    ''' <summary>The object is linked to the place clicked on the map (FormConnect2Map), then shown on the main map.</summary>
+    <Fact>
+    Public Sub LinksTheObjectToTheMapAndShowsIt()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.ebPassPort.Groups("Location").Expanded = True
+                                details.btnEditStart.PerformClick()
+                            End Sub)
+        _program.Press(main, Sub() details.btnMaps.PerformClick())
+        Dim pick = _program.WaitFor(Of FormConnect2Map)()
+        Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick))
+        _program.OnUi(pick, Sub()
+                                GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
+                                pick.UltraButton1.PerformClick()
+                                pick.Close()
+                            End Sub)
+        Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13001").Split("|"c)
+        Dim nl = Globalization.CultureInfo.CreateSpecificCulture("nl-NL")
+        Assert.InRange(Double.Parse(stored(0), nl), 52.1001, 53)
+        Assert.InRange(Double.Parse(stored(1), nl), 5.1001, 6)
+        _program.OnUi(main, Sub()
+                                details.btnEditFinish.PerformClick()
+                                details.btnViewMap.PerformClick()
+                                Assert.Equal("GIS", main.windowContainer.UltraTabControl1.SelectedTab.Key)
+                                Dim mainMap = Part(Of GMap.NET.WindowsForms.GMapControl)(main.windowContainer.GetWindowObject("GIS"))
+                                Assert.Contains(mainMap.Overlays.Cast(Of GMap.NET.WindowsForms.GMapOverlay).SelectMany(Function(o) o.Markers), Function(m) Math.Abs(m.Position.Lat - Double.Parse(stored(0), nl)) < 0.0001)
+                            End Sub)
+    End Sub
+
+    ''' <summary>Street View: the picture cannot be fetched here (no network); the passport goes on without it.</summary>
+    <Fact>
+    Public Sub ShowsStreetViewOrNothingWhenItCannotBeFetched()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        _program.OnUi(main, Sub()
+                                details.ebPassPort.Groups("Location").Expanded = True
+                                details.btnShowStreetView.PerformClick()
+                                Assert.True(details.utscStreetview.Visible)
+                                Assert.Null(details.UltraPictureBox2.Image)
+                                Assert.True(details.btnShowMap.Visible)
+                                details.btnShowMap.PerformClick()
+                                Assert.True(details.MapControl1.Visible)
+                            End Sub)
+    End Sub
+
+    ''' <summary>The passport saved as PDF holds the object's data.</summary>
+    <Fact>
+    Public Sub SavesThePassportAsPdf()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
+        Dim file = IO.Path.Combine(Folder, "i13-paspoort.pdf")
+        IO.File.Delete(file)
+        _program.Press(main, Sub() details.btnToPDF.PerformClick())
+        ChooseFile(file)
+        Assert.Equal("PDF", Soon(main, Function() If(IO.File.Exists(file) AndAlso main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F"), "PDF", Nothing)))
+        Dim text = PdfText(file)
+        Assert.Contains("I13-01", text)
+        Assert.Contains("Dorpsstraat", text)
+    End Sub
+
+    Private Shared Function PdfText(ByVal file As String) As String
+        Dim run = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Dim text = run.StandardOutput.ReadToEnd
+        run.WaitForExit()
+        Return text
+    End Function
+
 End Class
