@@ -466,7 +466,8 @@ Public Class InspectionModel
 
 #Region "Actions"
     ''' <summary>
-    ''' The copy gets no FLD_ID and no inspection date, and starts in state '1'. Afterwards this
+    ''' The copy gets no FLD_ID, no inspection date and not the original's XML (FLU005, which holds
+    ''' the original's id and state), and starts in state '1'. Afterwards this
     ''' instance reloads as the copy, not the original.
     ''' </summary>
     Public Function CopyInspection(Optional ByRef [Error] As String = "") As Boolean
@@ -475,6 +476,7 @@ Public Class InspectionModel
             record.PutField("FLD_ID", Nothing)
             record.PutField("FLU002", Nothing)
             record.PutField("FLU003", "1")
+            record.PutField("FLU005", Nothing)
             If record.Save([Error]) Then
                 Main.Cache.ClearWithTag("TBU004")
                 loadData(record.GetField("KEYID"))

@@ -447,8 +447,9 @@ Namespace Infragistics.Win
             Return Nothing
         End Function
 
+        ' Goes over the items as they were, so a loop may remove the items it meets.
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return _items.GetEnumerator()
+            Return _items.ToArray().GetEnumerator()
         End Function
     End Class
 

@@ -58,7 +58,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
     End Class
 
     Public Class AppearancesSmall
-        Public Property Appearance As Appearance
+        Public Property Appearance As New Appearance()
         Public Property HeaderAppearance As New Appearance()
         Public Property ActiveHeaderAppearance As New Appearance()
     End Class

@@ -489,9 +489,10 @@ Namespace Infragistics.Win.UltraWinTabControl
             _initializing = True
         End Sub
 
+        ' The tabs the designer adds come with the first one selected, before any handler can see a change.
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             _initializing = False
-            If _selected Is Nothing Then SelectFirstVisible()
+            If _selected Is Nothing Then _selected = _visibleTabs.FirstSelectableTab
             LayoutPages()
         End Sub
     End Class

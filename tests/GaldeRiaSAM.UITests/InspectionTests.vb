@@ -1,0 +1,163 @@
+Imports Galderia.SAM.Win.WinApp
+
+''' <summary>Jobs 39-55: inspections of an object (V1 and V2), the batch forms, lists and reports.</summary>
+<Collection("Programma")>
+Public Class InspectionTests
+    Implements IDisposable
+
+    Private ReadOnly _program As ProgramFixture
+    Private Shared _seeded As Boolean
+
+    Public Sub New(ByVal program As ProgramFixture)
+        _program = program
+        If _seeded Then Exit Sub
+        ' Object 14001 (kind 14001) with a switch box (BRL component, a voltage field and conditions 1-3)
+        ' and a roof (OHP component); inspection 14001 with a line for each (inserted before the components,
+        ' which new inspections get their lines from).
+        For Each statement In {"INSERT INTO TAB002 (KEYID, FLD_ID, FLD_OM) VALUES (14001, 'GM14', 'Gemaal')",
+                               "INSERT INTO TAB023 (KEYID, FLD_ID, FLD_OM) VALUES (14001, 'IS14', 'Inspectiestad')",
+                               "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14001, 'I14-1', 'Inspectiegemaal', 1, 14001, 14001, '1')",
+                               "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLU003, FLU004, FLU005) VALUES (14001, 'BK14', 'Schakelkast', '3', '0', '2')",
+                               "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLU003, FLU004, FLU005) VALUES (14002, 'SK14', 'Dak', '4', '1', '1')",
+                               "INSERT INTO TBU008 (KEYID, FLD_OM) VALUES (14001, 'Spanning')",
+                               "INSERT INTO TBU010 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002, FLU003, FLU004) VALUES (14001, 'Spanning (V)', 1, 14001, 14001, '2', '2')",
+                               "INSERT INTO TBU003 (FLD_OM, FLU001, FLU003) VALUES ('Goed', '1', '14001'), ('Redelijk', '2', '14001'), ('Slecht', '3', '14001')",
+                               "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM) VALUES (14001, '1', 'Uitstekend'), (14002, '2', 'Goed')",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14001, '014001', 'Jaarlijkse inspectie', 14001, '2023-05-01 00:00:00', '1')",
+                               "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14001, 14001, 14001), (14002, 14001, 14002)",
+                               "INSERT INTO TBU005 (KEYID, FLU001, FLU004) VALUES (14001, 14001, 14001), (14002, 14002, 14001)"}
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+        _seeded = True
+    End Sub
+
+    ''' <summary>Closes the windows the test opened; the main window stays.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim main = _program.MainWindow()
+        ' Painted at once, so that no paint is running when the program is stopped after the last test.
+        ' Changes a failed test left are not kept.
+        _program.Press(main, Sub()
+                                 main.windowContainer.CloseWindows(True)
+                                 main.Refresh()
+                             End Sub)
+        Dim until = Date.Now.AddSeconds(3)
+        Do While Date.Now < until
+            Dim box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm")
+            If box IsNot Nothing Then _program.Press(box, Sub() box.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).Last.PerformClick())
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>The inspection control of the object's window, after opening the object and its inspections tab.</summary>
+    Private Function OpenInspections(ByVal main As FormMain, ByVal objectKey As String) As ObjectInspectionV2Ctrl
+        Return _program.OnUi(main, Function()
+                                       main.OpenObject(objectKey)
+                                       Dim form = AllControls(main).OfType(Of ObjectForm).First(Function(f) f.Visible)
+                                       ProgramFixture.Find(Of Infragistics.Win.UltraWinTabControl.UltraTabStripControl)(form, "MainTabStrip").Tabs("Inspection").Selected = True
+                                       Return AllControls(form).OfType(Of ObjectInspectionV2Ctrl).First
+                                   End Function)
+    End Function
+
+    ''' <summary>Opens the object's inspections tab and clicks the inspection's row in the list.</summary>
+    Private Function OpenInspection(ByVal main As FormMain, ByVal objectKey As String, ByVal inspectionKey As Integer) As ObjectInspectionV2Ctrl
+        Dim control = OpenInspections(main, objectKey)
+        _program.OnUi(main, Sub()
+                                Dim grid = control.ListInspections.UltraGrid1
+                                grid.ActiveRow = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) CInt(r.Cells(0).Value) = inspectionKey)
+                            End Sub)
+        Return control
+    End Function
+
+    ''' <summary>Leaves a field as the user does, so that its Validated handler takes the value.</summary>
+    Private Shared Sub Leave(ByVal field As Control)
+        GetType(Control).GetMethod("OnValidated", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(field, {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub WaitUntil(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Integer = 30)
+        Dim until = Date.Now.AddSeconds(seconds)
+        Do Until condition()
+            If Date.Now > until Then Throw New TimeoutException("Wachten duurde te lang")
+            Threading.Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>The first value the query gives, as text ("" for none or NULL).</summary>
+    Private Function Value(ByVal sql As String) As String
+        Dim row As DataRow = Nothing
+        If Not _program.Data.GetDataDB(row, sql, "X") Then Return ""
+        Return row(0).ToString
+    End Function
+
+    Private Shared Function AllControls(ByVal parent As Control) As IEnumerable(Of Control)
+        Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
+    End Function
+
+    ''' <summary>Job 39: the inspections of an object, and one opened from the list with its groups and fields.</summary>
+    <Fact>
+    Public Sub ShowsTheObjectsInspectionsAndOpensOne()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspections(main, "14001")
+        Dim grid = control.ListInspections.UltraGrid1
+        Assert.Equal(1, _program.OnUi(main, Function() grid.Rows.Count))
+        _program.OnUi(main, Sub() grid.ActiveRow = grid.Rows(0))
+        Assert.Equal("014001", _program.OnUi(main, Function() control.txtInspection.Text))
+        Assert.Equal("Jaarlijkse inspectie", control.Inspection.Description)
+        Dim groups = _program.OnUi(main, Function() control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).Select(Function(g) g.Text).ToList)
+        Assert.Contains("Electrische installatie ", groups)
+        Assert.Contains("Bouwkundig ", groups)
+    End Sub
+
+    ''' <summary>Job 40: a new inspection of the object, with a line for each component, shown at once.</summary>
+    <Fact>
+    Public Sub CreatesANewInspection()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspections(main, "14001")
+        Dim before = CInt(Value("SELECT COUNT(*) FROM TBU004 WHERE FLU001 = 14001"))
+        _program.Press(main, Sub() control.btnNew.PerformClick())
+        WaitUntil(Function() CInt(Value("SELECT COUNT(*) FROM TBU004 WHERE FLU001 = 14001")) = before + 1)
+        Dim id = CInt(Value("SELECT MAX(KEYID) FROM TBU004 WHERE FLU001 = 14001"))
+        WaitUntil(Function() _program.OnUi(main, Function() control.txtInspection.Text) = Value("SELECT FLD_ID FROM TBU004 WHERE KEYID = " & id))
+        Assert.Equal("1", Value("SELECT FLU003 FROM TBU004 WHERE KEYID = " & id))
+        Assert.Equal("2", (Value("SELECT COUNT(*) FROM TBU005 WHERE FLU004 = " & id)))
+        Assert.Equal(before + 1, _program.OnUi(main, Function() control.ListInspections.UltraGrid1.Rows.Count))
+    End Sub
+
+    ''' <summary>Job 41: a value, a BRL condition and advice, an OHP condition and remark and the header's remarks, saved.</summary>
+    <Fact>
+    Public Sub EntersResultsAndSavesThem()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14001)
+        Dim bar = control.UltraExplorerBar1
+        _program.OnUi(main, Sub()
+                                For Each group As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup In bar.Groups
+                                    If group.Text.StartsWith("Electrische") OrElse group.Text.StartsWith("Bouwkundig") Then group.Expanded = True
+                                Next
+                                Dim fields = AllControls(bar).ToList
+                                Dim voltage = fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionComponentValue)
+                                voltage.Value = "230"
+                                Leave(voltage)
+                                Dim brl = fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).First(Function(c) c.Name.StartsWith("Combo") AndAlso c.Items.Count = 7)
+                                brl.Value = "2"
+                                Dim advice = fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionBRLComponent)
+                                advice.Value = "Deur klemt"
+                                Leave(advice)
+                                Dim ohp = fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).First(Function(c) c.Items.Count = 3)
+                                ohp.Value = 14002
+                                Dim remark = fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionOHPComponent)
+                                remark.Value = "Mos op dak"
+                                Leave(remark)
+                                control.txtRemarks.Value = "Alles nagelopen"
+                                Leave(control.txtRemarks)
+                            End Sub)
+        _program.Press(main, Sub() control.btnSave.PerformClick())
+        WaitUntil(Function() Not _program.OnUi(main, Function() control.Inspection.IsChanged))
+        Assert.Equal("Alles nagelopen", Value("SELECT FLU008 FROM TBU004 WHERE KEYID = 14001"))
+        Assert.Equal("230", Value("SELECT FLU004 FROM TBU011 WHERE FLU001 = 14001 AND FLU002 = 14001"))
+        Assert.Equal("2", Value("SELECT FLU002 FROM TBU005 WHERE KEYID = 14001"))
+        Assert.Equal("Deur klemt", Value("SELECT FLU003 FROM TBU005 WHERE KEYID = 14001"))
+        Assert.Equal("14002", Value("SELECT FLU002 FROM TAB034 WHERE KEYID = 14002"))
+        Assert.Equal("Mos op dak", Value("SELECT FLU007 FROM TAB034 WHERE KEYID = 14002"))
+        Assert.Contains("Alles nagelopen", Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14001"))
+    End Sub
+
+End Class
