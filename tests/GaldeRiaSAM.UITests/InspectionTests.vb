@@ -24,8 +24,11 @@ Public Class InspectionTests
                                "INSERT INTO TBU003 (FLD_OM, FLU001, FLU003) VALUES ('Goed', '1', '14001'), ('Redelijk', '2', '14001'), ('Slecht', '3', '14001')",
                                "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM) VALUES (14001, '1', 'Uitstekend'), (14002, '2', 'Goed')",
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14001, '014001', 'Jaarlijkse inspectie', 14001, '2023-05-01 00:00:00', '1')",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU003) VALUES (14002, '014002', 'Zonder datum', 14001, '1')",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14003, '014003', 'Voorjaar', 14001, '2022-03-01 00:00:00', '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14001, 14001, 14001), (14002, 14001, 14002)",
-                               "INSERT INTO TBU005 (KEYID, FLU001, FLU004) VALUES (14001, 14001, 14001), (14002, 14002, 14001)"}
+                               "INSERT INTO TBU005 (KEYID, FLU001, FLU004) VALUES (14001, 14001, 14001), (14002, 14002, 14001), (14003, 14001, 14002), (14004, 14002, 14002), (14005, 14001, 14003), (14006, 14002, 14003)",
+                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0)"}
             Assert.True(_program.Data.ExecuteDB(statement, False), statement)
         Next
         _seeded = True
@@ -98,8 +101,8 @@ Public Class InspectionTests
         Dim main = _program.MainWindow()
         Dim control = OpenInspections(main, "14001")
         Dim grid = control.ListInspections.UltraGrid1
-        Assert.Equal(1, _program.OnUi(main, Function() grid.Rows.Count))
-        _program.OnUi(main, Sub() grid.ActiveRow = grid.Rows(0))
+        Assert.Equal(CInt(Value("SELECT COUNT(*) FROM TBU004 WHERE FLU001 = 14001")), _program.OnUi(main, Function() grid.Rows.Count))
+        _program.OnUi(main, Sub() grid.ActiveRow = grid.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) CInt(r.Cells(0).Value) = 14001))
         Assert.Equal("014001", _program.OnUi(main, Function() control.txtInspection.Text))
         Assert.Equal("Jaarlijkse inspectie", control.Inspection.Description)
         Dim groups = _program.OnUi(main, Function() control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).Select(Function(g) g.Text).ToList)
@@ -158,6 +161,75 @@ Public Class InspectionTests
         Assert.Equal("14002", Value("SELECT FLU002 FROM TAB034 WHERE KEYID = 14002"))
         Assert.Equal("Mos op dak", Value("SELECT FLU007 FROM TAB034 WHERE KEYID = 14002"))
         Assert.Contains("Alles nagelopen", Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14001"))
+    End Sub
+
+    ''' <summary>Job 42: closing asks for the inspection date first (a harmless mistake), then closes and locks the inspection.</summary>
+    <Fact>
+    Public Sub ClosesAnInspectionOnceItHasADate()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14002)
+        _program.Press(main, Sub() control.btnCloseInspection.PerformClick())
+        Assert.Contains("Inspectiedatum moet ingevuld zijn.", _program.AnswerMessage())
+        _program.OnUi(main, Sub()
+                                control.txtInspectionDate.Value = New Date(2024, 6, 3)
+                                Leave(control.txtInspectionDate)
+                            End Sub)
+        _program.Press(main, Sub() control.btnCloseInspection.PerformClick())
+        Assert.Contains("kan deze NIET meer gewijzigd worden", _program.AnswerMessage())
+        WaitUntil(Function() Value("SELECT FLU003 FROM TBU004 WHERE KEYID = 14002") = "2")
+        Assert.Equal(New Date(2024, 6, 3), CDate(Value("SELECT FLU002 FROM TBU004 WHERE KEYID = 14002")))
+        WaitUntil(Function() Not _program.OnUi(main, Function() control.btnSave.Visible OrElse control.btnCloseInspection.Visible))
+        Assert.True(_program.OnUi(main, Function() control.txtRemarks.ReadOnly))
+    End Sub
+
+    ''' <summary>Job 43: a copy of a saved inspection: a new open inspection without date, shown as itself.</summary>
+    <Fact>
+    Public Sub CopiesAnInspection()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14003)
+        _program.OnUi(main, Sub()
+                                control.txtRemarks.Value = "Kopieerbron"
+                                Leave(control.txtRemarks)
+                            End Sub)
+        _program.Press(main, Sub() control.btnSave.PerformClick())
+        WaitUntil(Function() Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14003").Contains("Kopieerbron"))
+        _program.OnUi(main, Sub() control.btnCopy.PerformClick())
+        Dim copy = Value("SELECT MAX(KEYID) FROM TBU004 WHERE FLU001 = 14001 AND FLD_OM = 'Voorjaar'")
+        Assert.NotEqual("14003", copy)
+        Assert.Equal("1||Kopieerbron", Value("SELECT FLU003 || '|' || IFNULL(FLU002, '') || '|' || FLU008 FROM TBU004 WHERE KEYID = " & copy))
+        Assert.Equal(CInt(copy), CInt(control.Inspection.Id))
+        Assert.Equal(Value("SELECT FLD_ID FROM TBU004 WHERE KEYID = " & copy), _program.OnUi(main, Function() control.txtInspection.Text))
+    End Sub
+
+    ''' <summary>Job 47: the component history, one row per component with a column per inspection year, and back to the list.</summary>
+    <Fact>
+    Public Sub ShowsTheComponentHistory()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspections(main, "14001")
+        _program.OnUi(main, Sub() control.btnHistorie.PerformClick())
+        Dim grid = control.ListInspections.UltraGrid1
+        Dim table = _program.OnUi(main, Function() CType(grid.DataSource, DataTable))
+        Dim row = table.Select("Component = 'Schakelkast'").Single
+        Assert.Equal("Elektrisch", row("Soort"))
+        Assert.True(table.Columns.Contains("2023") AndAlso table.Columns.Contains("2022"))
+        _program.OnUi(main, Sub() control.btnList.PerformClick())
+        Assert.True(_program.OnUi(main, Function() grid.Rows.Count > 0 AndAlso grid.DisplayLayout.Bands(0).Columns.Exists("Inspectie")))
+    End Sub
+
+    ''' <summary>Job 55: the meter readings of an open inspection, saved with it.</summary>
+    <Fact>
+    Public Sub SavesTheMeterReadingsOfAnInspection()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14001)
+        _program.OnUi(main, Sub()
+                                Assert.True(control.UltraExplorerBar1.Groups(3).Visible)
+                                Dim kwh = ProgramFixture.Find(Of Infragistics.Win.UltraWinEditors.UltraNumericEditor)(control.UltraExplorerBarContainerControl4, "MSText1")
+                                kwh.Value = 1234
+                                Leave(kwh)
+                            End Sub)
+        _program.Press(main, Sub() control.btnSave.PerformClick())
+        WaitUntil(Function() Value("SELECT FLD_OM FROM TBU025 WHERE FLU005 = '14001' AND FLU003 = 'KWH1'") <> "")
+        Assert.Equal(1234.0, CDbl(Value("SELECT FLD_OM FROM TBU025 WHERE FLU005 = '14001' AND FLU003 = 'KWH1'")), 3)
     End Sub
 
 End Class
