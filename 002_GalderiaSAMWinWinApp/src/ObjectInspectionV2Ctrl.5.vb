@@ -286,6 +286,7 @@ Partial Public Class ObjectInspectionV2Ctrl
             End If
         End If
 
+        LoadReportButton()
     End Sub
 
     Private Sub ClearDocuments()

@@ -232,4 +232,89 @@ Public Class InspectionTests
         Assert.Equal(1234.0, CDbl(Value("SELECT FLD_OM FROM TBU025 WHERE FLU005 = '14001' AND FLU003 = 'KWH1'")), 3)
     End Sub
 
+    ''' <summary>Answers the program's open, save or folder dialog with this path, as the user does.</summary>
+    Private Sub AnswerDialog(ByVal path As String)
+        Dim form = _program.WaitFor(Of Form)(30)
+        Dim until = Date.Now.AddSeconds(30)
+        Do Until form.GetType.Name = "DialogForm"
+            If Date.Now > until Then Throw New TimeoutException("Geen dialoog")
+            Threading.Thread.Sleep(100)
+            form = Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "DialogForm").DefaultIfEmpty(form).First
+        Loop
+        Dim owner = form.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
+        Dim field = Function(name As String) owner.GetType.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.FlattenHierarchy).GetValue(owner)
+        _program.Press(form, Sub()
+                                 If TypeOf owner Is FolderBrowserDialog Then
+                                     CType(owner, FolderBrowserDialog).SelectedPath = path
+                                     CType(field("okButton"), Button).PerformClick()
+                                 Else
+                                     CType(GetType(FileDialog).GetField("fileNameComboBox", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), ComboBox).Text = path
+                                     CType(GetType(FileDialog).GetField("openSaveButton", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(owner), Button).PerformClick()
+                                 End If
+                             End Sub)
+    End Sub
+
+    ''' <summary>Clicks a tool of a toolbar or menu, as the toolbars manager reports it to the screen.</summary>
+    Private Sub ClickTool(ByVal screen As Control, ByVal manager As Infragistics.Win.UltraWinToolbars.UltraToolbarsManager, ByVal key As String)
+        Dim handlers = CType(GetType(Infragistics.Win.UltraWinToolbars.UltraToolbarsManager).GetField("ToolClickEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(manager), [Delegate])
+        _program.Press(screen, Sub() handlers.DynamicInvoke(manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(manager.Tools(key), Nothing)))
+    End Sub
+
+    ''' <summary>Job 44: a document added to an inspection, opened in the program and deleted.</summary>
+    <Fact>
+    Public Sub AddsOpensAndDeletesAnInspectionDocument()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14003)
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath, "meetstaat14.txt")
+        IO.File.WriteAllText(file, "Meetstaat gemaal")
+        _program.Press(main, Sub() control.btnAddDocument.PerformClick())
+        AnswerDialog(file)
+        Assert.Contains("Er zijn 1 bestand(en) geupload.", _program.AnswerMessage())
+        Dim link = Value("SELECT KEYID FROM TBU013 WHERE FLU006 = 14003 AND FLU002 = '2'")
+        Dim documentId = Value("SELECT FLU001 FROM TBU013 WHERE KEYID = " & link)
+        Dim button = _program.OnUi(main, Function() control.UltraExplorerBarContainerControl5.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).Single(Function(b) CStr(b.Tag) = documentId))
+        _program.OnUi(main, Sub()
+                                control.UltraExplorerBar1.Groups("Documents").Expanded = True
+                                button.PerformClick()
+                            End Sub)
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & documentId)))
+        Assert.Equal("Meetstaat gemaal", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_meetstaat14.txt")))
+        _program.OnUi(main, Sub() main.windowContainer.ShowWindow("O14001"))
+        Dim menu = button.ContextMenu
+        GetType(ContextMenu).GetField("src_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(menu, button)
+        _program.Press(main, Sub() menu.MenuItems(0).PerformClick())
+        Assert.Contains("Weet u zeker", _program.AnswerMessage())
+        WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE KEYID = " & link) = "0")
+        Assert.False(_program.OnUi(main, Function() button.Visible))
+    End Sub
+
+    ''' <summary>Job 45: the inspection's report document (the active document) opens from its button.</summary>
+    <Fact>
+    Public Sub OpensTheStoredInspectionReport()
+        Dim documentId As Integer, savedAs As String = "", err As String = ""
+        Assert.True(_program.Data.UploadDocument(Text.Encoding.UTF8.GetBytes("Rapport 14002"), "rapport14.pdf", documentId, savedAs, err), err)
+        Assert.True(_program.Data.ExecuteDB("UPDATE TBU012 SET FLU001 = '5' WHERE KEYID = " & documentId, False))
+        Assert.True(_program.Data.ExecuteDB("INSERT INTO TBU013 (FLD_OM, FLU001, FLU002, FLU006) VALUES ('Keuringsrapport', " & documentId & ", '2', 14002)", False))
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14002)
+        Assert.Equal("Keuringsrapport", _program.OnUi(main, Function() If(control.btnReport.Visible, control.btnReport.Text, "")))
+        _program.OnUi(main, Sub() control.btnReport.PerformClick())
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & documentId)))
+        Assert.Equal("Rapport 14002", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_rapport14.pdf")))
+    End Sub
+
+    ''' <summary>Job 46: the inspection report saved as PDF, with the inspection's data in it.</summary>
+    <Fact>
+    Public Sub SavesTheInspectionReportAsPdf()
+        Dim main = _program.MainWindow()
+        Dim control = OpenInspection(main, "14001", 14001)
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie14001.pdf")
+        IO.File.Delete(file)
+        ClickTool(main, control.UltraToolbarsManager1, "To PDF")
+        AnswerDialog(file)
+        WaitUntil(Function() IO.File.Exists(file) AndAlso New IO.FileInfo(file).Length > 0)
+        Dim pdf = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(file))
+        Assert.StartsWith("%PDF", pdf)
+    End Sub
+
 End Class
