@@ -23,7 +23,10 @@ Public Class InspectionTests
                                "INSERT INTO TBU010 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002, FLU003, FLU004) VALUES (14001, 'Spanning (V)', 1, 14001, 14001, '2', '2')",
                                "INSERT INTO TBU003 (FLD_OM, FLU001, FLU003) VALUES ('Goed', '1', '14001'), ('Redelijk', '2', '14001'), ('Slecht', '3', '14001')",
                                "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM) VALUES (14001, '1', 'Uitstekend'), (14002, '2', 'Goed')",
-                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14001, '014001', 'Jaarlijkse inspectie', 14001, '2023-05-01 00:00:00', '1')",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14001, '014001', 'Jaarlijkse inspectie', 14001, '2023-05-01 00:00:00', '1', 1)",
+                               "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14002, 'I14-2', 'Tweede gemaal', 1, 14001, 14001, '1')",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU003, FLD_AD) VALUES (14010, '014010', 'Ronde A', 14002, '1', 1), (14011, '014011', 'Ronde B', 14002, '1', 1)",
+                               "INSERT INTO TBU015 (KEYID, FLD_OM, FLU001, FLU002, FLD_AD) VALUES (14001, 'Inspecties I14', '4', 'vwQRU084_22', 1)",
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU003) VALUES (14002, '014002', 'Zonder datum', 14001, '1')",
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14003, '014003', 'Voorjaar', 14001, '2022-03-01 00:00:00', '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14001, 14001, 14001), (14002, 14001, 14002)",
@@ -315,6 +318,114 @@ Public Class InspectionTests
         WaitUntil(Function() IO.File.Exists(file) AndAlso New IO.FileInfo(file).Length > 0)
         Dim pdf = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(file))
         Assert.StartsWith("%PDF", pdf)
+    End Sub
+
+    ''' <summary>Raises an event of a control as the control itself does (a double-click on a grid row).</summary>
+    Private Shared Sub RaiseOf(ByVal source As Object, ByVal name As String, ByVal e As EventArgs)
+        Dim type = source.GetType
+        Dim field As Reflection.FieldInfo = Nothing
+        Do While field Is Nothing AndAlso type IsNot Nothing
+            field = type.GetField(name & "Event", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+            type = type.BaseType
+        Loop
+        CType(field.GetValue(source), [Delegate]).DynamicInvoke(source, e)
+    End Sub
+
+    ''' <summary>Closes the progress window that a batch leaves open with its result, and gives that result.</summary>
+    Private Function CloseProgress(ByVal main As FormMain) As String
+        Dim progress As FormProgress = Nothing
+        WaitUntil(Function()
+                      progress = Application.OpenForms.OfType(Of FormProgress).FirstOrDefault(Function(f) f.Visible)
+                      Return progress IsNot Nothing AndAlso _program.OnUi(progress, Function() progress.btnClose.Visible AndAlso progress.btnClose.Text = "Sluiten")
+                  End Function, 60)
+        Dim text = _program.OnUi(progress, Function() progress.lblText.Text)
+        _program.OnUi(progress, Sub() progress.btnClose.PerformClick())
+        Return text
+    End Function
+
+    ''' <summary>The configuration window of the inspections (from the Management group), on this tab.</summary>
+    Private Function OpenConfigurationTab(ByVal main As FormMain, ByVal tab As String) As ConfigForm
+        Return _program.OnUi(main, Function()
+                                       main.OpenConfig(ConfigurationGroups.Inspections)
+                                       Dim form = AllControls(main).OfType(Of ConfigForm).First(Function(f) f.Visible)
+                                       ProgramFixture.Find(Of Infragistics.Win.UltraWinTabControl.UltraTabStripControl)(form, "MainTabStrip").Tabs(tab).Selected = True
+                                       Return form
+                                   End Function)
+    End Function
+
+    Private Sub Check(ByVal main As FormMain, ByVal list As ListCtrl, ByVal ParamArray keys As Integer())
+        _program.OnUi(main, Sub()
+                                For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In list.UltraGrid1.Rows
+                                    If keys.Contains(CInt(row.Cells(0).Value)) Then row.Cells("CheckBox").Value = True
+                                Next
+                            End Sub)
+    End Sub
+
+    ''' <summary>Job 50: inspections generated for two objects at once; a description is asked for first.</summary>
+    <Fact>
+    Public Sub GeneratesInspectionsForSeveralObjects()
+        Dim main = _program.MainWindow()
+        Dim form = OpenConfigurationTab(main, "GenerateInspections")
+        Dim list = _program.OnUi(main, Function() AllControls(form).OfType(Of GenerateInspectionsCtrl).First)
+        Check(main, list, 14001, 14002)
+        _program.Press(main, Sub() list.btnAction.PerformClick())
+        Assert.Contains("Omschrijving is verplicht", _program.AnswerMessage())
+        _program.OnUi(main, Sub() list.txtDescription.Text = "Najaarsronde 14")
+        _program.Press(main, Sub() list.btnAction.PerformClick())
+        Assert.Equal("Er zijn 2 inspecties aangemaakt.", CloseProgress(main))
+        Assert.Equal("14001:1|14002:1", Value("SELECT GROUP_CONCAT(FLU001 || ':' || FLU003, '|') FROM (SELECT FLU001, FLU003 FROM TBU004 WHERE FLD_OM = 'Najaarsronde 14' ORDER BY FLU001)"))
+    End Sub
+
+    ''' <summary>Job 51: two open inspections closed at once from the batch tab.</summary>
+    <Fact>
+    Public Sub ClosesSeveralInspectionsAtOnce()
+        Dim main = _program.MainWindow()
+        Dim form = OpenConfigurationTab(main, "BatchInspections")
+        Dim list = _program.OnUi(main, Function() AllControls(form).OfType(Of ListInspectionsCtrl).First(Function(l) l.Visible))
+        Check(main, list, 14010, 14011)
+        _program.Press(main, Sub() list.btnAction.PerformClick())
+        Assert.Equal("Er zijn 2 inspecties afgesloten.", CloseProgress(main))
+        Assert.Equal("2|2", Value("SELECT GROUP_CONCAT(FLU003, '|') FROM TBU004 WHERE KEYID IN (14010, 14011)"))
+        Assert.DoesNotContain(14010, _program.OnUi(main, Function() list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Select(Function(r) CInt(r.Cells(0).Value)).ToList))
+    End Sub
+
+    ''' <summary>The inspections list of the lists tree (TBU015 kind 4).</summary>
+    Private Function OpenInspectionsList(ByVal main As FormMain) As ListInspectionsCtrl
+        Return _program.OnUi(main, Function()
+                                       GetType(FormMain).GetMethod("openList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {14001})
+                                       Return CType(main.windowContainer.GetWindowObject("L14001"), ListInspectionsCtrl)
+                                   End Function)
+    End Function
+
+    ''' <summary>Job 52: the inspections list; a double-click opens the object on that inspection.</summary>
+    <Fact>
+    Public Sub OpensTheObjectOfAnInspectionFromTheList()
+        Dim main = _program.MainWindow()
+        Dim list = OpenInspectionsList(main)
+        _program.OnUi(main, Sub()
+                                Dim row = list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).First(Function(r) CInt(r.Cells(0).Value) = 14001)
+                                list.UltraGrid1.ActiveRow = row
+                                RaiseOf(list.UltraGrid1, "DoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row, Infragistics.Win.UltraWinGrid.RowArea.Cell))
+                            End Sub)
+        Dim control = _program.OnUi(main, Function() AllControls(CType(main.windowContainer.GetWindowObject("O14001"), Control)).OfType(Of ObjectInspectionV2Ctrl).First)
+        Assert.Equal(14001, CInt(control.Inspection.Id))
+        Assert.Equal("014001", _program.OnUi(main, Function() control.txtInspection.Text))
+    End Sub
+
+    ''' <summary>Job 53: the inspection reports of the list's rows, one PDF file each, in a chosen folder.</summary>
+    <Fact>
+    Public Sub ExportsTheReportsOfTheListToPdf()
+        Dim main = _program.MainWindow()
+        Dim list = OpenInspectionsList(main)
+        Dim folder = IO.Path.Combine(IO.Path.GetTempPath, "inspecties14")
+        If IO.Directory.Exists(folder) Then IO.Directory.Delete(folder, True)
+        IO.Directory.CreateDirectory(folder)
+        ClickTool(main, list.UltraToolbarsManager1, "InspectionToPDF")
+        AnswerDialog(folder)
+        Dim rows = _program.OnUi(main, Function() list.UltraGrid1.Rows.Count)
+        Assert.StartsWith(String.Format("Er zijn {0} inspecties geëxporteerd", rows), CloseProgress(main))
+        Assert.Equal(rows, IO.Directory.GetFiles(folder).Length)
+        Assert.StartsWith("%PDF", IO.File.ReadAllText(IO.Path.Combine(folder, "Inspectie 014001.PDF")))
     End Sub
 
 End Class
