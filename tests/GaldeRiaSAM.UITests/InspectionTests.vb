@@ -18,7 +18,8 @@ Public Class InspectionTests
                                "INSERT INTO TAB023 (KEYID, FLD_ID, FLD_OM) VALUES (14001, 'IS14', 'Inspectiestad')",
                                "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14001, 'I14-1', 'Inspectiegemaal', 1, 14001, 14001, '1')",
                                "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLU003, FLU004, FLU005) VALUES (14001, 'BK14', 'Schakelkast', '3', '0', '2')",
-                               "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLU003, FLU004, FLU005) VALUES (14002, 'SK14', 'Dak', '4', '1', '1')",
+                               "INSERT INTO TBU026 (KEYID, FLD_OM) VALUES (14001, 'Dak en gevel')",
+                               "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLU003, FLU004, FLU005, FLU012) VALUES (14002, 'SK14', 'Dak', '4', '1', '1', 14001)",
                                "INSERT INTO TBU008 (KEYID, FLD_OM) VALUES (14001, 'Spanning')",
                                "INSERT INTO TBU010 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002, FLU003, FLU004) VALUES (14001, 'Spanning (V)', 1, 14001, 14001, '2', '2')",
                                "INSERT INTO TBU003 (FLD_OM, FLU001, FLU003) VALUES ('Goed', '1', '14001'), ('Redelijk', '2', '14001'), ('Slecht', '3', '14001')",
@@ -31,7 +32,10 @@ Public Class InspectionTests
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14003, '014003', 'Voorjaar', 14001, '2022-03-01 00:00:00', '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14001, 14001, 14001), (14002, 14001, 14002)",
                                "INSERT INTO TBU005 (KEYID, FLU001, FLU004) VALUES (14001, 14001, 14001), (14002, 14002, 14001), (14003, 14001, 14002), (14004, 14002, 14002), (14005, 14001, 14003), (14006, 14002, 14003)",
-                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0)"}
+                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0)",
+                               "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14003, 'I14-3', 'Civiel gemaal', 1, 14001, 14001, '1')",
+                               "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14003, 14003, 14002)",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14020, '014020', 'Schouw', 14003, '2024-02-01 00:00:00', '1', 1)"}
             Assert.True(_program.Data.ExecuteDB(statement, False), statement)
         Next
         _seeded = True
@@ -426,6 +430,67 @@ Public Class InspectionTests
         Assert.StartsWith(String.Format("Er zijn {0} inspecties geëxporteerd", rows), CloseProgress(main))
         Assert.Equal(rows, IO.Directory.GetFiles(folder).Length)
         Assert.StartsWith("%PDF", IO.File.ReadAllText(IO.Path.Combine(folder, "Inspectie 014001.PDF")))
+    End Sub
+
+    ''' <summary>Job 54: the inspection analysis: empty at first, filtered on the object kind and refreshed; a double-click opens the object.</summary>
+    <Fact>
+    Public Sub AnalysesInspectionsByObjectKind()
+        Dim main = _program.MainWindow()
+        Dim list = _program.OnUi(main, Function()
+                                           GetType(FormMain).GetMethod("openList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {-1})
+                                           Return CType(main.windowContainer.GetWindowObject("L-1"), ListBRLDetailsCtrl)
+                                       End Function)
+        Assert.Equal(0, _program.OnUi(main, Function() list.UltraGrid1.Rows.Count))
+        _program.OnUi(main, Sub() list.tvwFields.Nodes("Filters").Nodes("TAB002").Nodes("TAB033.FLD006_14001").CheckedState = CheckState.Checked)
+        ClickTool(main, list.UltraToolbarsManager1, "Refresh")
+        Dim row As Infragistics.Win.UltraWinGrid.UltraGridRow = Nothing
+        WaitUntil(Function() _program.OnUi(main, Function()
+                                                     row = list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).FirstOrDefault(Function(r) CInt(r.Cells("ID").Value) = 14001)
+                                                     Return row IsNot Nothing
+                                                 End Function))
+        Assert.Equal("I14-1|Schakelkast", _program.OnUi(main, Function() row.Cells("Object").Value.ToString & "|" & row.Cells("Component").Value.ToString))
+        _program.OnUi(main, Sub()
+                                list.UltraGrid1.ActiveRow = row
+                                RaiseOf(list.UltraGrid1, "DoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row, Infragistics.Win.UltraWinGrid.RowArea.Cell))
+                            End Sub)
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("O14001")))
+    End Sub
+
+    ''' <summary>Job 48: inspections in version 2: a header field and a condition saved at once, new, switch, copy and close.</summary>
+    <Fact>
+    Public Sub WorksOnInspectionsInVersion2()
+        Main.SAMConfig.Version = 2
+        Try
+            Dim main = _program.MainWindow()
+            Dim control = _program.OnUi(main, Function()
+                                                  main.OpenObject("14003")
+                                                  Dim form = AllControls(main).OfType(Of ObjectFormCiviel).First(Function(f) f.Visible)
+                                                  ProgramFixture.Find(Of Infragistics.Win.UltraWinTabControl.UltraTabStripControl)(form, "MainTabStrip").Tabs("Inspection").Selected = True
+                                                  Return AllControls(form).OfType(Of ObjectInspectionCivielCtrl).First
+                                              End Function)
+            Assert.Equal("014020", _program.OnUi(main, Function() control.txtInspection.Text))
+            _program.OnUi(main, Sub()
+                                    control.txtDescription.Value = "Civiele schouw"
+                                    Leave(control.txtDescription)
+                                    control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Dak en gevel").Expanded = True
+                                    AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).First(Function(c) c.Name.StartsWith("Combo")).Value = 14002
+                                End Sub)
+            Assert.Equal("Civiele schouw", Value("SELECT FLD_OM FROM TBU004 WHERE KEYID = 14020"))
+            Assert.Equal("14002", Value("SELECT FLU005 FROM TBU005 WHERE FLU004 = 14020"))
+            _program.OnUi(main, Sub() control.btnNew.PerformClick())
+            Dim added = Value("SELECT MAX(KEYID) FROM TBU004 WHERE FLU001 = 14003")
+            Assert.Equal(Value("SELECT FLD_ID FROM TBU004 WHERE KEYID = " & added), _program.OnUi(main, Function() control.txtInspection.Text))
+            _program.OnUi(main, Sub() control.cmbInspection.Value = 14020)
+            Assert.Equal("014020", _program.OnUi(main, Function() control.txtInspection.Text))
+            _program.OnUi(main, Sub() control.btnCopy.PerformClick())
+            Dim copy = Value("SELECT MAX(KEYID) FROM TBU004 WHERE FLU001 = 14003")
+            Assert.Equal("Civiele schouw|1", Value("SELECT FLD_OM || '|' || FLU003 FROM TBU004 WHERE KEYID = " & copy))
+            _program.Press(main, Sub() control.btnCloseInspection.PerformClick())
+            Assert.Contains("kan deze NIET meer gewijzigd worden", _program.AnswerMessage())
+            WaitUntil(Function() Value("SELECT FLU003 FROM TBU004 WHERE KEYID = " & copy) = "2")
+        Finally
+            Main.SAMConfig.Version = 1
+        End Try
     End Sub
 
 End Class
