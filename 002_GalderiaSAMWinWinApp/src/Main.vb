@@ -56,6 +56,8 @@ Public Module Main
     Public Sub Main()
         Application.EnableVisualStyles()
         Application.SetCompatibleTextRenderingDefault(False)
+        ' A beta build is one whose settings (GaldeRiaSAM.exe.config) say so.
+        BetaVersionEnabled = My.Settings.BetaVersionEnabled
 
         Dim login As New LoginForm
         AddHandler login.CheckCredentials, AddressOf checkCredentials

@@ -165,7 +165,8 @@ Partial Public Class Session
                 rows.Add(values)
             Loop
             For i = 0 To n - 1
-                Dim name = reader.GetName(i), unique = name, k = 1
+                ' SQLite 3.40 names the columns of T.* after a RIGHT JOIN "FLD_ID:3" where another table has one too.
+                Dim name = Regex.Replace(reader.GetName(i), ":\d+$", ""), unique = name, k = 1
                 Do While table.Columns.Contains(unique)
                     unique = name & k : k += 1
                 Loop

@@ -7,6 +7,8 @@ Public Module SqlDialect
     Private Const Open As Char = ChrW(1), Close As Char = ChrW(2)
     Private ReadOnly DateLiteral As New Regex("^'(\d{1,2})[-/](\d{1,2})[-/](\d{4})(?: (\d{1,2}):(\d{2})(?::(\d{2}))?)?'$")
     Private ReadOnly Top As New Regex("\bSELECT\s+(DISTINCT\s+)?TOP\s*\(?\s*(\d+)\s*\)?\s*", RegexOptions.IgnoreCase)
+    ' T-SQL's nested join "A RIGHT JOIN B INNER JOIN C ON x ON y" is "A RIGHT JOIN (B INNER JOIN C ON x) ON y" to SQLite.
+    Private ReadOnly NestedJoin As New Regex("\bJOIN\s+(\w+)\s+((?:INNER|LEFT|RIGHT)\s+(?:OUTER\s+)?JOIN\s+\w+\s+ON\s+(?:\([^()]*\)|[^()]+?))\s+ON\b", RegexOptions.IgnoreCase)
 
     Public Function Translate(ByVal sql As String) As String
         ' String literals are set aside first, so nothing below rewrites their text.
@@ -21,6 +23,7 @@ Public Module SqlDialect
         s = Regex.Replace(s, "\bGETDATE\s*\(\s*\)", "datetime('now','localtime')", RegexOptions.IgnoreCase)
         s = Regex.Replace(s, "\bLEN\s*\(", "LENGTH(", RegexOptions.IgnoreCase)
         s = Regex.Replace(s, "\bDATEADD\s*\(\s*(\w+)\s*,", "DATEADD('$1',", RegexOptions.IgnoreCase)
+        s = NestedJoin.Replace(s, "JOIN ($1 $2) ON")
         s = TopToLimit(s)
         s = Concatenation(s)
         Return Regex.Replace(s, Open & "(\d+)" & Close, Function(m) literals(CInt(m.Groups(1).Value)))

@@ -35,6 +35,15 @@ Namespace My
                 Return CType(Me("UpdateServerUrl"),String)
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
+        Public ReadOnly Property BetaVersionEnabled() As Boolean
+            Get
+                Return CType(Me("BetaVersionEnabled"),Boolean)
+            End Get
+        End Property
     End Class
 End Namespace
 

@@ -381,12 +381,15 @@ Namespace Infragistics.Win.UltraWinTabControl
         Friend Sub SelectTab(tab As UltraTab)
             If tab Is _selected Then Return
             Dim previous = _selected
-            Dim activeChanging As New ActiveTabChangingEventArgs(tab)
-            RaiseEvent ActiveTabChanging(Me, activeChanging)
-            If activeChanging.Cancel Then Return
-            Dim selectedChanging As New SelectedTabChangingEventArgs(tab)
-            RaiseEvent SelectedTabChanging(Me, selectedChanging)
-            If selectedChanging.Cancel Then Return
+            ' The first selection (no tab selected yet) cannot be refused: no Changing events.
+            If previous IsNot Nothing Then
+                Dim activeChanging As New ActiveTabChangingEventArgs(tab)
+                RaiseEvent ActiveTabChanging(Me, activeChanging)
+                If activeChanging.Cancel Then Return
+                Dim selectedChanging As New SelectedTabChangingEventArgs(tab)
+                RaiseEvent SelectedTabChanging(Me, selectedChanging)
+                If selectedChanging.Cancel Then Return
+            End If
             If Not tab.Visible Then tab.Visible = True
             _selected = tab
             LayoutPages()
