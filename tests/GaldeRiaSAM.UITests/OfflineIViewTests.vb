@@ -141,6 +141,73 @@ Public Class OfflineIViewTests
         _program.OnUi(control, Sub() GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {e}))
     End Sub
 
+    ''' <summary>
+    ''' The object with the i-View station "123" of customer AB: the stand-in answers on the program's
+    ''' endpoint from the data written here, the setting IVIEWPREFIX names the customer and the user
+    ''' has the right FRU021; the program starts anew to load it. Everything is put back after work.
+    ''' </summary>
+    Private Sub WithIView(ByVal code As String, ByVal work As Action(Of FormMain, ObjectForm, Integer))
+        Dim today = Date.UtcNow.Date, yesterday = today.AddDays(-1)
+        Dim t = Function(d As Date, time As String) d.ToString("yyyy-MM-dd") & "T" & time & "Z"
+        Dim dataFile = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N") & ".xml")
+        File.WriteAllText(dataFile, "<iview><customer prefix=""AB"">" &
+            "<station referenceNumber=""123"" name=""Gemaal 1"" online=""true"" inAlarm=""true"">" &
+            "<sensor number=""1"" text=""Hoogwater"" isAlarm=""true"" value=""Ja""><alarm time=""" & t(yesterday, "10:00:00") & """ priority=""2"" active=""true""/></sensor>" &
+            "<sensor number=""2"" text=""Niveau"" unit=""m"" hasLogs=""true"" value=""1.25"">" &
+            "<value time=""" & t(yesterday, "10:00:00") & """>1.20</value><value time=""" & t(yesterday, "11:00:00") & """>2:30</value></sensor>" &
+            "</station><station referenceNumber=""124"" name=""Gemaal 2""/></customer></iview>")
+        ' The port of the program's i-View endpoint (App.config; System.Web's configuration hides the section here).
+        Dim endpoint = XDocument.Load(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile).Descendants("endpoint").First.@address
+        Dim host = iViewStub.iViewData.Start(New Uri(endpoint).Port, dataFile)
+        Execute("INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('IVIEWPREFIX', 'ab', 1)",
+                "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU021', 1, 0)",
+                "INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060) VALUES ('" & code & "', 'Gemaal " & code & "', 1, '1')")
+        Dim objectKey = Key("TAB033", "FLD_ID = '" & code & "'")
+        Try
+            CloseProgram(_program.MainWindow())
+            Dim login = _program.Start()
+            OnUiFree(login, Sub() Exit Sub)
+            _program.SignIn(login, "beheer", "welkom")
+            Dim main = _program.WaitFor(Of FormMain)()
+            OnUiFree(main, Sub() main.OpenObject(CStr(objectKey)))
+            Dim passport = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm))
+            work(main, passport, objectKey)
+            _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
+        Finally
+            Execute("DELETE FROM TBU016 WHERE FLD_ID = 'IVIEWPREFIX'", "DELETE FROM Authorizations WHERE [Form] = 'FRU021'")
+            Galderia.SAM.Win.WinApp.Main.IView.LoadByPrefix("", "")
+            host.Close()
+            File.Delete(dataFile)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' OnUi for work that calls i-View. Mono's WCF client, called on a thread with the WinForms
+    ''' synchronization context, at times waits for a continuation posted to that very thread and
+    ''' times out after a minute; the work runs there without it. (The login's call runs before the
+    ''' main window puts it back: clearing it on the login window covers that call.)
+    ''' </summary>
+    Private Sub OnUiFree(ByVal control As Control, ByVal work As Action)
+        _program.OnUi(control, Sub()
+                                   Dim context = Threading.SynchronizationContext.Current
+                                   Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+                                   Try
+                                       work()
+                                   Finally
+                                       If Not TypeOf control Is LoginForm Then Threading.SynchronizationContext.SetSynchronizationContext(context)
+                                   End Try
+                               End Sub)
+    End Sub
+
+    ''' <summary>Selects, as a click does, the list row that shows text.</summary>
+    Private Sub SelectRow(ByVal list As ListCtrl, ByVal text As String)
+        Dim view = FindAll(Of DataGridView)(list.UltraGrid1).First
+        OnUiFree(list, Sub()
+                                Dim row = view.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = text))
+                                view.CurrentCell = row.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                            End Sub)
+    End Sub
+
 #End Region
 
     <Fact>
@@ -258,6 +325,54 @@ Public Class OfflineIViewTests
         ' The list shows what is still offline: with nothing left, "no records" instead of the grid.
         Assert.True(_program.OnUi(main, Function() Not list.UltraGrid1.Visible OrElse Not FindAll(Of DataGridView)(list).First.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "OFL-108A"))))
         _program.OnUi(main, Sub() main.windowContainer.CloseWindow("CONFIG3"))
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheIViewPortalOfTheObject()
+        WithIView("IVW-109", Sub(main, passport, objectKey)
+                                 ' The portal opens at the start, and the object's tab once a station is linked.
+                                 Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("IVIEW")))
+                                 Execute("INSERT INTO TBU020 (FLU001, FLU002, FLU004) VALUES ('AB', '123', " & objectKey & ")")
+                                 Dim tabs = passport.MainTabStrip
+                                 Assert.True(_program.OnUi(main, Function() tabs.Tabs("IView").Visible))
+                                 _program.OnUi(main, Sub() tabs.Tabs("IView").Selected = True)
+                                 Assert.True(_program.OnUi(main, Function() passport.IViewBrowser.Visible))
+                                 ' Mono's browser has no engine and keeps no address: the page is the one the login's prefix
+                                 ' (in the service's spelling) and the linked station give.
+                                 Assert.Equal("https://www.i-view.nl/Default.aspx?s=AB123", Galderia.SAM.Win.WinApp.Main.IView.GetIViewUrl("123"))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LinksIViewSensorsAndImportsTheirHistory()
+        WithIView("IVW-110", Sub(main, passport, objectKey)
+                                 OnUiFree(main, Sub() passport.MainTabStrip.Tabs("IViewData").Selected = True)
+                                 Dim page = _program.OnUi(main, Function() FindAll(Of ObjectIViewCtrl)(passport).Single)
+                                 ' Link the station: both stations of customer AB are offered.
+                                 Assert.Equal(2, _program.OnUi(main, Function() DirectCast(page.cmbIViewStation.DataSource, Infragistics.Win.UltraWinDataSource.UltraDataSource).Rows.Count))
+                                 OnUiFree(main, Sub() page.cmbIViewStation.Value = "123")
+                                 Assert.Equal("123", Value("SELECT FLU002 FROM TBU020 WHERE FLU003 IS NULL AND FLU004 = " & objectKey))
+                                 ' The station's sensors with their live values; link the level sensor.
+                                 OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
+                                 SelectRow(page.ListCtrl1, "Niveau")
+                                 Assert.Equal("1.25", _program.OnUi(main, Function() CStr(page.txtValue.Value)))
+                                 OnUiFree(main, Sub() page.btnSave.PerformClick())
+                                 Dim sensor = Key("TBU020", "FLU003 = '2' AND FLU004 = " & objectKey)
+                                 Assert.Equal("3", Value("SELECT FLU006 FROM TBU020 WHERE KEYID = " & sensor))
+                                 Assert.Equal("Niveau", Value("SELECT FLD_OM FROM TBU020 WHERE KEYID = " & sensor))
+                                 ' Back to the linked sensors: the history since yesterday comes from i-View.
+                                 OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
+                                 SelectRow(page.ListCtrl1, "Niveau")
+                                 OnUiFree(main, Sub() page.uccHistorySince.Value = Date.Today.AddDays(-1))
+                                 Assert.Equal(2, _program.OnUi(main, Function() page.lvHistory.Items.Count))
+                                 ' The import continues from the last one (a day ago) and stores "2:30" as 150 minutes.
+                                 Execute("UPDATE TBU020 SET FLU010 = '" & Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & " 00:00:00' WHERE KEYID = " & sensor)
+                                 OnUiFree(main, Sub() page.btnLoadHistoryFromIView.PerformClick())
+                                 Dim history As DataTable = Nothing
+                                 Assert.True(_program.Data.GetDataDB(history, "SELECT FLU003 FROM TBU023 WHERE FLU001 = " & sensor & " ORDER BY FLU002", "X"))
+                                 Assert.Equal({1.2D, 150D}, history.Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))).ToArray)
+                                 Assert.False(IsDBNull(Value("SELECT FLU010 FROM TBU020 WHERE KEYID = " & sensor)))
+                             End Sub)
     End Sub
 
 End Class

@@ -491,7 +491,8 @@ Namespace Infragistics.Win.UltraWinTabControl
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             _initializing = False
-            If _selected Is Nothing Then SelectFirstVisible()
+            ' The designer's first visible tab starts out selected: no change events are raised for it.
+            If _selected Is Nothing Then _selected = _visibleTabs.FirstSelectableTab
             LayoutPages()
         End Sub
     End Class
