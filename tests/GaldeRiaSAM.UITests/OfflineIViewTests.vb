@@ -375,4 +375,55 @@ Public Class OfflineIViewTests
                              End Sub)
     End Sub
 
+    <Fact>
+    Public Sub LinksAnAquaViewStationAndItsAlarmCodes()
+        Execute("INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('AQUAVIEW', 'gebruiker;geheim', 1)",
+                "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU033', 1, 0)",
+                "INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060) VALUES ('AQV-111', 'Gemaal AQV-111', 1, '1')",
+                "INSERT INTO TBU029 (FLD_ID, FLD_OM, FLU001, FLU002, FLD_AD) VALUES ('R111', 'Aquaview Noord', 'S111', 'Noord', 1)",
+                "INSERT INTO TBU029 (FLD_ID, FLD_OM, FLU001, FLU002, FLD_AD) VALUES ('R112', 'Aquaview Zuid', 'S112', 'Zuid', 1)",
+                "INSERT INTO TBU031 (FLD_ID, FLD_OM, FLD_AD) VALUES ('HW111', 'Hoogwater', 1)",
+                "INSERT INTO TBU031 (FLD_ID, FLD_OM, FLD_AD) VALUES ('SP111', 'Spanning weg', 1)")
+        Dim objectKey = Key("TAB033", "FLD_ID = 'AQV-111'"), station = Key("TBU029", "FLD_ID = 'R111'")
+        Execute("INSERT INTO TBU030 (FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLU004, FLU005, FLD_AD) VALUES ('A111', 'Hoog niveau put', " & station & ", 'HW111', '2', '2024-05-01 10:15:31', '1', 1)")
+        Try
+            CloseProgram(_program.MainWindow())
+            Dim main = _program.MainWindow()
+            Assert.True(Galderia.SAM.Win.WinApp.Main.AView)
+            _program.OnUi(main, Sub() main.OpenObject(CStr(objectKey)))
+            Dim passport = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm))
+            Assert.True(_program.OnUi(main, Function() passport.MainTabStrip.Tabs("AquaView").Visible))
+            _program.OnUi(main, Sub() passport.MainTabStrip.Tabs("AquaView").Selected = True)
+            Dim page = _program.OnUi(main, Function() FindAll(Of ObjectAquaViewCtrl)(passport).Single)
+            ' Both unlinked stations are offered; the chosen one shows its alarms and is linked to the object.
+            Assert.Equal(2, _program.OnUi(main, Function() DirectCast(page.cmbAquaViewStation.DataSource, DataTable).Select("FLU001 IN ('S111', 'S112')").Length))
+            _program.OnUi(main, Sub() page.cmbAquaViewStation.Value = station)
+            _program.OnUi(main, Sub() page.btnConnectAquaView.PerformClick())
+            Assert.Equal(objectKey, CInt(Value("SELECT FLU003 FROM TBU029 WHERE KEYID = " & station)))
+            Assert.Equal(station, _program.OnUi(main, Function() CInt(page.cmbAquaViewStation.Value)))
+            Dim alarms = FindAll(Of DataGridView)(page.ListCtrl1).First
+            Assert.True(_program.OnUi(main, Function() alarms.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "Hoog niveau put"))))
+            ' An alarm code needs a code and a description.
+            _program.Press(main, Sub() page.btnAddCode.PerformClick())
+            Assert.Contains("Alarmcode en omschrijving zijn verplicht", _program.AnswerMessage())
+            _program.OnUi(main, Sub()
+                                    page.cmbAlarmCodes.ToggleDropdown()
+                                    page.cmbAlarmCodes.ToggleDropdown()
+                                    page.cmbAlarmCodes.Value = Key("TBU031", "FLD_ID = 'HW111'")
+                                    page.txtDescription.Value = "Put loopt over"
+                                End Sub)
+            _program.OnUi(main, Sub() page.btnAddCode.PerformClick())
+            Assert.Equal("Put loopt over", Value("SELECT FLD_OM FROM TBU032 WHERE FLU003 = " & objectKey & " AND FLU001 = " & Key("TBU031", "FLD_ID = 'HW111'")))
+            ' The code now applies to the object, so it is no longer offered; the other is.
+            _program.OnUi(main, Sub() page.cmbAlarmCodes.ToggleDropdown())
+            Dim offered = _program.OnUi(main, Function() DirectCast(page.cmbAlarmCodes.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FLD_OM"))).ToList)
+            _program.OnUi(main, Sub() page.cmbAlarmCodes.ToggleDropdown())
+            Assert.Contains("SP111 - Spanning weg", offered)
+            Assert.DoesNotContain("HW111 - Hoogwater", offered)
+            _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
+        Finally
+            Execute("DELETE FROM TBU016 WHERE FLD_ID = 'AQUAVIEW'", "DELETE FROM Authorizations WHERE [Form] = 'FRU033'")
+        End Try
+    End Sub
+
 End Class
