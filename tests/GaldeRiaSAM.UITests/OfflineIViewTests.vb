@@ -426,4 +426,26 @@ Public Class OfflineIViewTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub KeepsWorkingWithoutTheOutsideWebServices()
+        Execute(String.Format("INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060, FLU003, FLU004) VALUES ('WEB-112', 'Gemaal WEB-112', 1, '1', '{0}', '{1}')", 51.833, 4.753))
+        Dim objectKey = Key("TAB033", "FLD_ID = 'WEB-112'")
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.OpenObject(CStr(objectKey)))
+        Dim details = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm).ObjectDetailsCtrl1)
+        Try
+            ' The map of the location: the pin from Google's chart service cannot be had, the program's own marker stands.
+            _program.OnUi(main, Sub() details.ebPassPort.Groups("Location").Expanded = True)
+            Dim pin = _program.OnUi(main, Function() details.MapControl1.l.Overlays.SelectMany(Function(o) o.Markers).OfType(Of MapControl.GMapMarkerLabel).Single)
+            Assert.Equal(Galderia.SAM.Win.WinApp.My.Resources.marker.Size, _program.OnUi(main, Function() pin.Size))
+            ' Street View gives no photo here, in any direction; the screen stays usable.
+            _program.OnUi(main, Sub() details.btnShowStreetView.PerformClick())
+            _program.OnUi(main, Sub() details.utscStreetview.Tabs("Z").Selected = True)
+            Assert.Null(_program.OnUi(main, Function() details.UltraPictureBox2.Image))
+            Assert.True(_program.OnUi(main, Function() details.btnShowMap.Visible))
+        Finally
+            _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
+        End Try
+    End Sub
+
 End Class
