@@ -142,6 +142,73 @@ Public Class OfflineIViewTests
         _program.OnUi(control, Sub() GetType(Control).GetMethod(method, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control, {e}))
     End Sub
 
+    ''' <summary>
+    ''' The object with the i-View station "123" of customer AB: the stand-in answers on the program's
+    ''' endpoint from the data written here, the setting IVIEWPREFIX names the customer and the user
+    ''' has the right FRU021; the program starts anew to load it. Everything is put back after work.
+    ''' </summary>
+    Private Sub WithIView(ByVal code As String, ByVal work As Action(Of FormMain, ObjectForm, Integer))
+        Dim today = Date.UtcNow.Date, yesterday = today.AddDays(-1)
+        Dim t = Function(d As Date, time As String) d.ToString("yyyy-MM-dd") & "T" & time & "Z"
+        Dim dataFile = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N") & ".xml")
+        File.WriteAllText(dataFile, "<iview><customer prefix=""AB"">" &
+            "<station referenceNumber=""123"" name=""Gemaal 1"" online=""true"" inAlarm=""true"">" &
+            "<sensor number=""1"" text=""Hoogwater"" isAlarm=""true"" value=""Ja""><alarm time=""" & t(yesterday, "10:00:00") & """ priority=""2"" active=""true""/></sensor>" &
+            "<sensor number=""2"" text=""Niveau"" unit=""m"" hasLogs=""true"" value=""1.25"">" &
+            "<value time=""" & t(yesterday, "10:00:00") & """>1.20</value><value time=""" & t(yesterday, "11:00:00") & """>2:30</value></sensor>" &
+            "</station><station referenceNumber=""124"" name=""Gemaal 2""/></customer></iview>")
+        ' The port of the program's i-View endpoint (App.config; System.Web's configuration hides the section here).
+        Dim endpoint = XDocument.Load(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile).Descendants("endpoint").First.@address
+        Dim host = iViewStub.iViewData.Start(New Uri(endpoint).Port, dataFile)
+        Execute("INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('IVIEWPREFIX', 'ab', 1)",
+                "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU021', 1, 0)",
+                "INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060) VALUES ('" & code & "', 'Gemaal " & code & "', 1, '1')")
+        Dim objectKey = Key("TAB033", "FLD_ID = '" & code & "'")
+        Try
+            CloseProgram(_program.MainWindow())
+            Dim login = _program.Start()
+            OnUiFree(login, Sub() Exit Sub)
+            _program.SignIn(login, "beheer", "welkom")
+            Dim main = _program.WaitFor(Of FormMain)()
+            OnUiFree(main, Sub() main.OpenObject(CStr(objectKey)))
+            Dim passport = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm))
+            work(main, passport, objectKey)
+            _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
+        Finally
+            Execute("DELETE FROM TBU016 WHERE FLD_ID = 'IVIEWPREFIX'", "DELETE FROM Authorizations WHERE [Form] = 'FRU021'")
+            Galderia.SAM.Win.WinApp.Main.IView.LoadByPrefix("", "")
+            host.Close()
+            File.Delete(dataFile)
+        End Try
+    End Sub
+
+    ''' <summary>
+    ''' OnUi for work that calls i-View. Mono's WCF client, called on a thread with the WinForms
+    ''' synchronization context, at times waits for a continuation posted to that very thread and
+    ''' times out after a minute; the work runs there without it. (The login's call runs before the
+    ''' main window puts it back: clearing it on the login window covers that call.)
+    ''' </summary>
+    Private Sub OnUiFree(ByVal control As Control, ByVal work As Action)
+        _program.OnUi(control, Sub()
+                                   Dim context = Threading.SynchronizationContext.Current
+                                   Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
+                                   Try
+                                       work()
+                                   Finally
+                                       If Not TypeOf control Is LoginForm Then Threading.SynchronizationContext.SetSynchronizationContext(context)
+                                   End Try
+                               End Sub)
+    End Sub
+
+    ''' <summary>Selects, as a click does, the list row that shows text.</summary>
+    Private Sub SelectRow(ByVal list As ListCtrl, ByVal text As String)
+        Dim view = FindAll(Of DataGridView)(list.UltraGrid1).First
+        OnUiFree(list, Sub()
+                                Dim row = view.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = text))
+                                view.CurrentCell = row.Cells.Cast(Of DataGridViewCell).First(Function(c) c.Visible)
+                            End Sub)
+    End Sub
+
 #End Region
 
     <Fact>
@@ -259,6 +326,127 @@ Public Class OfflineIViewTests
         ' The list shows what is still offline: with nothing left, "no records" instead of the grid.
         Assert.True(_program.OnUi(main, Function() Not list.UltraGrid1.Visible OrElse Not FindAll(Of DataGridView)(list).First.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "OFL-108A"))))
         _program.OnUi(main, Sub() main.windowContainer.CloseWindow("CONFIG3"))
+    End Sub
+
+    <Fact>
+    Public Sub ShowsTheIViewPortalOfTheObject()
+        WithIView("IVW-109", Sub(main, passport, objectKey)
+                                 ' The portal opens at the start, and the object's tab once a station is linked.
+                                 Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("IVIEW")))
+                                 Execute("INSERT INTO TBU020 (FLU001, FLU002, FLU004) VALUES ('AB', '123', " & objectKey & ")")
+                                 Dim tabs = passport.MainTabStrip
+                                 Assert.True(_program.OnUi(main, Function() tabs.Tabs("IView").Visible))
+                                 _program.OnUi(main, Sub() tabs.Tabs("IView").Selected = True)
+                                 Assert.True(_program.OnUi(main, Function() passport.IViewBrowser.Visible))
+                                 ' Mono's browser has no engine and keeps no address: the page is the one the login's prefix
+                                 ' (in the service's spelling) and the linked station give.
+                                 Assert.Equal("https://www.i-view.nl/Default.aspx?s=AB123", Galderia.SAM.Win.WinApp.Main.IView.GetIViewUrl("123"))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LinksIViewSensorsAndImportsTheirHistory()
+        WithIView("IVW-110", Sub(main, passport, objectKey)
+                                 OnUiFree(main, Sub() passport.MainTabStrip.Tabs("IViewData").Selected = True)
+                                 Dim page = _program.OnUi(main, Function() FindAll(Of ObjectIViewCtrl)(passport).Single)
+                                 ' Link the station: both stations of customer AB are offered.
+                                 Assert.Equal(2, _program.OnUi(main, Function() DirectCast(page.cmbIViewStation.DataSource, Infragistics.Win.UltraWinDataSource.UltraDataSource).Rows.Count))
+                                 OnUiFree(main, Sub() page.cmbIViewStation.Value = "123")
+                                 Assert.Equal("123", Value("SELECT FLU002 FROM TBU020 WHERE FLU003 IS NULL AND FLU004 = " & objectKey))
+                                 ' The station's sensors with their live values; link the level sensor.
+                                 OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
+                                 SelectRow(page.ListCtrl1, "Niveau")
+                                 Assert.Equal("1.25", _program.OnUi(main, Function() CStr(page.txtValue.Value)))
+                                 OnUiFree(main, Sub() page.btnSave.PerformClick())
+                                 Dim sensor = Key("TBU020", "FLU003 = '2' AND FLU004 = " & objectKey)
+                                 Assert.Equal("3", Value("SELECT FLU006 FROM TBU020 WHERE KEYID = " & sensor))
+                                 Assert.Equal("Niveau", Value("SELECT FLD_OM FROM TBU020 WHERE KEYID = " & sensor))
+                                 ' Back to the linked sensors: the history since yesterday comes from i-View.
+                                 OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
+                                 SelectRow(page.ListCtrl1, "Niveau")
+                                 OnUiFree(main, Sub() page.uccHistorySince.Value = Date.Today.AddDays(-1))
+                                 Assert.Equal(2, _program.OnUi(main, Function() page.lvHistory.Items.Count))
+                                 ' The import continues from the last one (a day ago) and stores "2:30" as 150 minutes.
+                                 Execute("UPDATE TBU020 SET FLU010 = '" & Date.Today.AddDays(-1).ToString("yyyy-MM-dd") & " 00:00:00' WHERE KEYID = " & sensor)
+                                 OnUiFree(main, Sub() page.btnLoadHistoryFromIView.PerformClick())
+                                 Dim history As DataTable = Nothing
+                                 Assert.True(_program.Data.GetDataDB(history, "SELECT FLU003 FROM TBU023 WHERE FLU001 = " & sensor & " ORDER BY FLU002", "X"))
+                                 Assert.Equal({1.2D, 150D}, history.Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))).ToArray)
+                                 Assert.False(IsDBNull(Value("SELECT FLU010 FROM TBU020 WHERE KEYID = " & sensor)))
+                             End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LinksAnAquaViewStationAndItsAlarmCodes()
+        Execute("INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('AQUAVIEW', 'gebruiker;geheim', 1)",
+                "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU033', 1, 0)",
+                "INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060) VALUES ('AQV-111', 'Gemaal AQV-111', 1, '1')",
+                "INSERT INTO TBU029 (FLD_ID, FLD_OM, FLU001, FLU002, FLD_AD) VALUES ('R111', 'Aquaview Noord', 'S111', 'Noord', 1)",
+                "INSERT INTO TBU029 (FLD_ID, FLD_OM, FLU001, FLU002, FLD_AD) VALUES ('R112', 'Aquaview Zuid', 'S112', 'Zuid', 1)",
+                "INSERT INTO TBU031 (FLD_ID, FLD_OM, FLD_AD) VALUES ('HW111', 'Hoogwater', 1)",
+                "INSERT INTO TBU031 (FLD_ID, FLD_OM, FLD_AD) VALUES ('SP111', 'Spanning weg', 1)")
+        Dim objectKey = Key("TAB033", "FLD_ID = 'AQV-111'"), station = Key("TBU029", "FLD_ID = 'R111'")
+        Execute("INSERT INTO TBU030 (FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLU004, FLU005, FLD_AD) VALUES ('A111', 'Hoog niveau put', " & station & ", 'HW111', '2', '2024-05-01 10:15:31', '1', 1)")
+        Try
+            CloseProgram(_program.MainWindow())
+            Dim main = _program.MainWindow()
+            Assert.True(Galderia.SAM.Win.WinApp.Main.AView)
+            _program.OnUi(main, Sub() main.OpenObject(CStr(objectKey)))
+            Dim passport = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm))
+            Assert.True(_program.OnUi(main, Function() passport.MainTabStrip.Tabs("AquaView").Visible))
+            _program.OnUi(main, Sub() passport.MainTabStrip.Tabs("AquaView").Selected = True)
+            Dim page = _program.OnUi(main, Function() FindAll(Of ObjectAquaViewCtrl)(passport).Single)
+            ' Both unlinked stations are offered; the chosen one shows its alarms and is linked to the object.
+            Assert.Equal(2, _program.OnUi(main, Function() DirectCast(page.cmbAquaViewStation.DataSource, DataTable).Select("FLU001 IN ('S111', 'S112')").Length))
+            _program.OnUi(main, Sub() page.cmbAquaViewStation.Value = station)
+            _program.OnUi(main, Sub() page.btnConnectAquaView.PerformClick())
+            Assert.Equal(objectKey, CInt(Value("SELECT FLU003 FROM TBU029 WHERE KEYID = " & station)))
+            Assert.Equal(station, _program.OnUi(main, Function() CInt(page.cmbAquaViewStation.Value)))
+            Dim alarms = FindAll(Of DataGridView)(page.ListCtrl1).First
+            Assert.True(_program.OnUi(main, Function() alarms.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "Hoog niveau put"))))
+            ' An alarm code needs a code and a description.
+            _program.Press(main, Sub() page.btnAddCode.PerformClick())
+            Assert.Contains("Alarmcode en omschrijving zijn verplicht", _program.AnswerMessage())
+            _program.OnUi(main, Sub()
+                                    page.cmbAlarmCodes.ToggleDropdown()
+                                    page.cmbAlarmCodes.ToggleDropdown()
+                                    page.cmbAlarmCodes.Value = Key("TBU031", "FLD_ID = 'HW111'")
+                                    page.txtDescription.Value = "Put loopt over"
+                                End Sub)
+            _program.OnUi(main, Sub() page.btnAddCode.PerformClick())
+            Assert.Equal("Put loopt over", Value("SELECT FLD_OM FROM TBU032 WHERE FLU003 = " & objectKey & " AND FLU001 = " & Key("TBU031", "FLD_ID = 'HW111'")))
+            ' The code now applies to the object, so it is no longer offered; the other is.
+            _program.OnUi(main, Sub() page.cmbAlarmCodes.ToggleDropdown())
+            Dim offered = _program.OnUi(main, Function() DirectCast(page.cmbAlarmCodes.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FLD_OM"))).ToList)
+            _program.OnUi(main, Sub() page.cmbAlarmCodes.ToggleDropdown())
+            Assert.Contains("SP111 - Spanning weg", offered)
+            Assert.DoesNotContain("HW111 - Hoogwater", offered)
+            _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
+        Finally
+            Execute("DELETE FROM TBU016 WHERE FLD_ID = 'AQUAVIEW'", "DELETE FROM Authorizations WHERE [Form] = 'FRU033'")
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub KeepsWorkingWithoutTheOutsideWebServices()
+        Execute(String.Format("INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060, FLU003, FLU004) VALUES ('WEB-112', 'Gemaal WEB-112', 1, '1', '{0}', '{1}')", 51.833, 4.753))
+        Dim objectKey = Key("TAB033", "FLD_ID = 'WEB-112'")
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.OpenObject(CStr(objectKey)))
+        Dim details = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm).ObjectDetailsCtrl1)
+        Try
+            ' The map of the location: the pin from Google's chart service cannot be had, the program's own marker stands.
+            _program.OnUi(main, Sub() details.ebPassPort.Groups("Location").Expanded = True)
+            Dim pin = _program.OnUi(main, Function() details.MapControl1.l.Overlays.SelectMany(Function(o) o.Markers).OfType(Of MapControl.GMapMarkerLabel).Single)
+            Assert.Equal(Galderia.SAM.Win.WinApp.My.Resources.marker.Size, _program.OnUi(main, Function() pin.Size))
+            ' Street View gives no photo here, in any direction; the screen stays usable.
+            _program.OnUi(main, Sub() details.btnShowStreetView.PerformClick())
+            _program.OnUi(main, Sub() details.utscStreetview.Tabs("Z").Selected = True)
+            Assert.Null(_program.OnUi(main, Function() details.UltraPictureBox2.Image))
+            Assert.True(_program.OnUi(main, Function() details.btnShowMap.Visible))
+        Finally
+            _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
+        End Try
     End Sub
 
 End Class
