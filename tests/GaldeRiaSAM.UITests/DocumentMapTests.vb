@@ -11,6 +11,7 @@ Imports GMap.NET.WindowsForms
 ''' </summary>
 <Collection("Programma")>
 Public Class DocumentMapTests
+    Implements IClassFixture(Of ProgramFixture)
 
     Private ReadOnly _program As ProgramFixture
     Private Shared _seeded As Boolean

@@ -3,6 +3,7 @@ Imports Galderia.SAM.Win.WinApp
 ''' <summary>Jobs 39-55: inspections of an object (V1 and V2), the batch forms, lists and reports.</summary>
 <Collection("Programma")>
 Public Class InspectionTests
+    Implements IClassFixture(Of ProgramFixture)
     Implements IDisposable
 
     Private ReadOnly _program As ProgramFixture
