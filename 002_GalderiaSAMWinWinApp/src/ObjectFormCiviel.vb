@@ -242,7 +242,7 @@ Public Class ObjectFormCiviel
 
     End Sub
 
-    Private Sub ObjectDetailsCivielCtrl1_DataChanged(Id As String)
+    Private Sub ObjectDetailsCivielCtrl1_DataChanged(Id As String) Handles ObjectDetailsCivielCtrl1.DataChanged
         ObjectId = Id
         loadTitle()
     End Sub

@@ -24,7 +24,8 @@ Public Class ObjectTests
             "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13002, 'I13-02', 'Put Kerkpad', 1, 13001, 13001, 13002, '1')",
             "INSERT INTO TAB017 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD019) VALUES (13001, 'P1', 'Pomp 1', 1, 13001)",
             "INSERT INTO TAB017 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD019) VALUES (13002, 'P2', 'Pomp 2', 1, 13001)",
-            "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLU003, FLU004, FLU006, FLU008) VALUES (13001, 'SK1', 'Schakelkast', 1, 'Elektra', '1', '2', 'Schakelkast')",
+            "INSERT INTO TBU026 (KEYID, FLD_OM, FLD_AD) VALUES (13001, 'Werktuigbouw', 1)",
+            "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLU003, FLU004, FLU006, FLU008, FLU012) VALUES (13001, 'SK1', 'Schakelkast', 1, 'Elektra', '1', '2', 'Schakelkast', 13001)",
             "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLU003, FLU006, FLU008) VALUES (13002, 'PP1', 'Pompmotor', 1, '1', '2', 'Pompmotor')",
             "INSERT INTO TBU008 (KEYID, FLD_OM, FLD_AD) VALUES (13001, 'Merk', 1)",
             "INSERT INTO TBU008 (KEYID, FLD_OM, FLD_AD) VALUES (13002, 'Vermogen', 1)",
@@ -402,11 +403,14 @@ Public Class ObjectTests
     Private Sub ChooseFile(ByVal path As String)
         Dim dialog As Form = Nothing
         For i = 1 To 100
-            dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.FullName.Contains("CommonDialog") AndAlso f.Visible)
-            If dialog IsNot Nothing Then Exit For
+            Try
+                dialog = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.FullName.Contains("CommonDialog") AndAlso f.Visible)
+                If dialog IsNot Nothing Then Exit For
+            Catch ex As InvalidOperationException
+            End Try
             Threading.Thread.Sleep(100)
         Next
-        Assert.True(dialog IsNot Nothing, String.Join(",", Application.OpenForms.Cast(Of Form).Select(Function(f) f.GetType.FullName)))
+        Assert.NotNull(dialog)
         _program.Press(dialog, Sub()
                                    Part(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible).Text = path
                                    Part(Of Button)(dialog, Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
@@ -567,5 +571,46 @@ Public Class ObjectTests
         run.WaitForExit()
         Return text
     End Function
+
+    ''' <summary>Version 2 (civil): the passport opens in ObjectFormCiviel; a field, a component title and a value
+    ''' are saved; a component is added to its group and deleted again.</summary>
+    <Fact>
+    Public Sub Version2PassportEditsAddsAndDeletesComponents()
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
+        Try
+            _program.OnUi(main, Sub()
+                                    If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13001") Then main.CloseObjectWindow("13001")
+                                    main.OpenObject("13001")
+                                End Sub)
+            Dim form = _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible))
+            Dim details = form.ObjectDetailsCivielCtrl1
+            Dim group = _program.OnUi(main, Function() details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Werktuigbouw"))
+            _program.OnUi(main, Sub()
+                                    Assert.Contains("I13-01", form.GetTitle)
+                                    details.btnChange.PerformClick()
+                                    Assert.True(details.IsEditMode)
+                                    details.txtDescription.Text = "Gemaal Dorpsstraat (civiel)"
+                                    Leave(details.txtDescription)
+                                    group.Expanded = True
+                                    Dim title = Part(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(group.Container, Function(t) t.Visible)
+                                    title.Text = "Hoofdkast"
+                                    Leave(title)
+                                    Part(Of Infragistics.Win.Misc.UltraButton)(group.Container, Function(b) b.Text = "+").PerformClick()
+                                End Sub)
+            Assert.Contains("I13-01 - Gemaal Dorpsstraat (civiel)", _program.OnUi(main, Function() form.GetTitle))
+            Assert.Equal("Hoofdkast", Field("SELECT FLU003 FROM TAB034 WHERE KEYID = 13001"))
+            Dim added = Field("SELECT MAX(KEYID) || '|' || COUNT(*) FROM TAB034 WHERE FLD001 = 13001 AND FLU004 = 13001 AND FLD009 IS NULL").Split("|"c)
+            Assert.Equal("2", added(1))
+            _program.OnUi(main, Sub()
+                                    Dim delete = group.Container.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).Last(Function(b) b.Text = "-")
+                                    delete.PerformClick()
+                                    details.btnChange.PerformClick()
+                                End Sub)
+            Assert.Equal("0", Field("SELECT COUNT(*) FROM TAB034 WHERE KEYID = " & added(0)))
+        Finally
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
+        End Try
+    End Sub
 
 End Class
