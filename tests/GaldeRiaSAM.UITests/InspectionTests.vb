@@ -493,4 +493,41 @@ Public Class InspectionTests
         End Try
     End Sub
 
+    ''' <summary>Job 49: a work order from a finding of a version 2 inspection, its description, and a photo with it.</summary>
+    <Fact>
+    Public Sub AddsAWorkOrderWithAPhotoToAFinding()
+        Main.SAMConfig.Version = 2
+        Try
+            Dim main = _program.MainWindow()
+            Dim control = _program.OnUi(main, Function()
+                                                  main.OpenObject("14003", 0, 14020)
+                                                  Return AllControls(CType(main.windowContainer.GetWindowObject("O14003"), Control)).OfType(Of ObjectInspectionCivielCtrl).First
+                                              End Function)
+            Dim tagged = Function(name As String) AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Tag IsNot Nothing AndAlso b.Tag.GetType.Name = name)
+            _program.OnUi(main, Sub()
+                                    control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Dak en gevel").Expanded = True
+                                    tagged("AddWOTag").PerformClick()
+                                End Sub)
+            Dim order = Value("SELECT MAX(KEYID) FROM TAB050 WHERE FLU001 = 14020 AND FLD089 = '14003'")
+            Assert.Equal("Inspectiebeschrijving|14003|3", Value("SELECT FLD_OM || '|' || FLD006 || '|' || FLD050 FROM TAB050 WHERE KEYID = " & order))
+            _program.OnUi(main, Sub()
+                                    Dim description = AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) t.Tag IsNot Nothing AndAlso t.Tag.GetType.Name = "TableFieldTag" AndAlso Equals(t.Value, "Inspectiebeschrijving"))
+                                    description.Value = "Dakgoot vervangen"
+                                    Leave(description)
+                                End Sub)
+            Assert.Equal("Dakgoot vervangen", Value("SELECT FLD_OM FROM TAB050 WHERE KEYID = " & order))
+            Dim photo = IO.Path.Combine(IO.Path.GetTempPath, "dakgoot14.jpg")
+            Using picture As New Drawing.Bitmap(40, 30)
+                picture.Save(photo, Drawing.Imaging.ImageFormat.Jpeg)
+            End Using
+            Dim add = _program.OnUi(main, Function() tagged("AddPicture2WOTag"))
+            _program.Press(main, Sub() add.PerformClick())
+            AnswerDialog(photo)
+            WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU007 = " & order) = "1")
+            WaitUntil(Function() Not _program.OnUi(main, Function() add.Visible))
+        Finally
+            Main.SAMConfig.Version = 1
+        End Try
+    End Sub
+
 End Class
