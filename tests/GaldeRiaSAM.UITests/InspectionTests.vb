@@ -32,7 +32,7 @@ Public Class InspectionTests
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14003, '014003', 'Voorjaar', 14001, '2022-03-01 00:00:00', '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14001, 14001, 14001), (14002, 14001, 14002)",
                                "INSERT INTO TBU005 (KEYID, FLU001, FLU004) VALUES (14001, 14001, 14001), (14002, 14002, 14001), (14003, 14001, 14002), (14004, 14002, 14002), (14005, 14001, 14003), (14006, 14002, 14003)",
-                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0)",
+                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0), (1, 2, 1, 'FRU018', 8191, 0)",
                                "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14003, 'I14-3', 'Civiel gemaal', 1, 14001, 14001, '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14003, 14003, 14002)",
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14020, '014020', 'Schouw', 14003, '2024-02-01 00:00:00', '1', 1)"}
@@ -459,9 +459,9 @@ Public Class InspectionTests
     ''' <summary>Job 48: inspections in version 2: a header field and a condition saved at once, new, switch, copy and close.</summary>
     <Fact>
     Public Sub WorksOnInspectionsInVersion2()
-        Main.SAMConfig.Version = 2
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
         Try
-            Dim main = _program.MainWindow()
             Dim control = _program.OnUi(main, Function()
                                                   main.OpenObject("14003")
                                                   Dim form = AllControls(main).OfType(Of ObjectFormCiviel).First(Function(f) f.Visible)
@@ -489,16 +489,16 @@ Public Class InspectionTests
             Assert.Contains("kan deze NIET meer gewijzigd worden", _program.AnswerMessage())
             WaitUntil(Function() Value("SELECT FLU003 FROM TBU004 WHERE KEYID = " & copy) = "2")
         Finally
-            Main.SAMConfig.Version = 1
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
         End Try
     End Sub
 
     ''' <summary>Job 49: a work order from a finding of a version 2 inspection, its description, and a photo with it.</summary>
     <Fact>
     Public Sub AddsAWorkOrderWithAPhotoToAFinding()
-        Main.SAMConfig.Version = 2
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
         Try
-            Dim main = _program.MainWindow()
             Dim control = _program.OnUi(main, Function()
                                                   main.OpenObject("14003", 0, 14020)
                                                   Return AllControls(CType(main.windowContainer.GetWindowObject("O14003"), Control)).OfType(Of ObjectInspectionCivielCtrl).First
@@ -526,7 +526,28 @@ Public Class InspectionTests
             WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU007 = " & order) = "1")
             WaitUntil(Function() Not _program.OnUi(main, Function() add.Visible))
         Finally
-            Main.SAMConfig.Version = 1
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
+        End Try
+    End Sub
+
+    ''' <summary>Job 48 (continued): in version 2 the inspection's description added to the standard descriptions.</summary>
+    <Fact>
+    Public Sub AddsAStandardDescriptionInVersion2()
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
+        Try
+            Dim control = _program.OnUi(main, Function()
+                                                  main.OpenObject("14003", 0, 14020)
+                                                  Return AllControls(CType(main.windowContainer.GetWindowObject("O14003"), Control)).OfType(Of ObjectInspectionCivielCtrl).First
+                                              End Function)
+            _program.OnUi(main, Sub()
+                                    control.txtDescription.Text = "Civiele jaarschouw 14"
+                                    control.cmdAddDesc.PerformClick()
+                                End Sub)
+            Assert.Equal("2", Value("SELECT FLU001 FROM TBU017 WHERE FLD_OM = 'Civiele jaarschouw 14'"))
+            Assert.Contains("Civiele jaarschouw 14", _program.OnUi(main, Function() CType(control.txtDescription.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("FLD_OM").ToString).ToList))
+        Finally
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
         End Try
     End Sub
 
