@@ -372,6 +372,7 @@ Public Class InspectionTests
         Dim form = OpenConfigurationTab(main, "GenerateInspections")
         Dim list = _program.OnUi(main, Function() AllControls(form).OfType(Of GenerateInspectionsCtrl).First)
         Check(main, list, 14001, 14002)
+        _program.OnUi(main, Sub() list.txtDescription.Text = "")
         _program.Press(main, Sub() list.btnAction.PerformClick())
         Assert.Contains("Omschrijving is verplicht", _program.AnswerMessage())
         _program.OnUi(main, Sub() list.txtDescription.Text = "Najaarsronde 14")
