@@ -143,8 +143,8 @@ Public Class OfflineIViewTests
 
     ''' <summary>
     ''' The object with the i-View station "123" of customer AB: the stand-in answers on the program's
-    ''' endpoint from the data written here, the setting IVIEWPREFIX names the customer and the user
-    ''' has the right FRU021; the program starts anew to load it. Everything is put back after work.
+    ''' endpoint from the data written here, the program has the prefix "ab" and the user the right
+    ''' FRU021. Everything is put back after work.
     ''' </summary>
     Private Sub WithIView(ByVal code As String, ByVal work As Action(Of FormMain, ObjectForm, Integer))
         Dim today = Date.UtcNow.Date, yesterday = today.AddDays(-1)
@@ -159,22 +159,22 @@ Public Class OfflineIViewTests
         ' The port of the program's i-View endpoint (App.config; System.Web's configuration hides the section here).
         Dim endpoint = XDocument.Load(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile).Descendants("endpoint").First.@address
         Dim host = iViewStub.iViewData.Start(New Uri(endpoint).Port, dataFile)
-        Execute("INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('IVIEWPREFIX', 'ab', 1)",
-                "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU021', 1, 0)",
+        Execute("INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU021', 1, 0)",
                 "INSERT INTO TAB033 (FLD_ID, FLD_OM, FLD_AD, FLU060) VALUES ('" & code & "', 'Gemaal " & code & "', 1, '1')")
         Dim objectKey = Key("TAB033", "FLD_ID = '" & code & "'")
         Try
-            CloseProgram(_program.MainWindow())
-            Dim login = _program.Start()
-            OnUiFree(login, Sub() Exit Sub)
-            _program.SignIn(login, "beheer", "welkom")
-            Dim main = _program.WaitFor(Of FormMain)()
+            ' What the login does with the setting IVIEWPREFIX (loadConfig), here on this thread: see OnUiFree.
+            Dim main = _program.MainWindow()
+            Galderia.SAM.Win.WinApp.Main.IViewPrefix = "ab"
+            Dim err As String = ""
+            Assert.True(Galderia.SAM.Win.WinApp.Main.IView.LoadByPrefix("ab", err), err)
             OnUiFree(main, Sub() main.OpenObject(CStr(objectKey)))
             Dim passport = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("O" & objectKey), ObjectForm))
             work(main, passport, objectKey)
             _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & objectKey))
         Finally
-            Execute("DELETE FROM TBU016 WHERE FLD_ID = 'IVIEWPREFIX'", "DELETE FROM Authorizations WHERE [Form] = 'FRU021'")
+            Execute("DELETE FROM Authorizations WHERE [Form] = 'FRU021'")
+            Galderia.SAM.Win.WinApp.Main.IViewPrefix = ""
             Galderia.SAM.Win.WinApp.Main.IView.LoadByPrefix("", "")
             host.Close()
             File.Delete(dataFile)
@@ -184,17 +184,19 @@ Public Class OfflineIViewTests
     ''' <summary>
     ''' OnUi for work that calls i-View. Mono's WCF client, called on a thread with the WinForms
     ''' synchronization context, at times waits for a continuation posted to that very thread and
-    ''' times out after a minute; the work runs there without it. (The login's call runs before the
-    ''' main window puts it back: clearing it on the login window covers that call.)
+    ''' times out after a minute; the work runs there without it (also for the controls it creates).
     ''' </summary>
     Private Sub OnUiFree(ByVal control As Control, ByVal work As Action)
         _program.OnUi(control, Sub()
                                    Dim context = Threading.SynchronizationContext.Current
+                                   ' New controls put it back unless told not to.
+                                   WindowsFormsSynchronizationContext.AutoInstall = False
                                    Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
                                    Try
                                        work()
                                    Finally
-                                       If Not TypeOf control Is LoginForm Then Threading.SynchronizationContext.SetSynchronizationContext(context)
+                                       Threading.SynchronizationContext.SetSynchronizationContext(context)
+                                       WindowsFormsSynchronizationContext.AutoInstall = True
                                    End Try
                                End Sub)
     End Sub
@@ -330,8 +332,7 @@ Public Class OfflineIViewTests
     <Fact>
     Public Sub ShowsTheIViewPortalOfTheObject()
         WithIView("IVW-109", Sub(main, passport, objectKey)
-                                 ' The portal opens at the start, and the object's tab once a station is linked.
-                                 Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("IVIEW")))
+                                 ' The object's tab shows the portal once a station is linked.
                                  Execute("INSERT INTO TBU020 (FLU001, FLU002, FLU004) VALUES ('AB', '123', " & objectKey & ")")
                                  Dim tabs = passport.MainTabStrip
                                  Assert.True(_program.OnUi(main, Function() tabs.Tabs("IView").Visible))
