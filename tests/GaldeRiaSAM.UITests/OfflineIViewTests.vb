@@ -221,8 +221,10 @@ Public Class OfflineIViewTests
         Dim list = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("L-OFFLINEINSPECTIONS"), ListCtrl))
         ClickCell(list, "OFL-105A", "CheckBox")
         ClickCell(list, "OFL-105B", "CheckBox")
+        ' An earlier offline file is there: the program asks before it is overwritten.
+        Registry.CurrentUser.CreateSubKey(OrgKey).SetValue("HasOfflineData", 2)
         _program.Press(main, Sub() list.btnAction.PerformClick())
-        If CInt(If(_savedRegistry("HasOfflineData"), 0)) = 2 Then Assert.Contains("overschreven", _program.AnswerMessage())
+        Assert.Contains("overschreven", _program.AnswerMessage())
         Assert.Contains("Er zijn 2 inspecties opgehaald voor offline gebruik", CloseProgress())
         _program.OnUi(main, Sub() main.windowContainer.CloseWindow("L-OFFLINEINSPECTIONS"))
 
