@@ -70,9 +70,6 @@ Public Module Main
 
         Dim settingsFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "GaldeRia SAM")
         Directory.CreateDirectory(settingsFolder)
-        ' A window shown with ShowDialog stays until disposed; left to the finalizer at exit it fails
-        ' where another window owned it.
-        login.Dispose()
         UserSettings = New XMLSettings(Path.Combine(settingsFolder, "UserSettings.xml"))
         MainPG = New ProgressForm
         MainForm = New FormMain
