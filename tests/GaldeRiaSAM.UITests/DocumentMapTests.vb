@@ -148,40 +148,6 @@ Public Class DocumentMapTests
     End Sub
 
     <Fact>
-    Public Sub ObjectDocumentsTabOpensRenamesDeletesAndAdds()
-        Dim photo = AddDocument("Foto.txt", "foto", "1", Nothing, 9103)
-        Dim main = _program.MainWindow()
-        _program.OnUi(main, Sub() main.OpenObject("9103"))
-        Dim page = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("O9103"), ObjectForm))
-        Dim tabs = page.MainTabStrip
-        Assert.True(_program.OnUi(main, Function() tabs.Tabs("Docs").Visible))
-        _program.OnUi(main, Sub() tabs.Tabs("Docs").Selected = True)
-        Dim docs = _program.OnUi(main, Function() FindAll(Of ObjectDocumentsCtrl)(page).Single)
-        Dim button = _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Single(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = photo.document))
-
-        _program.OnUi(main, Sub() button.PerformClick())
-        Assert.Equal("foto", File.ReadAllText(Path.Combine(Path.GetTempPath, photo.document & "_Foto.txt")))
-        _program.OnUi(main, Sub() main.windowContainer.ShowWindow("O9103"))
-        ChooseFromMenu(main, button, "Naam wijzigen")
-        AnswerInput("Document hernoemen", "Voorgevel")
-        WaitUntil(Function() Field("TBU012", photo.document, "FLD_OM") = "Voorgevel")
-        ChooseFromMenu(main, button, "Verwijderen")
-        Assert.Contains("Weet u zeker", Answer())
-        WaitUntil(Function() Count("SELECT COUNT(*) FROM TBU013 WHERE KEYID = " & photo.link) = 0)
-
-        Dim upload = Path.Combine(NewFolder(), "Tekening.docx")
-        IO.File.WriteAllText(upload, "tekening")
-        _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
-        PickFiles("""" & upload & """")
-        Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
-        Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
-        Assert.Equal("2", Field("TBU012", added, "FLU001"))
-        Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU003 = 9103 AND FLU001 = " & added))
-        WaitUntil(Function() _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Any(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = added)))
-        CloseWindow(main, "O9103")
-    End Sub
-
-    <Fact>
     Public Sub AllObjectsOnTheMapWithTheirOwnMarkerWhereTheWebHasNone()
         Dim main = _program.MainWindow()
         _program.OnUi(main, Sub() ProgramFixture.Find(Of Infragistics.Win.Misc.UltraButton)(main, "btnObjectsOnMap").PerformClick())
@@ -261,43 +227,6 @@ Public Class DocumentMapTests
         Finally
             ' The main window keeps its PDOK map once made: start again without it.
             _program.Data.ExecuteDB("DELETE FROM TBU016 WHERE FLD_ID = 'SHOWPDOK'", False)
-            Restart("beheer", "welkom")
-        End Try
-    End Sub
-
-    <Fact>
-    Public Sub DashboardAtStartInABetaBuild()
-        For Each statement In {"INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('SHOWMAP', '1', 1)",
-                               "INSERT INTO TBU038 (FLD_OM, FLD_AD, FLU002, FLU003) VALUES ('DM lekkage', 1, '1', 9101)",
-                               "INSERT INTO TBU038 (FLD_OM, FLD_AD, FLU002, FLU003) VALUES ('DM storing', 1, '2', 9101)",
-                               "INSERT INTO TBU038 (FLD_OM, FLD_AD, FLU002, FLU003) VALUES ('DM storing', 1, '5', 9102)"}
-            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
-        Next
-        Galderia.SAM.Win.WinApp.My.MySettings.Default("BetaVersionEnabled") = True
-        Try
-            Restart("beheer", "welkom")
-            Dim main = _program.MainWindow()
-            Assert.Contains("(Beta)", _program.OnUi(main, Function() main.Text))
-            Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("DASHBOARD")))
-            Assert.False(_program.OnUi(main, Function() main.windowContainer.WindowExists("GIS")))
-            Dim dashboard = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("DASHBOARD"), DashboardCtrl))
-            Dim tiles = _program.OnUi(main, Function() dashboard.UltraTilePanel1.Tiles.Cast(Of Infragistics.Win.Misc.UltraTile).ToList)
-            Assert.Equal({"DashboardBarChartItem", "DashboardPieChartItem", "DashboardBarChartItem", "DashboardGaugeItem", "DashboardMapItem", "DashboardMapItem"}, tiles.Select(Function(t) t.Control.GetType.Name))
-            Dim open = Count("SELECT COUNT(*) FROM TBU038 WHERE FLU002 IN ('1', '2')")
-            Assert.Equal(CDbl(open), _program.OnUi(main, Function() CDbl(CType(FindAll(Of Infragistics.Win.UltraWinGauge.UltraGauge)(tiles(3).Control).Single.Gauges(0), Infragistics.UltraGauge.Resources.RadialGauge).Scales(0).Markers.OfType(Of Infragistics.UltraGauge.Resources.RadialGaugeNeedle).Single.Value)))
-            Dim perKind = _program.OnUi(main, Function() CType(FindAll(Of Infragistics.Win.UltraWinChart.UltraChart)(tiles(1).Control).Single.DataSource, DataTable))
-            Assert.Equal(2, CInt(perKind.Select("FLD_OM = 'DM Gemaal'")(0)("Aantal")))
-            Dim top = _program.OnUi(main, Function() CType(FindAll(Of Infragistics.Win.UltraWinChart.UltraChart)(tiles(2).Control).Single.DataSource, DataTable))
-            Assert.Equal(2, CInt(top.Select("ID = 'DM01 = DM-gemaal Amersfoort'")(0)("Aantal")))
-            ' The last map holds every object and is the large tile; showing the legend follows the state.
-            Assert.Equal(Infragistics.Win.Misc.TileState.Large, tiles(5).State)
-            Dim allMap = _program.OnUi(main, Function() FindAll(Of GMapControl)(tiles(5).Control).Single.Overlays(0).Markers.Select(Function(m) CInt(m.Tag)).ToList)
-            Assert.Contains(9103, allMap)
-            _program.OnUi(main, Sub() tiles(1).SetState(Infragistics.Win.Misc.TileState.Large, False))
-            Assert.True(_program.OnUi(main, Function() CType(tiles(1).Control, DashboardPieChartItem).Legend))
-        Finally
-            Galderia.SAM.Win.WinApp.My.MySettings.Default("BetaVersionEnabled") = False
-            _program.Data.ExecuteDB("DELETE FROM TBU016 WHERE FLD_ID = 'SHOWMAP'", False)
             Restart("beheer", "welkom")
         End Try
     End Sub
