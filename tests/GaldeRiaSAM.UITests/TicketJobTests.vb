@@ -383,6 +383,7 @@ Public Class TicketJobTests
                                 End Sub)
             _program.Press(ctrl, Sub() ctrl.btnAction.PerformClick())
             CloseProgress()
+            WaitUntil(Function() jobs.All(Function(j) Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString = _jobState.ToString), "status")
             Assert.All(jobs, Sub(j) Assert.Equal(_jobState.ToString, Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString))
         Finally
             CloseWindows()
