@@ -6,7 +6,12 @@ export MONO_IOMAP=all
 dotnet build GaldeRiaSAM.sln -nologo -v q -clp:ErrorsOnly
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
 out=$(mktemp)
-run() { timeout 1200 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none | tee -a "$out"; return "${PIPESTATUS[0]}"; }
+# A run counts by its summary: Mono's X11 layer may crash while a process shuts down after its summary.
+run() {
+    local one; one=$(mktemp)
+    timeout 1200 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none | tee "$one" | tee -a "$out" >/dev/null
+    grep -aqE "Total: +[0-9]+, Errors: +0, Failed: +0" "$one"
+}
 set +e
 rc=0
 run tests/GaldeRiaSAM.Tests/bin/Debug/net48/GaldeRiaSAM.Tests.dll || rc=1
