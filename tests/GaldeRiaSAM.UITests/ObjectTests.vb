@@ -4,9 +4,11 @@ Imports Infragistics.Win.UltraWinTabControl
 ''' <summary>Jobs 17-38: the passport of an object (Version 1 ObjectForm, Version 2 ObjectFormCiviel).</summary>
 <Collection("Programma")>
 Public Class ObjectTests
+    Implements IDisposable
 
     Private ReadOnly _program As ProgramFixture
     Private Shared _seeded As Boolean
+    Private ReadOnly _dialogs As New List(Of Form)
 
     Public Sub New(ByVal program As ProgramFixture)
         _program = program
@@ -50,6 +52,29 @@ Public Class ObjectTests
         Next
         _seeded = True
     End Sub
+
+    ''' <summary>Closes the passports, maps and documents the test opened; the main window stays.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub()
+                                If main.windowContainer Is Nothing Then Exit Sub
+                                For Each prefix In {"O", "D", "F", "GIS"}
+                                    main.windowContainer.CloseWindows(prefix)
+                                Next
+                                ' The program leaves its dialogs to the garbage collector; closed for good here, they are
+                                ' not finalized when the test run ends.
+                                For Each dialog In _dialogs.Where(Function(d) Not d.IsDisposed)
+                                    dialog.Dispose()
+                                Next
+                            End Sub)
+    End Sub
+
+    ''' <summary>The dialog the program opens, kept to be closed for good after the test.</summary>
+    Private Function OpenedDialog(Of T As Form)() As T
+        Dim found = _program.WaitFor(Of T)()
+        _dialogs.Add(found)
+        Return found
+    End Function
 
     ''' <summary>The first control of a type within a screen, also where it was made in code.</summary>
     Private Shared Function Part(Of T As Control)(ByVal screen As Control, Optional ByVal match As Func(Of T, Boolean) = Nothing) As T
@@ -181,7 +206,7 @@ Public Class ObjectTests
                                  details.txtPostcode.Text = "9999ZZ"
                                  Leave(details.txtPostcode)
                              End Sub)
-        Dim check = _program.WaitFor(Of CheckPostcode)()
+        Dim check = OpenedDialog(Of CheckPostcode)()
         _program.OnUi(check, Sub() CType(check.AcceptButton, Button).PerformClick())
         Dim street = Field("SELECT KEYID FROM TAB008 WHERE FLD_OM = 'Nieuwe Weg'")
         Dim city = Field("SELECT KEYID FROM TAB023 WHERE FLD_OM = 'Nieuwdorp'")
@@ -202,7 +227,7 @@ Public Class ObjectTests
                                 details.btnEditStart.PerformClick()
                             End Sub)
         _program.Press(main, Sub() details.btnAddStraat.PerformClick())
-        Dim dialog = _program.WaitFor(Of ShowSubRecord)()
+        Dim dialog = OpenedDialog(Of ShowSubRecord)()
         _program.OnUi(dialog, Sub()
                                   Assert.Equal("Straat toevoegen", dialog.Text)
                                   dialog.txtKey.Value = "DRP"
@@ -327,7 +352,7 @@ Public Class ObjectTests
                             End Sub)
         Assert.Equal("15 kW", Field("SELECT FLU004 FROM TBU007 WHERE FLU001 = 13003 AND FLU002 = 13002"))
         _program.Press(main, Sub() details.btnPumpBRL.PerformClick())
-        Dim rename = _program.WaitFor(Of RenameBRLPump)()
+        Dim rename = OpenedDialog(Of RenameBRLPump)()
         _program.OnUi(rename, Sub()
                                   Assert.Equal("Pomp 2", rename.txtPumpName.Text)
                                   rename.txtBRLName.Value = "Hoofdpomp B"
@@ -342,7 +367,7 @@ Public Class ObjectTests
         Dim main = _program.MainWindow()
         Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
         _program.Press(main, Sub() details.btnAddRelation.PerformClick())
-        Dim dialog = _program.WaitFor(Of AddObjectRelation)()
+        Dim dialog = OpenedDialog(Of AddObjectRelation)()
         Soon(dialog, Function() CType(dialog.txtObject1, ComboBox).DataSource)
         _program.OnUi(dialog, Sub()
                                   Assert.Equal(13001, CInt(dialog.txtObject1.Value))
@@ -415,6 +440,7 @@ Public Class ObjectTests
                                    Part(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible).Text = path
                                    Part(Of Button)(dialog, Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()
                                End Sub)
+        _dialogs.Add(dialog)
     End Sub
 
     ''' <summary>A folder of this class's own files: the file dialogs list it quickly.</summary>
@@ -514,7 +540,7 @@ Public Class ObjectTests
                                 details.btnEditStart.PerformClick()
                             End Sub)
         _program.Press(main, Sub() details.btnMaps.PerformClick())
-        Dim pick = _program.WaitFor(Of FormConnect2Map)()
+        Dim pick = OpenedDialog(Of FormConnect2Map)()
         Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick))
         _program.OnUi(pick, Sub()
                                 GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
