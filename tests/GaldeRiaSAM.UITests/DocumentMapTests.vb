@@ -57,7 +57,7 @@ Public Class DocumentMapTests
         ' Save as.
         Dim target = Path.Combine(NewFolder(), "kopie.txt")
         ChooseFromMenu(main, openButton, "Opslaan als...")
-        PickFiles("""" & target & """")
+        PickFiles(target)
         WaitUntil(Function() File.Exists(target))
         Assert.Equal("algemeen", File.ReadAllText(target))
 
@@ -65,6 +65,7 @@ Public Class DocumentMapTests
         ChooseFromMenu(main, openButton, "Naam wijzigen")
         AnswerInput("Document hernoemen", "Jaarplan")
         WaitUntil(Function() Field("TBU012", open.document, "FLD_OM") = "Jaarplan")
+        Assert.Contains("Jaarplan", _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraLabel)(docs).Select(Function(l) l.Text).ToList))
         ChooseFromMenu(main, openButton, "Markeer als vertrouwlijk")
         WaitUntil(Function() _program.OnUi(main, Function() openButton.Text) = "* Openen")
         Assert.Equal("2", Field("TBU012", open.document, "FLU006"))
@@ -83,7 +84,7 @@ Public Class DocumentMapTests
         Dim upload = Path.Combine(NewFolder(), "Nieuw.pdf")
         IO.File.WriteAllText(upload, "%PDF-1.4")
         _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
-        PickFiles("""" & upload & """")
+        PickFiles(upload)
         Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
         Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU009 = '2' AND FLU003 IS NULL AND FLU001 = " & added))
@@ -127,7 +128,7 @@ Public Class DocumentMapTests
             End Using
             Dim before = Count("SELECT COUNT(*) FROM TBU013")
             _program.Press(main, Sub() button.PerformClick())
-            PickFiles(String.Format("""{0}"" ""{1}""", Path.Combine(folder, "Groot.bin"), Path.Combine(folder, "Handleiding.pdf")))
+            PickFiles(Path.Combine(folder, "Groot.bin"), Path.Combine(folder, "Handleiding.pdf"))
             Dim refused = Answer()
             Dim done = Answer()
             Assert.Contains("groter zijn dan 10MB", refused)
@@ -164,6 +165,7 @@ Public Class DocumentMapTests
         ChooseFromMenu(main, button, "Naam wijzigen")
         AnswerInput("Document hernoemen", "Voorgevel")
         WaitUntil(Function() Field("TBU012", photo.document, "FLD_OM") = "Voorgevel")
+        Assert.Equal("Voorgevel", _program.OnUi(main, Function() button.Text))
         ChooseFromMenu(main, button, "Verwijderen")
         Assert.Contains("Weet u zeker", Answer())
         WaitUntil(Function() Count("SELECT COUNT(*) FROM TBU013 WHERE KEYID = " & photo.link) = 0)
@@ -171,7 +173,7 @@ Public Class DocumentMapTests
         Dim upload = Path.Combine(NewFolder(), "Tekening.docx")
         IO.File.WriteAllText(upload, "tekening")
         _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
-        PickFiles("""" & upload & """")
+        PickFiles(upload)
         Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
         Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
         Assert.Equal("2", Field("TBU012", added, "FLU001"))
@@ -342,17 +344,22 @@ Public Class DocumentMapTests
         Return CType(GetType(FormMain).GetProperty("UltraToolbarsManager1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
     End Function
 
-    ''' <summary>Fills in the file dialog (Mono's own) and presses its Open or Save button.</summary>
-    Private Sub PickFiles(ByVal names As String)
+    ''' <summary>Chooses files in the file dialog (Mono's own) and closes it with OK, as its Open or Save button does.</summary>
+    Private Sub PickFiles(ParamArray ByVal names As String())
         Dim dialog As Form = Nothing
         WaitUntil(Function()
                       dialog = Application.OpenForms.Cast(Of Form).ToList.FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
                       Return dialog IsNot Nothing
                   End Function)
         Dim owner = dialog.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
-        Dim field = Function(n As String) CType(GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Control)
-        _program.OnUi(dialog, Sub() field("fileNameComboBox").Text = names)
-        _program.Press(dialog, Sub() CType(field("openSaveButton"), Button).PerformClick())
+        ' Mono's dialog reads its folder on a thread of its own, which fails when the window closes before it is done.
+        Thread.Sleep(1500)
+        _program.Press(dialog, Sub()
+                                   GetType(FileDialog).GetField("fileNames", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(owner, names)
+                                   ' As its buttons do: closing the window otherwise counts as Cancel.
+                                   GetType(FileDialog).GetField("disable_form_closed_event", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(owner, True)
+                                   dialog.DialogResult = DialogResult.OK
+                               End Sub)
     End Sub
 
     ''' <summary>Types an answer in the input box with that title and presses OK.</summary>
@@ -364,8 +371,10 @@ Public Class DocumentMapTests
             box = Application.OpenForms.Cast(Of Form).ToList.FirstOrDefault(Function(f) f.Text = title AndAlso f.Visible)
         Loop
         Assert.NotNull(box)
+        Dim ok = box.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK")
         _program.OnUi(box, Sub() box.Controls.OfType(Of TextBox).Single.Text = answer)
-        _program.Press(box, Sub() box.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick())
+        WaitUntil(Function() _program.OnUi(box, Function() ok.CanSelect))
+        _program.Press(box, Sub() ok.PerformClick())
     End Sub
 
     ''' <summary>Answers the message box and waits until it has gone, so that a next one is not taken for it.</summary>
