@@ -58,7 +58,7 @@ Public Class DocumentMapTests
         ' Save as.
         Dim target = Path.Combine(NewFolder(), "kopie.txt")
         ChooseFromMenu(main, openButton, "Opslaan als...")
-        PickFiles("""" & target & """")
+        PickFiles(target)
         WaitUntil(Function() File.Exists(target))
         Assert.Equal("algemeen", File.ReadAllText(target))
 
@@ -66,6 +66,7 @@ Public Class DocumentMapTests
         ChooseFromMenu(main, openButton, "Naam wijzigen")
         AnswerInput("Document hernoemen", "Jaarplan")
         WaitUntil(Function() Field("TBU012", open.document, "FLD_OM") = "Jaarplan")
+        Assert.Contains("Jaarplan", _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraLabel)(docs).Select(Function(l) l.Text).ToList))
         ChooseFromMenu(main, openButton, "Markeer als vertrouwlijk")
         WaitUntil(Function() _program.OnUi(main, Function() openButton.Text) = "* Openen")
         Assert.Equal("2", Field("TBU012", open.document, "FLU006"))
@@ -84,7 +85,7 @@ Public Class DocumentMapTests
         Dim upload = Path.Combine(NewFolder(), "Nieuw.pdf")
         IO.File.WriteAllText(upload, "%PDF-1.4")
         _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
-        PickFiles("""" & upload & """")
+        PickFiles(upload)
         Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
         Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU009 = '2' AND FLU003 IS NULL AND FLU001 = " & added))
@@ -128,7 +129,7 @@ Public Class DocumentMapTests
             End Using
             Dim before = Count("SELECT COUNT(*) FROM TBU013")
             _program.Press(main, Sub() button.PerformClick())
-            PickFiles(String.Format("""{0}"" ""{1}""", Path.Combine(folder, "Groot.bin"), Path.Combine(folder, "Handleiding.pdf")))
+            PickFiles(Path.Combine(folder, "Groot.bin"), Path.Combine(folder, "Handleiding.pdf"))
             Dim refused = Answer()
             Dim done = Answer()
             Assert.Contains("groter zijn dan 10MB", refused)
@@ -145,6 +146,41 @@ Public Class DocumentMapTests
             _program.Data.ExecuteDB("DELETE FROM TBU016 WHERE FLD_ID = 'VERSION'", False)
             Restart("beheer", "welkom")
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub ObjectDocumentsTabOpensRenamesDeletesAndAdds()
+        Dim photo = AddDocument("Foto.txt", "foto", "1", Nothing, 9103)
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.OpenObject("9103"))
+        Dim page = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("O9103"), ObjectForm))
+        Dim tabs = page.MainTabStrip
+        Assert.True(_program.OnUi(main, Function() tabs.Tabs("Docs").Visible))
+        _program.OnUi(main, Sub() tabs.Tabs("Docs").Selected = True)
+        Dim docs = _program.OnUi(main, Function() FindAll(Of ObjectDocumentsCtrl)(page).Single)
+        Dim button = _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Single(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = photo.document))
+
+        _program.OnUi(main, Sub() button.PerformClick())
+        Assert.Equal("foto", File.ReadAllText(Path.Combine(Path.GetTempPath, photo.document & "_Foto.txt")))
+        _program.OnUi(main, Sub() main.windowContainer.ShowWindow("O9103"))
+        ChooseFromMenu(main, button, "Naam wijzigen")
+        AnswerInput("Document hernoemen", "Voorgevel")
+        WaitUntil(Function() Field("TBU012", photo.document, "FLD_OM") = "Voorgevel")
+        Assert.Equal("Voorgevel", _program.OnUi(main, Function() button.Text))
+        ChooseFromMenu(main, button, "Verwijderen")
+        Assert.Contains("Weet u zeker", Answer())
+        WaitUntil(Function() Count("SELECT COUNT(*) FROM TBU013 WHERE KEYID = " & photo.link) = 0)
+
+        Dim upload = Path.Combine(NewFolder(), "Tekening.docx")
+        IO.File.WriteAllText(upload, "tekening")
+        _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
+        PickFiles(upload)
+        Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
+        Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
+        Assert.Equal("2", Field("TBU012", added, "FLU001"))
+        Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU003 = 9103 AND FLU001 = " & added))
+        WaitUntil(Function() _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Any(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = added)))
+        CloseWindow(main, "O9103")
     End Sub
 
     <Fact>
@@ -231,6 +267,43 @@ Public Class DocumentMapTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub DashboardAtStartInABetaBuild()
+        For Each statement In {"INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('SHOWMAP', '1', 1)",
+                               "INSERT INTO TBU038 (FLD_OM, FLD_AD, FLU002, FLU003) VALUES ('DM lekkage', 1, '1', 9101)",
+                               "INSERT INTO TBU038 (FLD_OM, FLD_AD, FLU002, FLU003) VALUES ('DM storing', 1, '2', 9101)",
+                               "INSERT INTO TBU038 (FLD_OM, FLD_AD, FLU002, FLU003) VALUES ('DM storing', 1, '5', 9102)"}
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+        Galderia.SAM.Win.WinApp.My.MySettings.Default("BetaVersionEnabled") = True
+        Try
+            Restart("beheer", "welkom")
+            Dim main = _program.MainWindow()
+            Assert.Contains("(Beta)", _program.OnUi(main, Function() main.Text))
+            Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("DASHBOARD")))
+            Assert.False(_program.OnUi(main, Function() main.windowContainer.WindowExists("GIS")))
+            Dim dashboard = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("DASHBOARD"), DashboardCtrl))
+            Dim tiles = _program.OnUi(main, Function() dashboard.UltraTilePanel1.Tiles.Cast(Of Infragistics.Win.Misc.UltraTile).ToList)
+            Assert.Equal({"DashboardBarChartItem", "DashboardPieChartItem", "DashboardBarChartItem", "DashboardGaugeItem", "DashboardMapItem", "DashboardMapItem"}, tiles.Select(Function(t) t.Control.GetType.Name))
+            Dim open = Count("SELECT COUNT(*) FROM TBU038 WHERE FLU002 IN ('1', '2')")
+            Assert.Equal(CDbl(open), _program.OnUi(main, Function() CDbl(CType(FindAll(Of Infragistics.Win.UltraWinGauge.UltraGauge)(tiles(3).Control).Single.Gauges(0), Infragistics.UltraGauge.Resources.RadialGauge).Scales(0).Markers.OfType(Of Infragistics.UltraGauge.Resources.RadialGaugeNeedle).Single.Value)))
+            Dim perKind = _program.OnUi(main, Function() CType(FindAll(Of Infragistics.Win.UltraWinChart.UltraChart)(tiles(1).Control).Single.DataSource, DataTable))
+            Assert.Equal(2, CInt(perKind.Select("FLD_OM = 'DM Gemaal'")(0)("Aantal")))
+            Dim top = _program.OnUi(main, Function() CType(FindAll(Of Infragistics.Win.UltraWinChart.UltraChart)(tiles(2).Control).Single.DataSource, DataTable))
+            Assert.Equal(2, CInt(top.Select("ID = 'DM01 = DM-gemaal Amersfoort'")(0)("Aantal")))
+            ' The last map holds every object and is the large tile; showing the legend follows the state.
+            Assert.Equal(Infragistics.Win.Misc.TileState.Large, tiles(5).State)
+            Dim allMap = _program.OnUi(main, Function() FindAll(Of GMapControl)(tiles(5).Control).Single.Overlays(0).Markers.Select(Function(m) CInt(m.Tag)).ToList)
+            Assert.Contains(9103, allMap)
+            _program.OnUi(main, Sub() tiles(1).SetState(Infragistics.Win.Misc.TileState.Large, False))
+            Assert.True(_program.OnUi(main, Function() CType(tiles(1).Control, DashboardPieChartItem).Legend))
+        Finally
+            Galderia.SAM.Win.WinApp.My.MySettings.Default("BetaVersionEnabled") = False
+            _program.Data.ExecuteDB("DELETE FROM TBU016 WHERE FLD_ID = 'SHOWMAP'", False)
+            Restart("beheer", "welkom")
+        End Try
+    End Sub
+
     ' ---- helpers ----
 
     ''' <summary>A document uploaded as the program does and linked in TBU013 (general when obj is Nothing).</summary>
@@ -272,17 +345,22 @@ Public Class DocumentMapTests
         Return CType(GetType(FormMain).GetProperty("UltraToolbarsManager1", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(main), Infragistics.Win.UltraWinToolbars.UltraToolbarsManager)
     End Function
 
-    ''' <summary>Fills in the file dialog (Mono's own) and presses its Open or Save button.</summary>
-    Private Sub PickFiles(ByVal names As String)
+    ''' <summary>Chooses files in the file dialog (Mono's own) and closes it with OK, as its Open or Save button does.</summary>
+    Private Sub PickFiles(ParamArray ByVal names As String())
         Dim dialog As Form = Nothing
         WaitUntil(Function()
                       dialog = Application.OpenForms.Cast(Of Form).ToList.FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
                       Return dialog IsNot Nothing
                   End Function)
         Dim owner = dialog.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
-        Dim field = Function(n As String) CType(GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(owner), Control)
-        _program.OnUi(dialog, Sub() field("fileNameComboBox").Text = names)
-        _program.Press(dialog, Sub() CType(field("openSaveButton"), Button).PerformClick())
+        ' Mono's dialog reads its folder on a thread of its own, which fails when the window closes before it is done.
+        Thread.Sleep(1500)
+        _program.Press(dialog, Sub()
+                                   GetType(FileDialog).GetField("fileNames", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(owner, names)
+                                   ' As its buttons do: closing the window otherwise counts as Cancel.
+                                   GetType(FileDialog).GetField("disable_form_closed_event", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(owner, True)
+                                   dialog.DialogResult = DialogResult.OK
+                               End Sub)
     End Sub
 
     ''' <summary>Types an answer in the input box with that title and presses OK.</summary>
@@ -294,8 +372,10 @@ Public Class DocumentMapTests
             box = Application.OpenForms.Cast(Of Form).ToList.FirstOrDefault(Function(f) f.Text = title AndAlso f.Visible)
         Loop
         Assert.NotNull(box)
+        Dim ok = box.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK")
         _program.OnUi(box, Sub() box.Controls.OfType(Of TextBox).Single.Text = answer)
-        _program.Press(box, Sub() box.Controls.OfType(Of Button).Single(Function(b) b.Text = "OK").PerformClick())
+        WaitUntil(Function() _program.OnUi(box, Function() ok.CanSelect))
+        _program.Press(box, Sub() ok.PerformClick())
     End Sub
 
     ''' <summary>Answers the message box and waits until it has gone, so that a next one is not taken for it.</summary>
