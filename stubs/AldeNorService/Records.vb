@@ -36,6 +36,10 @@ Partial Public Class Session
             For Each c As DataColumn In data.Columns
                 If has(c.ColumnName) AndAlso Not c.ColumnName.Equals("KEYID", StringComparison.OrdinalIgnoreCase) Then values(c.ColumnName) = row(c)
             Next
+            ' The server's record rule of personnel: the name (FLD_OM, read-only on the screen) is made of the
+            ' first, middle and last name.
+            Dim name = String.Join(" ", {"FLD001", "FLD010", "FLD012"}.Where(Function(f) values.ContainsKey(f)).Select(Function(f) values(f).ToString.Trim).Where(Function(s) s.Length > 0))
+            If table.Equals("TAB031", StringComparison.OrdinalIgnoreCase) AndAlso name.Length > 0 Then values("FLD_OM") = name
             Dim key = If(data.Columns.Contains("KEYID") AndAlso Not IsDBNull(row("KEYID")), CLng(row("KEYID")), 0L)
             If key = 0 Then
                 If has("GUID") Then values("GUID") = Guid.NewGuid.ToString

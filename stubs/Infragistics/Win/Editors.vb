@@ -81,7 +81,8 @@ Namespace Infragistics.Win.UltraWinEditors
         End Function
     End Module
 
-    ' A text box whose Value is the text, or the DBNull/Nothing it was given while the text stays empty.
+    ' A text box whose Value is the text, or Nothing while the text is empty (the screens check a required
+    ' field with "Value Is Nothing", also after setting it to DBNull).
     Public Class UltraTextEditor
         Inherits TextBox
         Implements ISupportInitialize
@@ -99,6 +100,7 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Property Value As Object
             Get
+                If Text.Length = 0 Then Return Nothing
                 Return _value
             End Get
             Set(value As Object)
@@ -367,8 +369,9 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Event AfterCheckStateChanged As EventHandler
 
-        Protected Overrides Sub OnCheckStateChanged(e As EventArgs)
-            MyBase.OnCheckStateChanged(e)
+        ' Also when the program sets Checked: Mono's CheckBox raises CheckStateChanged for clicks only.
+        Protected Overrides Sub OnCheckedChanged(e As EventArgs)
+            MyBase.OnCheckedChanged(e)
             RaiseEvent AfterCheckStateChanged(Me, e)
         End Sub
 
