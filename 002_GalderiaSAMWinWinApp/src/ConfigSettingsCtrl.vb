@@ -96,7 +96,7 @@ Public Class ConfigSettingsCtrl
                 Select Case row("FLD_ID")
                     Case "INDEXATIE"
                         Dim indexPercent As String = row("FLD_OM")
-                        If Microsoft.VisualBasic.IsNumeric(indexPercent) Then
+                        If IsNumeric(indexPercent) Then
                             numIndexatie.Value = indexPercent.ToDouble
                         Else
                             numIndexatie.Value = 0

@@ -6,6 +6,7 @@ Imports Infragistics.Win.UltraWinEditors
 ''' (member of "Configuration") works them.</summary>
 <Collection("Programma")>
 Public Class ConfigTests
+    Implements IClassFixture(Of ProgramFixture)
 
     Private ReadOnly _program As ProgramFixture
 

@@ -89,9 +89,9 @@ Public Module StringExtensions
     ''' <remarks></remarks>
     <Extension()> _
     Public Function IsNumeric(ByVal s As String) As Boolean
-        ' This is the same Long check as IsLong, so it accepts exactly what IsLong accepts.
-        Dim i As Long
-        Return Long.TryParse(s, i)
+        ' Decimals and signs in the current culture, as ToDouble reads them; no exponent.
+        Dim d As Decimal
+        Return Decimal.TryParse(s, NumberStyles.Number, CultureInfo.CurrentCulture, d)
     End Function
 
     ''' <summary>

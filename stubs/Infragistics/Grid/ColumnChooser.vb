@@ -1,6 +1,5 @@
 ' Stand-in for the column chooser of the Infragistics grid (Infragistics.Win.UltraWinGrid), not
 ' available here: a form with a checked list of a band's columns; unchecking hides a column.
-' Issue 10 finishes the grid's behaviour where something is left.
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Class ColumnChooserDialog

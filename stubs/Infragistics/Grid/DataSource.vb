@@ -1,6 +1,5 @@
 ' Stand-in for the Infragistics UltraDataSource (Infragistics.Win.UltraWinDataSource), not available
-' here: columns and rows kept in a DataTable, which grids and combos bind through IListSource. Issue 10
-' finishes its behaviour where something is left.
+' here: columns and rows kept in a DataTable, which grids and combos bind through IListSource.
 Namespace Infragistics.Win.UltraWinDataSource
 
     Public Class UltraDataSource

@@ -1,5 +1,5 @@
 ' Stand-in for the enumerations of the Infragistics grid (Infragistics.Win.UltraWinGrid), not available
-' here. Issue 10 finishes the grid's behaviour where something is left.
+' here.
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Enum Activation

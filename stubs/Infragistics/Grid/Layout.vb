@@ -1,7 +1,6 @@
 ' Stand-in for the layout object model of the Infragistics grid (Infragistics.Win.UltraWinGrid: layout,
-' override, bands, columns, headers, summaries), not available here. The settings are kept and the
-' grid and combo apply those that they can show; issue 10 finishes the grid's behaviour where
-' something is left.
+' override, bands, columns, headers, summaries), not available here. The settings are kept and the grid
+' and combo apply those that they can show.
 Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>The layout of a grid or combo: bands, defaults (Override), group-by box and value lists.</summary>

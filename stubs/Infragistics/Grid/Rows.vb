@@ -1,6 +1,6 @@
 ' Stand-in for the rows, cells and summary values of the Infragistics grid
-' (Infragistics.Win.UltraWinGrid), not available here: data rows over the bound list, group-by rows,
-' the filter row and summary values. Issue 10 finishes the grid's behaviour where something is left.
+' (Infragistics.Win.UltraWinGrid), not available here: data rows over the bound list, group-by rows, the
+' filter row and summary values.
 Namespace Infragistics.Win.UltraWinGrid
 
     ''' <summary>A row of the grid: a data row over an item of the bound list, or (in the subclasses) a group-by or filter row.</summary>

@@ -1,8 +1,7 @@
 ' Stand-in for the Infragistics UltraCombo (Infragistics.Win.UltraWinGrid), not available here: a text
 ' box with a drop-down list of the bound rows (DataTable, DataView, UltraDataSource or a list of
 ' objects) showing the visible columns; ValueMember / DisplayMember, Value, Text, SelectedRow,
-' LimitToList with ItemNotInList, BeforeDropDown and ValueChanged. Issue 10 finishes its behaviour
-' where something is left.
+' LimitToList with ItemNotInList, BeforeDropDown and ValueChanged.
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraCombo

@@ -1,9 +1,8 @@
-' Stand-in for the Infragistics UltraGrid (Infragistics.Win.UltraWinGrid), not available here, built
-' on a DataGridView: the bound rows with the columns' captions, widths, formats, value lists and
-' hidden state; the active row and the row and cell events; sorting on a header click; filtering
-' through the filter row or the header menu; grouping through the header menu with the group-by
-' box; the sum footer and the group rows' summaries; row colours. Issue 10 finishes the grid's
-' behaviour where something is left.
+' Stand-in for the Infragistics UltraGrid (Infragistics.Win.UltraWinGrid), not available here, built on
+' a DataGridView: the bound rows with the columns' captions, widths, formats, value lists and hidden
+' state; the active row and the row and cell events; sorting on a header click; filtering through the
+' filter row or the header menu; grouping through the header menu with the group-by box; the sum footer
+' and the group rows' summaries; row colours.
 Namespace Infragistics.Win.UltraWinGrid
 
     Public Class UltraGrid

@@ -1,7 +1,6 @@
 ' Stand-in for the shared base of the Infragistics grid and combo (Infragistics.Win.UltraWinGrid), not
 ' available here: binds a DataTable, DataView, DataSet (+DataMember), UltraDataSource or list of
-' objects, and builds the row tree with sorting, grouping, filtering and summaries. Issue 10
-' finishes the grid's behaviour where something is left.
+' objects, and builds the row tree with sorting, grouping, filtering and summaries.
 Namespace Infragistics.Win.UltraWinGrid
 
     Public MustInherit Class UltraGridBase

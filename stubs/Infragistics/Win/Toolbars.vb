@@ -1,6 +1,6 @@
 ' Stand-in for Infragistics.Win.UltraWinToolbars (not available here), built on Windows Forms ToolStrip,
 ' ContextMenuStrip and TabControl. The whole used surface compiles; the ribbon, toolbars and popup menus
-' are shown in a plain form. Issue 11 finishes the toolbars' behaviour.
+' are shown in a plain form: ribbon tabs as tab pages, groups as tool strips, popup menus as context menus.
 Imports Infragistics.Win
 
 Namespace Infragistics.Win.UltraWinToolbars
