@@ -331,4 +331,37 @@ Public Class MainWindowTests
         _program.OnUi(main, Sub() main.windowContainer.CloseWindows(False))
     End Sub
 
+    ''' <summary>Job 8: the style libraries next to the program are listed for user 12 only, and one is loaded from the navigator.</summary>
+    <Fact>
+    Public Sub StyleLibrariesAreListedForTheStyleUserOnly()
+        Dim folder = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "StyleLibraries")
+        Directory.CreateDirectory(folder)
+        File.WriteAllText(IO.Path.Combine(folder, "Blauw.isl"), "<styleLibrary />")
+        File.WriteAllText(IO.Path.Combine(folder, "Groen.isl"), "<styleLibrary />")
+        If Not Exists("SELECT [Key] FROM Users WHERE [Key] = 12") Then
+            Assert.True(_program.Data.ExecuteDB("INSERT INTO Users ([Key], Name, Description, [Type], Password) VALUES (12, 'stijl', 'Stijl Beheer', 1, 'kleur')", False))
+            Assert.True(_program.Data.ExecuteDB("INSERT INTO Authorizations (Admin, UserRole, [Application], Granted, Denied) VALUES (1, 12, 1, 1, 0)", False))
+        End If
+        Try
+            CloseMain(_program.MainWindow())
+            _program.SignIn(_program.Start(), "stijl", "kleur")
+            Dim main = _program.WaitFor(Of FormMain)()
+            Dim styles = _program.OnUi(main, Function() Navigator(main).Groups("AppStyling"))
+            Assert.True(_program.OnUi(main, Function() styles.Visible))
+            Assert.Equal({"Blauw.isl", "EditAppStyle", "Groen.isl"}, _program.OnUi(main, Function() styles.Items.Cast(Of UltraExplorerBarItem).Select(Function(i) i.Key).OrderBy(Function(k) k).ToArray))
+            _program.OnUi(main, Sub()
+                                    styles.Expanded = True
+                                    Navigator(main).PerformLayout()
+                                    Dim link = Navigator(main).Controls.OfType(Of FlowLayoutPanel).SelectMany(Function(p) p.Controls.OfType(Of LinkLabel)).Single(Function(l) l.Text = "Groen.isl")
+                                    GetType(LinkLabel).GetMethod("OnLinkClicked", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+                                End Sub)
+            CloseMain(main)
+            main = _program.MainWindow()
+            Assert.False(_program.OnUi(main, Function() Navigator(main).Groups.Exists("AppStyling")))
+        Finally
+            CloseMain(_program.MainWindow())
+            Directory.Delete(folder, True)
+        End Try
+    End Sub
+
 End Class
