@@ -93,14 +93,8 @@ Public Class ConfigTests
                                      End Function)
     End Function
 
-    Private Function Rows(ByVal sql As String) As DataTable
-        Dim dt As DataTable = Nothing
-        Assert.True(_program.Data.GetDataDB(dt, sql, "X"), sql)
-        Return dt
-    End Function
-
     Private Function KeyOf(ByVal table As String, ByVal description As String) As Integer
-        Return CInt(Rows(String.Format("SELECT KEYID FROM {0} WHERE FLD_OM = '{1}'", table, description)).Rows(0)(0))
+        Return CInt(_program.Rows(String.Format("SELECT KEYID FROM {0} WHERE FLD_OM = '{1}'", table, description)).Rows(0)(0))
     End Function
 
     Private Sub Execute(ByVal ParamArray statements() As String)
@@ -150,7 +144,7 @@ Public Class ConfigTests
         Type(settings, "txtNameSupplier", "Onderaannemer")
         Click(settings, "btnSave")
         Assert.Equal("Onderaannemer", Main.GetAdminInfo("NAMESUPPLIER", "Leverancier"))
-        Assert.Equal(1, Rows("SELECT KEYID FROM TBU016 WHERE FLD_ID = 'NAMESUPPLIER'").Rows.Count)
+        Assert.Equal(1, _program.Rows("SELECT KEYID FROM TBU016 WHERE FLD_ID = 'NAMESUPPLIER'").Rows.Count)
         CloseGroup(1)
         ' Opened again, the screen shows what was saved.
         config = OpenGroup(1)
@@ -186,7 +180,7 @@ Public Class ConfigTests
         ChooseRow(personel, "ListPersonel", dijk)
         Type(personel, "txtEmail", "karel@cfgdijk.example")
         Click(personel, "btnSave")
-        Dim row = Rows("SELECT FLD012, FLD017, FLD011, FLD_AD FROM TAB031 WHERE KEYID = " & dijk).Rows(0)
+        Dim row = _program.Rows("SELECT FLD012, FLD017, FLD011, FLD_AD FROM TAB031 WHERE KEYID = " & dijk).Rows(0)
         Assert.Equal({"Cfgdijk", "karel@cfgdijk.example", CStr(monteur), "1"}, row.ItemArray.Select(Function(v) v.ToString))
         CloseGroup(1)
     End Sub
@@ -210,10 +204,10 @@ Public Class ConfigTests
         Assert.DoesNotContain(kept, ListKeys(merge, "ListPersonel"))
         _program.OnUi(merge, Sub() merge.ListPersonel.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = old).Cells("CheckBox").Value = True)
         _program.OnUi(merge, Sub() merge.Ok.PerformClick())
-        Assert.Equal(0, Rows("SELECT KEYID FROM TAB031 WHERE KEYID = " & old).Rows.Count)
-        Assert.Equal({kept.ToString, "Mergje Nieuw"}, Rows("SELECT FLD017, FLD003 FROM TAB050 WHERE FLD_OM = 'Cfg storing'").Rows(0).ItemArray.Select(Function(v) v.ToString))
-        Assert.Equal({kept.ToString, kept.ToString, "Mergje Nieuw"}, Rows("SELECT FLU004, FLU005, FLU023 FROM TBU038 WHERE FLD_OM = 'Cfg uren'").Rows(0).ItemArray.Select(Function(v) v.ToString))
-        Assert.Equal({kept.ToString, "Mergje Nieuw", ""}, Rows("SELECT FLU006, FLU004, FLU005 FROM TBU004 WHERE FLD_OM = 'Cfg inspectie'").Rows(0).ItemArray.Select(Function(v) v.ToString))
+        Assert.Equal(0, _program.Rows("SELECT KEYID FROM TAB031 WHERE KEYID = " & old).Rows.Count)
+        Assert.Equal({kept.ToString, "Mergje Nieuw"}, _program.Rows("SELECT FLD017, FLD003 FROM TAB050 WHERE FLD_OM = 'Cfg storing'").Rows(0).ItemArray.Select(Function(v) v.ToString))
+        Assert.Equal({kept.ToString, kept.ToString, "Mergje Nieuw"}, _program.Rows("SELECT FLU004, FLU005, FLU023 FROM TBU038 WHERE FLD_OM = 'Cfg uren'").Rows(0).ItemArray.Select(Function(v) v.ToString))
+        Assert.Equal({kept.ToString, "Mergje Nieuw", ""}, _program.Rows("SELECT FLU006, FLU004, FLU005 FROM TBU004 WHERE FLD_OM = 'Cfg inspectie'").Rows(0).ItemArray.Select(Function(v) v.ToString))
         Assert.DoesNotContain(old, ListKeys(personel, "ListPersonel"))
         CloseGroup(1)
     End Sub
@@ -244,18 +238,18 @@ Public Class ConfigTests
                                 End Sub)
         Click(supplier, "btnSave")
         Dim putten = KeyOf("TAB022", "Cfg Putten BV")
-        Dim row = Rows("SELECT FLU001, FLU005, FLU006, FLU002 FROM TAB022 WHERE KEYID = " & putten).Rows(0)
+        Dim row = _program.Rows("SELECT FLU001, FLU005, FLU006, FLU002 FROM TAB022 WHERE KEYID = " & putten).Rows(0)
         Assert.Equal({"77", "3", "2"}, row.ItemArray.Take(3).Select(Function(v) v.ToString))
         Assert.Contains(CStr(KeyOf("TBU043", "Cfg open")), row("FLU002").ToString)
         Assert.DoesNotContain(CStr(klaar), row("FLU002").ToString)
-        Assert.Equal({gemaal}, Rows("SELECT FLU002 FROM TBU028 WHERE FLU001 = " & putten).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
+        Assert.Equal({gemaal}, _program.Rows("SELECT FLU002 FROM TBU028 WHERE FLU001 = " & putten).Rows.Cast(Of DataRow).Select(Function(r) CInt(r(0))))
         ' Chosen again, the supplier shows what was saved.
         ChooseRow(supplier, "ListSupplier", putten)
         Assert.Equal(CheckState.Checked, _program.OnUi(supplier, Function() supplier.lvObjectSoort.Items(CStr(gemaal)).CheckState))
         Assert.Equal(CheckState.Unchecked, _program.OnUi(supplier, Function() supplier.lvJobStates.Items(CStr(klaar)).CheckState))
         Assert.Equal("3", _program.OnUi(supplier, Function() CStr(supplier.cmbFilterJobs.Value)))
         Assert.Contains("Leverancier wordt verwijderd.", ClickForMessage(supplier, "btnDelete"))
-        Assert.Equal(0, Rows("SELECT KEYID FROM TAB022 WHERE KEYID = " & putten).Rows.Count)
+        Assert.Equal(0, _program.Rows("SELECT KEYID FROM TAB022 WHERE KEYID = " & putten).Rows.Count)
         Assert.DoesNotContain(putten, ListKeys(supplier, "ListSupplier"))
         CloseGroup(1)
         Execute("DELETE FROM TBU016 WHERE FLD_ID = 'EXTERNALSERVICEMODULE'")
@@ -281,20 +275,20 @@ Public Class ConfigTests
                                  users.chkJobView.Checked = True
                                  users.chkJobAddDocument.Checked = True
                              End Sub)
-        Assert.Equal("3/0", String.Join("/", Rows("SELECT Granted, Denied FROM Authorizations WHERE UserRole = 610 AND Form = 'FRA033'").Rows(0).ItemArray))
-        Assert.Equal("65/0", String.Join("/", Rows("SELECT Granted, Denied FROM Authorizations WHERE UserRole = 610 AND Form = 'FRA057'").Rows(0).ItemArray))
-        Dim audit = Rows("SELECT FLD_OM, FLU002, FLU004, FLD_AD FROM TBU047 ORDER BY KEYID DESC").Rows(0)
+        Assert.Equal("3/0", String.Join("/", _program.Rows("SELECT Granted, Denied FROM Authorizations WHERE UserRole = 610 AND Form = 'FRA033'").Rows(0).ItemArray))
+        Assert.Equal("65/0", String.Join("/", _program.Rows("SELECT Granted, Denied FROM Authorizations WHERE UserRole = 610 AND Form = 'FRA057'").Rows(0).ItemArray))
+        Dim audit = _program.Rows("SELECT FLD_OM, FLU002, FLU004, FLD_AD FROM TBU047 ORDER BY KEYID DESC").Rows(0)
         Assert.Equal({"Auth changed User: 610  Form: FRA057 granted: 65 -- denied: 0", "Bea Beheer", "99", "1"}, audit.ItemArray.Select(Function(v) v.ToString))
         ' Taking the view right away takes edit with it, and is stored as denied.
         _program.OnUi(users, Sub() users.chkPassportView.Checked = False)
         Assert.False(_program.OnUi(users, Function() users.chkPassportEdit.Checked))
-        Assert.Equal("0/3", String.Join("/", Rows("SELECT Granted, Denied FROM Authorizations WHERE UserRole = 610 AND Form = 'FRA033'").Rows(0).ItemArray))
+        Assert.Equal("0/3", String.Join("/", _program.Rows("SELECT Granted, Denied FROM Authorizations WHERE UserRole = 610 AND Form = 'FRA033'").Rows(0).ItemArray))
         Type(users, "txtDescription", "")
         Assert.Contains("Omschrijving is een verplicht veld.", ClickForMessage(users, "btnSave"))
         Type(users, "txtDescription", "Monteur buitendienst")
         _program.OnUi(users, Sub() users.chkIsMemberOfConfiguration.Checked = True)
         Click(users, "btnSave")
-        Assert.Equal("Monteur buitendienst", Rows("SELECT Description FROM Users WHERE [Key] = 610").Rows(0)(0).ToString)
+        Assert.Equal("Monteur buitendienst", _program.Rows("SELECT Description FROM Users WHERE [Key] = 610").Rows(0)(0).ToString)
         Assert.True(Main.IsMemberOf("Configuration", 610))
         CloseGroup(1)
         Execute("DELETE FROM UserRole WHERE [User] = 610")
@@ -322,7 +316,7 @@ Public Class ConfigTests
         ChooseRow(screen, "ListData", secondKey)
         Assert.Equal(second, _program.OnUi(screen, Function() ProgramFixture.Find(Of UltraTextEditor)(screen, "txtDescription").Text))
         Assert.Contains(deleteQuestion, ClickForMessage(screen, "btnDelete"))
-        Assert.Equal({first & " (gewijzigd)"}, Rows(String.Format("SELECT FLD_OM FROM {0} WHERE KEYID IN ({1}, {2})", table, firstKey, secondKey)).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        Assert.Equal({first & " (gewijzigd)"}, _program.Rows(String.Format("SELECT FLD_OM FROM {0} WHERE KEYID IN ({1}, {2})", table, firstKey, secondKey)).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
         Assert.DoesNotContain(secondKey, ListKeys(screen, "ListData"))
         CloseGroup(group)
     End Sub
@@ -372,7 +366,7 @@ Public Class ConfigTests
             _program.OnUi(condition, Sub() condition.txtCorrection.Value = If(entry = "Cfg slecht", 2, 1))
             Click(condition, "btnSave")
         Next
-        Assert.Equal({"Cfg redelijk:1", "Cfg slecht:2"}, Rows("SELECT FLD_OM || ':' || FLU001 FROM TAB052 WHERE FLD_OM LIKE 'Cfg %' ORDER BY KEYID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        Assert.Equal({"Cfg redelijk:1", "Cfg slecht:2"}, _program.Rows("SELECT FLD_OM || ':' || FLU001 FROM TAB052 WHERE FLD_OM LIKE 'Cfg %' ORDER BY KEYID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
         CloseGroup(6)
     End Sub
 
@@ -391,13 +385,13 @@ Public Class ConfigTests
         Click(inspections, "btnNew")
         Type(inspections, "txtDescription", "Cfg pomp trilt")
         Click(inspections, "btnSave")
-        Assert.Equal({"Cfg put stinkt:1", "Cfg deksel los:1", "Cfg pomp trilt:2"}, Rows("SELECT FLD_OM || ':' || FLU001 FROM TBU017 WHERE FLD_OM LIKE 'Cfg %' ORDER BY KEYID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
+        Assert.Equal({"Cfg put stinkt:1", "Cfg deksel los:1", "Cfg pomp trilt:2"}, _program.Rows("SELECT FLD_OM || ':' || FLU001 FROM TBU017 WHERE FLD_OM LIKE 'Cfg %' ORDER BY KEYID").Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
         Assert.Equal({KeyOf("TBU017", "Cfg pomp trilt")}, ListKeys(inspections, "ListDescription").Where(Function(k) k >= KeyOf("TBU017", "Cfg put stinkt")))
         Dim loose = KeyOf("TBU017", "Cfg deksel los")
         OpenGroup(4)
         ChooseRow(tickets, "ListDescription", loose)
         Assert.Contains("Omschrijving wordt verwijderd.", ClickForMessage(tickets, "btnDelete"))
-        Assert.Equal(0, Rows("SELECT KEYID FROM TBU017 WHERE KEYID = " & loose).Rows.Count)
+        Assert.Equal(0, _program.Rows("SELECT KEYID FROM TBU017 WHERE KEYID = " & loose).Rows.Count)
         CloseGroup(3)
         CloseGroup(4)
     End Sub
@@ -429,7 +423,7 @@ Public Class ConfigTests
         _program.OnUi(dialog, Sub() Descendants(dialog).OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = file)
         _program.Press(dialog, Sub() Descendants(dialog).OfType(Of Button).First(Function(b) b.Text.Replace("&", "") = "Open").PerformClick())
         Assert.Equal("Er zijn 1 bestand(en) geupload.", Answer(settings))
-        Assert.Equal(IO.Path.GetFileName(file), IO.Path.GetFileName(Rows("SELECT FLU003 FROM TBU012 ORDER BY KEYID DESC").Rows(0)(0).ToString.Replace("\", "/")))
+        Assert.Equal(IO.Path.GetFileName(file), IO.Path.GetFileName(_program.Rows("SELECT FLU003 FROM TBU012 ORDER BY KEYID DESC").Rows(0)(0).ToString.Replace("\", "/")))
         ' The program leaves the file dialog to the garbage collector, whose clean-up of it fails under Mono.
         _program.OnUi(settings, Sub() dialog.Dispose())
         CloseGroup(1)

@@ -50,12 +50,6 @@ Public Class OfflineIViewTests
         Return CInt(row("KEYID"))
     End Function
 
-    Private Function Value(ByVal sql As String) As Object
-        Dim row As DataRow = Nothing
-        Assert.True(_program.Data.GetDataDB(row, sql, "X"), sql)
-        Return row(0)
-    End Function
-
     Private Sub Execute(ByVal ParamArray statements As String())
         For Each statement In statements
             Assert.True(_program.Data.ExecuteDB(statement, False), statement)
@@ -275,7 +269,7 @@ Public Class OfflineIViewTests
             Dim remarks = DirectCast(xml.SelectSingleNode("inspections/inspection[fields/field[@name='id']='" & inspection & "']/fields/field[@name='remarks']"), XmlElement)
             Assert.Equal("Pomp 2 maakt lawaai", remarks.InnerText)
             Assert.Equal("1", remarks.GetAttribute("changed"))
-            Assert.True(IsDBNull(Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & inspection)), "offline blijft de database zoals hij was")
+            Assert.True(IsDBNull(_program.Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & inspection)), "offline blijft de database zoals hij was")
         Finally
             CloseProgram(main)
         End Try
@@ -301,9 +295,9 @@ Public Class OfflineIViewTests
         Dim main = _program.MainWindow()
         ClickManagement(main, main.btnSaveOfflineData)
         Assert.Contains("Er zijn 1 inspecties opgeslagen", CloseProgress())
-        Assert.Equal("Vlotter vervangen", Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & changed))
-        Assert.True(IsDBNull(Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & untouched)))
-        Assert.Equal("1234", Value("SELECT FLD_OM FROM TBU025 WHERE FLU003 = 'KWH1' AND FLU005 = '" & changed & "'").ToString)
+        Assert.Equal("Vlotter vervangen", _program.Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & changed))
+        Assert.True(IsDBNull(_program.Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & untouched)))
+        Assert.Equal("1234", _program.Value("SELECT FLD_OM FROM TBU025 WHERE FLU003 = 'KWH1' AND FLU005 = '" & changed & "'").ToString)
         ' The file is kept.
         xml.Load(offlineFile)
         Assert.Equal(2, xml.SelectNodes("inspections/inspection").Count)
@@ -324,8 +318,8 @@ Public Class OfflineIViewTests
         _program.Press(main, Sub() list.btnAction.PerformClick())
         Assert.Contains("Er zijn 2 offline inspecties hersteld", CloseProgress())
         For Each inspection In {first, second}
-            Assert.Equal("1", Value("SELECT FLU003 FROM TBU004 WHERE KEYID = " & inspection))
-            Assert.True(IsDBNull(Value("SELECT FLU002 FROM TBU004 WHERE KEYID = " & inspection)))
+            Assert.Equal("1", _program.Value("SELECT FLU003 FROM TBU004 WHERE KEYID = " & inspection))
+            Assert.True(IsDBNull(_program.Value("SELECT FLU002 FROM TBU004 WHERE KEYID = " & inspection)))
         Next
         ' The list shows what is still offline: with nothing left, "no records" instead of the grid.
         Assert.True(_program.OnUi(main, Function() Not list.UltraGrid1.Visible OrElse Not FindAll(Of DataGridView)(list).First.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "OFL-108A"))))
@@ -355,15 +349,15 @@ Public Class OfflineIViewTests
                                  ' Link the station: both stations of customer AB are offered.
                                  Assert.Equal(2, _program.OnUi(main, Function() DirectCast(page.cmbIViewStation.DataSource, Infragistics.Win.UltraWinDataSource.UltraDataSource).Rows.Count))
                                  OnUiFree(main, Sub() page.cmbIViewStation.Value = "123")
-                                 Assert.Equal("123", Value("SELECT FLU002 FROM TBU020 WHERE FLU003 IS NULL AND FLU004 = " & objectKey))
+                                 Assert.Equal("123", _program.Value("SELECT FLU002 FROM TBU020 WHERE FLU003 IS NULL AND FLU004 = " & objectKey))
                                  ' The station's sensors with their live values; link the level sensor.
                                  OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
                                  SelectRow(page.ListCtrl1, "Niveau")
                                  Assert.Equal("1.25", _program.OnUi(main, Function() CStr(page.txtValue.Value)))
                                  OnUiFree(main, Sub() page.btnSave.PerformClick())
                                  Dim sensor = Key("TBU020", "FLU003 = '2' AND FLU004 = " & objectKey)
-                                 Assert.Equal("3", Value("SELECT FLU006 FROM TBU020 WHERE KEYID = " & sensor))
-                                 Assert.Equal("Niveau", Value("SELECT FLD_OM FROM TBU020 WHERE KEYID = " & sensor))
+                                 Assert.Equal("3", _program.Value("SELECT FLU006 FROM TBU020 WHERE KEYID = " & sensor))
+                                 Assert.Equal("Niveau", _program.Value("SELECT FLD_OM FROM TBU020 WHERE KEYID = " & sensor))
                                  ' Back to the linked sensors: the history since yesterday comes from i-View.
                                  OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
                                  SelectRow(page.ListCtrl1, "Niveau")
@@ -375,7 +369,7 @@ Public Class OfflineIViewTests
                                  Dim history As DataTable = Nothing
                                  Assert.True(_program.Data.GetDataDB(history, "SELECT FLU003 FROM TBU023 WHERE FLU001 = " & sensor & " ORDER BY FLU002", "X"))
                                  Assert.Equal({1.2D, 150D}, history.Rows.Cast(Of DataRow).Select(Function(r) CDec(r(0))).ToArray)
-                                 Assert.False(IsDBNull(Value("SELECT FLU010 FROM TBU020 WHERE KEYID = " & sensor)))
+                                 Assert.False(IsDBNull(_program.Value("SELECT FLU010 FROM TBU020 WHERE KEYID = " & sensor)))
                              End Sub)
     End Sub
 
@@ -403,7 +397,7 @@ Public Class OfflineIViewTests
             Assert.Equal(2, _program.OnUi(main, Function() DirectCast(page.cmbAquaViewStation.DataSource, DataTable).Select("FLU001 IN ('S111', 'S112')").Length))
             _program.OnUi(main, Sub() page.cmbAquaViewStation.Value = station)
             _program.OnUi(main, Sub() page.btnConnectAquaView.PerformClick())
-            Assert.Equal(objectKey, CInt(Value("SELECT FLU003 FROM TBU029 WHERE KEYID = " & station)))
+            Assert.Equal(objectKey, CInt(_program.Value("SELECT FLU003 FROM TBU029 WHERE KEYID = " & station)))
             Assert.Equal(station, _program.OnUi(main, Function() CInt(page.cmbAquaViewStation.Value)))
             Dim alarms = FindAll(Of DataGridView)(page.ListCtrl1).First
             Assert.True(_program.OnUi(main, Function() alarms.Rows.Cast(Of DataGridViewRow).Any(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) CStr(c.FormattedValue) = "Hoog niveau put"))))
@@ -417,7 +411,7 @@ Public Class OfflineIViewTests
                                     page.txtDescription.Value = "Put loopt over"
                                 End Sub)
             _program.OnUi(main, Sub() page.btnAddCode.PerformClick())
-            Assert.Equal("Put loopt over", Value("SELECT FLD_OM FROM TBU032 WHERE FLU003 = " & objectKey & " AND FLU001 = " & Key("TBU031", "FLD_ID = 'HW111'")))
+            Assert.Equal("Put loopt over", _program.Value("SELECT FLD_OM FROM TBU032 WHERE FLU003 = " & objectKey & " AND FLU001 = " & Key("TBU031", "FLD_ID = 'HW111'")))
             ' The code now applies to the object, so it is no longer offered; the other is.
             _program.OnUi(main, Sub() page.cmbAlarmCodes.ToggleDropdown())
             Dim offered = _program.OnUi(main, Function() DirectCast(page.cmbAlarmCodes.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) CStr(r("FLD_OM"))).ToList)

@@ -45,6 +45,20 @@ Public Class ProgramFixture
         Next
     End Sub
 
+    ''' <summary>The rows of a query on the data stand-in.</summary>
+    Public Function Rows(ByVal sql As String) As DataTable
+        Dim dt As DataTable = Nothing
+        Assert.True(Data.GetDataDB(dt, sql, "X"), sql)
+        Return dt
+    End Function
+
+    ''' <summary>The first value of a query on the data stand-in.</summary>
+    Public Function Value(ByVal sql As String) As Object
+        Dim row As DataRow = Nothing
+        Assert.True(Data.GetDataDB(row, sql, "X"), sql)
+        Return row(0)
+    End Function
+
     ''' <summary>Starts the program and gives its login window.</summary>
     Public Function Start() As LoginForm
         _ui = New Thread(Sub() Main.Main())

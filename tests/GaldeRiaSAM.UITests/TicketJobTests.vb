@@ -48,12 +48,12 @@ Public Class TicketJobTests
         Next
         _object = Key("TAB033", "T15-01")
         _object2 = Key("TAB033", "T15-02")
-        _pump = CInt(Value("SELECT KEYID FROM TAB017 WHERE FLD_ID = 'P1' AND FLD019 = " & _object))
+        _pump = CInt(_program.Value("SELECT KEYID FROM TAB017 WHERE FLD_ID = 'P1' AND FLD019 = " & _object))
         _cause = Key("TAB029", "T15")
         _solution = Key("TAB041", "T15")
         _person = Key("TAB031", "T15")
         _supplier = Key("TAB022", "T15")
-        _jobState = CInt(Value("SELECT KEYID FROM TBU043 WHERE FLD_OM = 'T15 in uitvoering'"))
+        _jobState = CInt(_program.Value("SELECT KEYID FROM TBU043 WHERE FLD_OM = 'T15 in uitvoering'"))
         ' Settings and rights are read once per session: the running program forgets what it read before.
         Main.Cache.ClearWithTag("TBU016")
         Main.Cache.ClearWithTag("TAB031")
@@ -62,19 +62,7 @@ Public Class TicketJobTests
     End Sub
 
     Private Function Key(ByVal table As String, ByVal code As String) As Integer
-        Return CInt(Value(String.Format("SELECT KEYID FROM {0} WHERE FLD_ID = '{1}'", table, code)))
-    End Function
-
-    Private Function Value(ByVal sql As String) As Object
-        Dim row As DataRow = Nothing
-        Assert.True(_program.Data.GetDataDB(row, sql, "X"), sql)
-        Return row(0)
-    End Function
-
-    Private Function Rows(ByVal sql As String) As DataTable
-        Dim dt As DataTable = Nothing
-        Assert.True(_program.Data.GetDataDB(dt, sql, "X"), sql)
-        Return dt
+        Return CInt(_program.Value(String.Format("SELECT KEYID FROM {0} WHERE FLD_ID = '{1}'", table, code)))
     End Function
 
     ''' <summary>Opens the object as the navigator does and selects one of its tabs.</summary>
@@ -154,7 +142,7 @@ Public Class TicketJobTests
         Dim main = _program.MainWindow()
         Assert.True(_program.Data.ExecuteDB(String.Format("INSERT INTO TBU015 (FLD_OM, FLD_AD, FLU001, FLU002, FLU003, FLU007, FLU012) VALUES ('{0}', 1, '{1}', {2}, {3}, '1', {4})",
                                                           title, kind, If(sql.StartsWith("vw"), "'" & sql & "'", "NULL"), If(sql.StartsWith("vw"), "NULL", "'" & sql.Replace("'", "''") & "'"), If(options Is Nothing, "NULL", "'" & options & "'")), False))
-        Dim id = CInt(Value("SELECT KEYID FROM TBU015 WHERE FLD_OM = '" & title & "'"))
+        Dim id = CInt(_program.Value("SELECT KEYID FROM TBU015 WHERE FLD_OM = '" & title & "'"))
         _program.OnUi(main, Sub() GetType(FormMain).GetMethod("openList", NonPublic).Invoke(main, {id}))
         Return _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("L" & id).Tag, T))
     End Function
@@ -173,8 +161,8 @@ Public Class TicketJobTests
     ''' <summary>The object's ticket or job with this description, once it is saved.</summary>
     Private Function Saved(ByVal table As String, ByVal description As String, ByVal columns As String) As DataRow
         Dim sql = String.Format("SELECT {2} FROM {0} WHERE FLD_OM = '{1}'", table, description, columns)
-        WaitUntil(Function() Rows(sql).Rows.Count > 0, description)
-        Return Rows(sql).Rows(0)
+        WaitUntil(Function() _program.Rows(sql).Rows.Count > 0, description)
+        Return _program.Rows(sql).Rows(0)
     End Function
 
     <Fact>
@@ -193,8 +181,8 @@ Public Class TicketJobTests
                                     ctrl.cmbPersonel.Value = _person
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
-            WaitUntil(Function() Rows("SELECT KEYID FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'").Rows.Count = 1, "melding opgeslagen")
-            Dim ticket = Rows(String.Format("SELECT KEYID, FLU003, FLU028, FLU029, FLU004 FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'")).Rows(0)
+            WaitUntil(Function() _program.Rows("SELECT KEYID FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'").Rows.Count = 1, "melding opgeslagen")
+            Dim ticket = _program.Rows(String.Format("SELECT KEYID, FLU003, FLU028, FLU029, FLU004 FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'")).Rows(0)
             Assert.Equal({_object, _cause, _solution, _person}, {CInt(ticket("FLU003")), CInt(ticket("FLU028")), CInt(ticket("FLU029")), CInt(ticket("FLU004"))})
             WaitUntil(Function() _program.OnUi(ctrl, Function() ctrl.ListTickets.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) CInt(r.Cells(0).Value) = CInt(ticket("KEYID")))), "lijst")
             ' Editing the saved ticket writes the same row.
@@ -202,8 +190,8 @@ Public Class TicketJobTests
                                     ctrl.txtRemark.Value = "Na de storm"
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
-            WaitUntil(Function() Value("SELECT IFNULL(FLU010, '') FROM TBU038 WHERE KEYID = " & CInt(ticket("KEYID"))).ToString = "Na de storm", "melding gewijzigd")
-            Assert.Equal(1, Rows("SELECT KEYID FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'").Rows.Count)
+            WaitUntil(Function() _program.Value("SELECT IFNULL(FLU010, '') FROM TBU038 WHERE KEYID = " & CInt(ticket("KEYID"))).ToString = "Na de storm", "melding gewijzigd")
+            Assert.Equal(1, _program.Rows("SELECT KEYID FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'").Rows.Count)
         Finally
             CloseWindows()
         End Try
@@ -221,7 +209,7 @@ Public Class TicketJobTests
             _program.Press(ctrl, Sub() ctrl.btnAddDocument.PerformClick())
             AnswerFileDialog(file)
             Assert.Contains("Er zijn 1 bestand(en) geupload.", _program.AnswerMessage())
-            Dim link = Rows("SELECT KEYID, FLU001 FROM TBU013 WHERE FLU008 = " & ticket).Rows.Cast(Of DataRow).Single
+            Dim link = _program.Rows("SELECT KEYID, FLU001 FROM TBU013 WHERE FLU008 = " & ticket).Rows.Cast(Of DataRow).Single
             ' The document shows as a button of the ticket; a click opens it in the program.
             Dim button = _program.OnUi(ctrl, Function() ctrl.UltraExplorerBar1.Groups(7).Container.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).Single(Function(b) b.Tag.ToString = link("FLU001").ToString))
             _program.OnUi(ctrl, Sub()
@@ -232,7 +220,7 @@ Public Class TicketJobTests
             Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & link("FLU001").ToString)))
             _program.Press(ctrl, Sub() button.ContextMenu.MenuItems(0).PerformClick())
             Assert.Contains("Weet u zeker", _program.AnswerMessage())
-            WaitUntil(Function() Rows("SELECT KEYID FROM TBU013 WHERE FLU008 = " & ticket).Rows.Count = 0, "document verwijderd")
+            WaitUntil(Function() _program.Rows("SELECT KEYID FROM TBU013 WHERE FLU008 = " & ticket).Rows.Count = 0, "document verwijderd")
             Assert.False(_program.OnUi(ctrl, Function() button.Visible))  ' the button of the deleted document is gone
         Finally
             CloseWindows()
@@ -291,8 +279,8 @@ Public Class TicketJobTests
                                     ctrl.txtRemarks.Value = "Ook de pakking"
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
-            WaitUntil(Function() Value("SELECT IFNULL(FLD025, '') FROM TAB050 WHERE KEYID = " & CInt(job("KEYID"))).ToString = "Ook de pakking", "actie gewijzigd")
-            Assert.Equal(1, Rows("SELECT KEYID FROM TAB050 WHERE FLD_OM = 'Filter vervangen T15'").Rows.Count)
+            WaitUntil(Function() _program.Value("SELECT IFNULL(FLD025, '') FROM TAB050 WHERE KEYID = " & CInt(job("KEYID"))).ToString = "Ook de pakking", "actie gewijzigd")
+            Assert.Equal(1, _program.Rows("SELECT KEYID FROM TAB050 WHERE FLD_OM = 'Filter vervangen T15'").Rows.Count)
         Finally
             CloseWindows()
         End Try
@@ -309,11 +297,11 @@ Public Class TicketJobTests
             _program.Press(ctrl, Sub() ctrl.btnAddDocument.PerformClick())
             AnswerFileDialog(file)
             Assert.Contains("Er zijn 1 bestand(en) geupload.", _program.AnswerMessage())
-            Assert.Equal(1, Rows("SELECT KEYID FROM TBU013 WHERE FLU002 = '2' AND FLU007 = " & job).Rows.Count)
+            Assert.Equal(1, _program.Rows("SELECT KEYID FROM TBU013 WHERE FLU002 = '2' AND FLU007 = " & job).Rows.Count)
             Dim button = _program.OnUi(ctrl, Function() ctrl.UltraExplorerBar1.Groups(3).Container.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).Single(Function(b) b.Visible))
             _program.Press(ctrl, Sub() button.ContextMenu.MenuItems(0).PerformClick())
             Assert.Contains("Weet u zeker", _program.AnswerMessage())
-            WaitUntil(Function() Rows("SELECT KEYID FROM TBU013 WHERE FLU007 = " & job).Rows.Count = 0, "document verwijderd")
+            WaitUntil(Function() _program.Rows("SELECT KEYID FROM TBU013 WHERE FLU007 = " & job).Rows.Count = 0, "document verwijderd")
         Finally
             CloseWindows()
         End Try
@@ -356,7 +344,7 @@ Public Class TicketJobTests
             _program.OnUi(ctrl, Sub() ctrl.txtDescription.Text = "Jaarlijkse schouw T15")
             _program.Press(ctrl, Sub() ctrl.btnAction.PerformClick())
             CloseProgress()
-            Dim jobs = Rows("SELECT FLD006, FLU006 FROM TAB050 WHERE FLD_OM = 'Jaarlijkse schouw T15' ORDER BY FLD006")
+            Dim jobs = _program.Rows("SELECT FLD006, FLU006 FROM TAB050 WHERE FLD_OM = 'Jaarlijkse schouw T15' ORDER BY FLD006")
             Assert.Equal({_object.ToString, _object2.ToString}, jobs.Rows.Cast(Of DataRow).Select(Function(r) r("FLD006").ToString).ToArray)
             Assert.All(jobs.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(_jobState.ToString, r("FLU006").ToString))
         Finally
@@ -383,8 +371,8 @@ Public Class TicketJobTests
                                 End Sub)
             _program.Press(ctrl, Sub() ctrl.btnAction.PerformClick())
             CloseProgress()
-            WaitUntil(Function() jobs.All(Function(j) Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString = _jobState.ToString), "status")
-            Assert.All(jobs, Sub(j) Assert.Equal(_jobState.ToString, Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString))
+            WaitUntil(Function() jobs.All(Function(j) _program.Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString = _jobState.ToString), "status")
+            Assert.All(jobs, Sub(j) Assert.Equal(_jobState.ToString, _program.Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString))
         Finally
             CloseWindows()
         End Try
@@ -444,7 +432,7 @@ Public Class TicketJobTests
                                     ctrl.txtCosts.Value = 1250D
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
-            Dim line = Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15-2'").Rows(0)
+            Dim line = _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15-2'").Rows(0)
             Assert.Equal({"3", "1250", Date.Now.Year.ToString}, {line("FLU009").ToString, line("FLU006").ToString, line("FLU007").ToString})
             Assert.Equal(1250, _program.OnUi(ctrl, Function() CInt(ctrl.ListObjectOHPCtrl1.UltraGrid1.Rows(0).Cells("€Kosten").Value)))
         Finally
@@ -502,8 +490,8 @@ Public Class TicketJobTests
                                     Validate(editors.Last)
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
-            WaitUntil(Function() Rows("SELECT KEYID FROM TBU025 WHERE FLU006 = " & ticket).Rows.Count = 2, "meterstanden")
-            Dim readings = Rows("SELECT FLU003, FLD_OM, IFNULL(FLU002, 0) AS Pomp FROM TBU025 WHERE FLU006 = " & ticket & " ORDER BY KEYID")
+            WaitUntil(Function() _program.Rows("SELECT KEYID FROM TBU025 WHERE FLU006 = " & ticket).Rows.Count = 2, "meterstanden")
+            Dim readings = _program.Rows("SELECT FLU003, FLD_OM, IFNULL(FLU002, 0) AS Pomp FROM TBU025 WHERE FLU006 = " & ticket & " ORDER BY KEYID")
             Assert.Equal({"KWH1 1234 0", "PST 17 " & _pump}, readings.Rows.Cast(Of DataRow).Select(Function(r) String.Format("{0} {1} {2}", r(0), r(1), r(2))).ToArray)
         Finally
             CloseWindows()
@@ -566,7 +554,7 @@ Public Class TicketJobTests
                                     ctrl.cmdAddDesc.PerformClick()
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
-            Assert.Equal("1", Value("SELECT FLU001 FROM TBU017 WHERE FLD_OM = 'Kademuur herstellen T15'").ToString)
+            Assert.Equal("1", _program.Value("SELECT FLU001 FROM TBU017 WHERE FLD_OM = 'Kademuur herstellen T15'").ToString)
             Dim job = Saved("TAB050", "Kademuur herstellen T15", "FLD006, FLD050, FLD003")
             Assert.Equal({_object2.ToString, "3", "Mees Monteur"}, {job("FLD006").ToString, job("FLD050").ToString, job("FLD003").ToString})
         Finally
