@@ -197,6 +197,8 @@ Public Class ListTests
     ''' <summary>Job 98: select all and the action button of a list with selection boxes (the offline inspections).</summary>
     <Fact>
     Public Sub SelectAllCountsTheRowsAndTheActionButtonGivesTheTickedKeys()
+        ' No offline file is waiting, so taking the inspections offline asks nothing.
+        BelmeDex.Shared.Library.Registry.Functions.WriteCU("Software\GaldeRia systems\SAM\WinApp\test", "HasOfflineData", 0)
         Dim main = _program.MainWindow()
         Dim navigator = ProgramFixture.Find(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)(main, "NavigatorBar")
         _program.OnUi(main, Sub()
