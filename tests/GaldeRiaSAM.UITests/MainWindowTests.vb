@@ -66,13 +66,9 @@ Public Class MainWindowTests
 
     ''' <summary>Waits for a message box and presses its last button (Annuleren / Nee).</summary>
     Private Sub Refuse()
-        Dim until = Date.Now.AddSeconds(30)
-        Dim box As Form = Nothing
-        Do While box Is Nothing AndAlso Date.Now < until
-            Threading.Thread.Sleep(100)
-            box = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "MessageBoxForm" AndAlso f.IsHandleCreated)
-        Loop
-        _program.OnUi(box, Sub() box.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).Last.PerformClick())
+        Dim box As Form = _program.WaitFor(Of Form)(30, Function(f) f.GetType.Name = "MessageBoxForm")
+        _program.Press(box, Sub() box.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).Last.PerformClick())
+        _program.WaitClosed(box)
     End Sub
 
     Private Shared Function Navigator(ByVal main As FormMain) As UltraExplorerBar

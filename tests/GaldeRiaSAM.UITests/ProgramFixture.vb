@@ -103,13 +103,22 @@ Public Class ProgramFixture
                       text = box.Text & ": " & CStr(box.GetType.GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
                   End Sub)
         Press(box, Sub() box.Controls.OfType(Of Button).OrderBy(Function(b) b.Left).First.PerformClick())
+        WaitClosed(box)
         Return text
     End Function
 
-    Private Function WaitFor(Of T As Form)(ByVal seconds As Integer, ByVal match As Func(Of Form, Boolean)) As Form
+    ''' <summary>Waits until a window that was answered is gone, so that the next question is not taken for it.</summary>
+    Public Sub WaitClosed(ByVal window As Form)
+        Dim until = Date.Now.AddSeconds(30)
+        Do While Not window.IsDisposed AndAlso window.Visible AndAlso Date.Now < until
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    Public Function WaitFor(Of T As Form)(ByVal seconds As Integer, ByVal match As Func(Of Form, Boolean)) As Form
         Dim until = Date.Now.AddSeconds(seconds)
         Do
-            Dim found = OpenForms.FirstOrDefault(Function(f) match(f) AndAlso f.IsHandleCreated)
+            Dim found = OpenForms.FirstOrDefault(Function(f) match(f) AndAlso f.IsHandleCreated AndAlso f.Visible)
             If found IsNot Nothing Then Return found
             Thread.Sleep(100)
         Loop While Date.Now < until
