@@ -33,7 +33,7 @@ Public Class InspectionTests
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003) VALUES (14003, '014003', 'Voorjaar', 14001, '2022-03-01 00:00:00', '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14001, 14001, 14001), (14002, 14001, 14002)",
                                "INSERT INTO TBU005 (KEYID, FLU001, FLU004) VALUES (14001, 14001, 14001), (14002, 14002, 14001), (14003, 14001, 14002), (14004, 14002, 14002), (14005, 14001, 14003), (14006, 14002, 14003)",
-                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0), (1, 2, 1, 'FRU018', 8191, 0)",
+                               "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) VALUES (1, 2, 1, 'FRU026', 8191, 0), (1, 2, 1, 'FRU018', 8191, 0), (1, 2, 1, 'FRA031', 8191, 0)",
                                "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14003, 'I14-3', 'Civiel gemaal', 1, 14001, 14001, '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14003, 14003, 14002)",
                                "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14020, '014020', 'Schouw', 14003, '2024-02-01 00:00:00', '1', 1)"}
@@ -495,62 +495,125 @@ Public Class InspectionTests
         End Try
     End Sub
 
-    ''' <summary>Job 49: a work order from a finding of a version 2 inspection, its description, and a photo with it.</summary>
-    <Fact>
-    Public Sub AddsAWorkOrderWithAPhotoToAFinding()
+    ''' <summary>Runs the work in version 2 on inspection 14020 of object 14003, opened in the object's window; version 1 again after.</summary>
+    Private Sub OnVersion2Inspection(ByVal work As Action(Of FormMain, ObjectInspectionCivielCtrl))
         Dim main = _program.MainWindow()
         Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
         Try
-            Dim control = _program.OnUi(main, Function()
-                                                  main.OpenObject("14003", 0, 14020)
-                                                  Return AllControls(CType(main.windowContainer.GetWindowObject("O14003"), Control)).OfType(Of ObjectInspectionCivielCtrl).First
-                                              End Function)
-            Dim tagged = Function(name As String) AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Tag IsNot Nothing AndAlso b.Tag.GetType.Name = name)
-            _program.OnUi(main, Sub()
-                                    control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Dak en gevel").Expanded = True
-                                    tagged("AddWOTag").PerformClick()
-                                End Sub)
-            Dim order = Value("SELECT MAX(KEYID) FROM TAB050 WHERE FLU001 = 14020 AND FLD089 = '14003'")
-            Assert.Equal("Inspectiebeschrijving|14003|3", Value("SELECT FLD_OM || '|' || FLD006 || '|' || FLD050 FROM TAB050 WHERE KEYID = " & order))
-            _program.OnUi(main, Sub()
-                                    Dim description = AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) t.Tag IsNot Nothing AndAlso t.Tag.GetType.Name = "TableFieldTag" AndAlso Equals(t.Value, "Inspectiebeschrijving"))
-                                    description.Value = "Dakgoot vervangen"
-                                    Leave(description)
-                                End Sub)
-            Assert.Equal("Dakgoot vervangen", Value("SELECT FLD_OM FROM TAB050 WHERE KEYID = " & order))
-            Dim photo = IO.Path.Combine(IO.Path.GetTempPath, "dakgoot14.jpg")
-            Using picture As New Drawing.Bitmap(40, 30)
-                picture.Save(photo, Drawing.Imaging.ImageFormat.Jpeg)
-            End Using
-            Dim add = _program.OnUi(main, Function() tagged("AddPicture2WOTag"))
-            _program.Press(main, Sub() add.PerformClick())
-            AnswerDialog(photo)
-            WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU007 = " & order) = "1")
-            WaitUntil(Function() Not _program.OnUi(main, Function() add.Visible))
+            work(main, _program.OnUi(main, Function()
+                                               main.OpenObject("14003", 0, 14020)
+                                               Return AllControls(CType(main.windowContainer.GetWindowObject("O14003"), Control)).OfType(Of ObjectInspectionCivielCtrl).First
+                                           End Function))
         Finally
             Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
         End Try
     End Sub
 
+    ''' <summary>Job 49: a work order from a finding of a version 2 inspection, its description, and a photo with it.</summary>
+    <Fact>
+    Public Sub AddsAWorkOrderWithAPhotoToAFinding()
+        OnVersion2Inspection(
+            Sub(main, control)
+                Dim tagged = Function(name As String) AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Tag IsNot Nothing AndAlso b.Tag.GetType.Name = name)
+                _program.OnUi(main, Sub()
+                                        control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Dak en gevel").Expanded = True
+                                        tagged("AddWOTag").PerformClick()
+                                    End Sub)
+                Dim order = Value("SELECT MAX(KEYID) FROM TAB050 WHERE FLU001 = 14020 AND FLD089 = '14003'")
+                Assert.Equal("Inspectiebeschrijving|14003|3", Value("SELECT FLD_OM || '|' || FLD006 || '|' || FLD050 FROM TAB050 WHERE KEYID = " & order))
+                _program.OnUi(main, Sub()
+                                        Dim description = AllControls(control.UltraExplorerBar1).OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) t.Tag IsNot Nothing AndAlso t.Tag.GetType.Name = "TableFieldTag" AndAlso Equals(t.Value, "Inspectiebeschrijving"))
+                                        description.Value = "Dakgoot vervangen"
+                                        Leave(description)
+                                    End Sub)
+                Assert.Equal("Dakgoot vervangen", Value("SELECT FLD_OM FROM TAB050 WHERE KEYID = " & order))
+                Dim photo = IO.Path.Combine(IO.Path.GetTempPath, "dakgoot14.jpg")
+                Using picture As New Drawing.Bitmap(40, 30)
+                    picture.Save(photo, Drawing.Imaging.ImageFormat.Jpeg)
+                End Using
+                Dim add = _program.OnUi(main, Function() tagged("AddPicture2WOTag"))
+                _program.Press(main, Sub() add.PerformClick())
+                AnswerDialog(photo)
+                WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU007 = " & order) = "1")
+                WaitUntil(Function() Not _program.OnUi(main, Function() add.Visible))
+            End Sub)
+    End Sub
+
     ''' <summary>Job 48 (continued): in version 2 the inspection's description added to the standard descriptions.</summary>
     <Fact>
     Public Sub AddsAStandardDescriptionInVersion2()
-        Dim main = _program.MainWindow()
-        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
-        Try
-            Dim control = _program.OnUi(main, Function()
-                                                  main.OpenObject("14003", 0, 14020)
-                                                  Return AllControls(CType(main.windowContainer.GetWindowObject("O14003"), Control)).OfType(Of ObjectInspectionCivielCtrl).First
-                                              End Function)
-            _program.OnUi(main, Sub()
-                                    control.txtDescription.Text = "Civiele jaarschouw 14"
-                                    control.cmdAddDesc.PerformClick()
-                                End Sub)
-            Assert.Equal("2", Value("SELECT FLU001 FROM TBU017 WHERE FLD_OM = 'Civiele jaarschouw 14'"))
-            Assert.Contains("Civiele jaarschouw 14", _program.OnUi(main, Function() CType(control.txtDescription.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("FLD_OM").ToString).ToList))
-        Finally
-            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
-        End Try
+        OnVersion2Inspection(
+            Sub(main, control)
+                _program.OnUi(main, Sub()
+                                        control.txtDescription.Text = "Civiele jaarschouw 14"
+                                        control.cmdAddDesc.PerformClick()
+                                    End Sub)
+                Assert.Equal("2", Value("SELECT FLU001 FROM TBU017 WHERE FLD_OM = 'Civiele jaarschouw 14'"))
+                Assert.Contains("Civiele jaarschouw 14", _program.OnUi(main, Function() CType(control.txtDescription.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("FLD_OM").ToString).ToList))
+            End Sub)
+    End Sub
+
+    ''' <summary>Job 48 (continued): in version 2 a new person added from the inspection, stored and chosen as inspector.</summary>
+    <Fact>
+    Public Sub AddsPersonnelInVersion2()
+        OnVersion2Inspection(
+            Sub(main, control)
+                _program.Press(main, Sub() control.cmdAddPersonel.PerformClick())
+                Dim dialog = _program.WaitFor(Of ShowSubRecord)()
+                _program.OnUi(dialog, Sub()
+                                          dialog.txtDescription.Value = "Piet Schouwer 14"
+                                          dialog.Ok.PerformClick()
+                                      End Sub)
+                Assert.Equal("Piet Schouwer 14", Value("SELECT FLD012 FROM TAB031 WHERE FLD_OM = 'Piet Schouwer 14'"))
+                WaitUntil(Function() _program.OnUi(main, Function() CType(control.txtInspectedBy.DataSource, DataTable).Select("FLD_OM = 'Piet Schouwer 14'").Length = 1))
+                _program.OnUi(main, Sub()
+                                        control.txtInspectedBy.Value = "Piet Schouwer 14"
+                                        Leave(control.txtInspectedBy)
+                                    End Sub)
+                Assert.Equal("Piet Schouwer 14", Value("SELECT FLU004 FROM TBU004 WHERE KEYID = 14020"))
+            End Sub)
+    End Sub
+
+    ''' <summary>Job 48 (continued): in version 2 a document added to the inspection becomes its report, opens from its button and is deleted.</summary>
+    <Fact>
+    Public Sub AddsOpensAndDeletesAVersion2InspectionDocument()
+        OnVersion2Inspection(
+            Sub(main, control)
+                Dim file = IO.Path.Combine(IO.Path.GetTempPath, "schouw14.txt")
+                IO.File.WriteAllText(file, "Schouwrapport civiel")
+                _program.Press(main, Sub() control.btnAddDocument.PerformClick())
+                AnswerDialog(file)
+                WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU006 = 14020 AND FLU002 = '2'") = "1")
+                Dim documentId = Value("SELECT FLU001 FROM TBU013 WHERE FLU006 = 14020 AND FLU002 = '2'")
+                WaitUntil(Function() _program.OnUi(main, Function() control.btnReport.Visible AndAlso CStr(control.btnReport.Tag) = documentId))
+                _program.OnUi(main, Sub() control.btnReport.PerformClick())
+                Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & documentId)))
+                Assert.Equal("Schouwrapport civiel", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_schouw14.txt")))
+                _program.OnUi(main, Sub() main.windowContainer.ShowWindow("O14003"))
+                Dim menu = control.btnReport.ContextMenu
+                GetType(ContextMenu).GetField("src_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(menu, control.btnReport)
+                _program.Press(main, Sub() menu.MenuItems(0).PerformClick())
+                Assert.Contains("Weet u zeker", _program.AnswerMessage())
+                WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU006 = 14020") = "0")
+                Assert.False(_program.OnUi(main, Function() control.btnReport.Visible))
+            End Sub)
+    End Sub
+
+    ''' <summary>Job 48 (continued): the version 2 inspection report saved as PDF, with the inspection and its object in it.
+    ''' Version 2 keeps its PDF button hidden, so the button is clicked as it clicks itself.</summary>
+    <Fact>
+    Public Sub SavesTheVersion2InspectionReportAsPdf()
+        OnVersion2Inspection(
+            Sub(main, control)
+                Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie14020.pdf")
+                IO.File.Delete(file)
+                _program.Press(main, Sub() GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(control.btnToPDF, {EventArgs.Empty}))
+                AnswerDialog(file)
+                WaitUntil(Function() IO.File.Exists(file) AndAlso _program.OnUi(main, Function() main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F")))
+                Dim text = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+                Assert.Contains("Inspectierapport: 014020", text)
+                Assert.Contains("Civiel gemaal", text)
+            End Sub)
     End Sub
 
 End Class
