@@ -5,12 +5,14 @@ cd "$(dirname "$0")"
 export MONO_IOMAP=all
 dotnet build GaldeRiaSAM.sln -nologo -v q -clp:ErrorsOnly
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe)
-out=$(mktemp)
+dir=$(mktemp -d)
+trap 'rm -rf "$dir"' EXIT
+out=$dir/all
 # A run counts by its summary: Mono's X11 layer may crash while a process shuts down after its summary.
 run() {
-    local one; one=$(mktemp)
+    local one=$dir/one
     timeout 1200 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none | tee "$one" | tee -a "$out" >/dev/null
-    grep -aqE "Total: +[0-9]+, Errors: +0, Failed: +0" "$one"
+    grep -aqE "Total: +[0-9]+, Errors: +0, Failed: +0" "$one" || { echo "FAILED: $*" >&2; tail -n 40 "$one" >&2; return 1; }
 }
 set +e
 rc=0

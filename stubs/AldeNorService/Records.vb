@@ -38,8 +38,10 @@ Partial Public Class Session
             Next
             ' The server's record rule of personnel: the name (FLD_OM, read-only on the screen) is made of the
             ' first, middle and last name.
-            Dim name = String.Join(" ", {"FLD001", "FLD010", "FLD012"}.Where(Function(f) values.ContainsKey(f)).Select(Function(f) values(f).ToString.Trim).Where(Function(s) s.Length > 0))
-            If table.Equals("TAB031", StringComparison.OrdinalIgnoreCase) AndAlso name.Length > 0 Then values("FLD_OM") = name
+            If table.Equals("TAB031", StringComparison.OrdinalIgnoreCase) Then
+                Dim name = String.Join(" ", {"FLD001", "FLD010", "FLD012"}.Where(Function(f) values.ContainsKey(f)).Select(Function(f) values(f).ToString.Trim).Where(Function(s) s.Length > 0))
+                If name.Length > 0 Then values("FLD_OM") = name
+            End If
             Dim key = If(data.Columns.Contains("KEYID") AndAlso Not IsDBNull(row("KEYID")), CLng(row("KEYID")), 0L)
             If key = 0 Then
                 If has("GUID") Then values("GUID") = Guid.NewGuid.ToString

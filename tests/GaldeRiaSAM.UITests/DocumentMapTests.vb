@@ -403,15 +403,11 @@ Public Class DocumentMapTests
     End Sub
 
     Private Function Count(ByVal sql As String) As Integer
-        Dim dt As DataTable = Nothing
-        Assert.True(_program.Data.GetDataDB(dt, sql, "X"), sql)
-        Return CInt(dt.Rows(0)(0))
+        Return CInt(_program.Value(sql))
     End Function
 
     Private Function Record(ByVal sql As String) As DataRow
-        Dim dt As DataTable = Nothing
-        Assert.True(_program.Data.GetDataDB(dt, sql, "X"), sql)
-        Return dt.Rows(0)
+        Return _program.Rows(sql).Rows(0)
     End Function
 
     Private Function Field(ByVal table As String, ByVal key As Integer, ByVal column As String) As String

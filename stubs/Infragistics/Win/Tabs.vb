@@ -492,7 +492,6 @@ Namespace Infragistics.Win.UltraWinTabControl
             _initializing = True
         End Sub
 
-        ' The tabs the designer adds come with the first one selected, before any handler can see a change.
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             _initializing = False
             ' The designer's first visible tab starts out selected: no change events are raised for it.
