@@ -1124,7 +1124,7 @@ Public Class ListOHPCtrl
                 While wsFile.Rows(4).Cells(i).Value <> ""
                     ' Nested SUBTOTAL cells in this range are ignored, so the earlier totals are
                     ' not added a second time.
-                    Dim formula As Infragistics.Documents.Excel.Formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=SUBTOTAL(9;R{0}C{1}:R{2}C{1})", iEndTotal, i + 1, cellRow), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
+                    Dim formula As Infragistics.Documents.Excel.Formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=SUBTOTAL(9;R{0}C{1}:R{2}C{1})", iEndTotal + 1, i + 1, cellRow), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
                     formula.ApplyTo(wsFile.Rows(cellRow).Cells(i))
 
                     With wsFile.Rows(cellRow).Cells(i).CellFormat

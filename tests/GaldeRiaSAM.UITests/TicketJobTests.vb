@@ -467,6 +467,18 @@ Public Class TicketJobTests
                 Dim total = Enumerable.Range(5, sheet.LastRowNum - 4).Select(Function(r) sheet.GetRow(r)).First(Function(r) r IsNot Nothing AndAlso Enumerable.Range(0, Math.Max(0, r.LastCellNum)).Any(Function(c) r.GetCell(c)?.ToString = "Totale vervangingskosten"))
                 Dim expected = _program.OnUi(list, Function() list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Sum(Function(r) CDbl(r.Cells(CStr(year + 2)).Value)))
                 Assert.Equal(expected, evaluator.Evaluate(total.GetCell(column)).NumberValue)
+                ' Below it, each component adds its own rows, and the grand total adds every row once (the
+                ' exploitation costs are 0 until they are filled in), in each of the five years.
+                Dim label = Enumerable.Range(0, total.LastCellNum).First(Function(c) total.GetCell(c)?.ToString = "Totale vervangingskosten")
+                Dim first = Enumerable.Range(0, header.LastCellNum).First(Function(c) header.GetCell(c)?.ToString = CStr(year + 1))
+                Dim years = Function(r As NPOI.SS.UserModel.IRow) Enumerable.Range(first, 5).Select(Function(c) evaluator.Evaluate(r.GetCell(c)).NumberValue).ToArray
+                Dim lines = Enumerable.Range(total.RowNum + 1, sheet.LastRowNum - total.RowNum).Select(Function(r) sheet.GetRow(r)).Where(Function(r) r?.GetCell(label) IsNot Nothing).ToList
+                Dim rows = _program.OnUi(list, Function() list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Select(Function(r) New With {.Component = r.Cells("Component").Value.ToString, .Years = Enumerable.Range(year + 1, 5).Select(Function(y) CDbl(r.Cells(CStr(y)).Value)).ToArray}).ToList)
+                Dim sum = Function(component As String) Enumerable.Range(0, 5).Select(Function(y) rows.Where(Function(r) component Is Nothing OrElse r.Component = component).Sum(Function(r) r.Years(y))).ToArray
+                For Each component In rows.Select(Function(r) r.Component).Distinct
+                    Assert.Equal(sum(component), years(lines.First(Function(r) r.GetCell(label).ToString = component)))
+                Next
+                Assert.Equal(sum(Nothing), years(lines.Single(Function(r) r.GetCell(label).ToString = "Totale vervangings en exploitatiekosten")))
             End Using
         Finally
             CloseWindows()
