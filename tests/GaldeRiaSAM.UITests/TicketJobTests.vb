@@ -185,6 +185,10 @@ Public Class TicketJobTests
             Dim ticket = _program.Rows(String.Format("SELECT KEYID, FLU003, FLU028, FLU029, FLU004 FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'")).Rows(0)
             Assert.Equal({_object, _cause, _solution, _person}, {CInt(ticket("FLU003")), CInt(ticket("FLU028")), CInt(ticket("FLU029")), CInt(ticket("FLU004"))})
             WaitUntil(Function() _program.OnUi(ctrl, Function() ctrl.ListTickets.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) CInt(r.Cells(0).Value) = CInt(ticket("KEYID")))), "lijst")
+            ' The new ticket has its number, in the list and on the screen.
+            Dim number = _program.Value("SELECT IFNULL(FLD_ID, '') FROM TBU038 WHERE KEYID = " & CInt(ticket("KEYID"))).ToString
+            Assert.NotEqual("", number)
+            Assert.Equal({number, number}, _program.OnUi(ctrl, Function() {ctrl.ListTickets.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = CInt(ticket("KEYID"))).Cells("Melding").Value.ToString, ctrl.txtID.Value.ToString}))
             ' Editing the saved ticket writes the same row.
             _program.OnUi(ctrl, Sub()
                                     ctrl.txtRemark.Value = "Na de storm"
@@ -275,6 +279,10 @@ Public Class TicketJobTests
             Dim job = Saved("TAB050", "Filter vervangen T15", "KEYID, FLD006, FLD050, FLU006, FLD016")
             Assert.Equal({_object.ToString, "1", _jobState.ToString, _supplier.ToString}, {job("FLD006").ToString, job("FLD050").ToString, job("FLU006").ToString, job("FLD016").ToString})
             WaitUntil(Function() _program.OnUi(ctrl, Function() ctrl.ListFailures.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) CInt(r.Cells(0).Value) = CInt(job("KEYID")))), "lijst")
+            ' The new job has its number, in the list and on the screen.
+            Dim number = _program.Value("SELECT IFNULL(FLD_ID, '') FROM TAB050 WHERE KEYID = " & CInt(job("KEYID"))).ToString
+            Assert.NotEqual("", number)
+            Assert.Equal({number, number}, _program.OnUi(ctrl, Function() {ctrl.ListFailures.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = CInt(job("KEYID"))).Cells("Storing").Value.ToString, ctrl.txtID.Value.ToString}))
             _program.OnUi(ctrl, Sub()
                                     ctrl.txtRemarks.Value = "Ook de pakking"
                                     ctrl.btnSave.PerformClick()
@@ -347,6 +355,9 @@ Public Class TicketJobTests
             Dim jobs = _program.Rows("SELECT FLD006, FLU006 FROM TAB050 WHERE FLD_OM = 'Jaarlijkse schouw T15' ORDER BY FLD006")
             Assert.Equal({_object.ToString, _object2.ToString}, jobs.Rows.Cast(Of DataRow).Select(Function(r) r("FLD006").ToString).ToArray)
             Assert.All(jobs.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(_jobState.ToString, r("FLU006").ToString))
+            ' They are jobs of their objects: the object's Acties tab lists them.
+            Dim actions = FindOne(Of ObjectFailureCtrl)(OpenObjectTab("Actions", _object2))
+            WaitUntil(Function() _program.OnUi(actions, Function() actions.ListFailures.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) r.Cells("Omschrijving").Value.ToString = "Jaarlijkse schouw T15")), "acties van het object")
         Finally
             CloseWindows()
         End Try
