@@ -185,6 +185,10 @@ Public Class TicketJobTests
             Dim ticket = _program.Rows(String.Format("SELECT KEYID, FLU003, FLU028, FLU029, FLU004 FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'")).Rows(0)
             Assert.Equal({_object, _cause, _solution, _person}, {CInt(ticket("FLU003")), CInt(ticket("FLU028")), CInt(ticket("FLU029")), CInt(ticket("FLU004"))})
             WaitUntil(Function() _program.OnUi(ctrl, Function() ctrl.ListTickets.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) CInt(r.Cells(0).Value) = CInt(ticket("KEYID")))), "lijst")
+            ' The new ticket has its number, in the list and on the screen.
+            Dim number = _program.Value("SELECT IFNULL(FLD_ID, '') FROM TBU038 WHERE KEYID = " & CInt(ticket("KEYID"))).ToString
+            Assert.NotEqual("", number)
+            Assert.Equal({number, number}, _program.OnUi(ctrl, Function() {ctrl.ListTickets.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = CInt(ticket("KEYID"))).Cells("Melding").Value.ToString, ctrl.txtID.Value.ToString}))
             ' Editing the saved ticket writes the same row.
             _program.OnUi(ctrl, Sub()
                                     ctrl.txtRemark.Value = "Na de storm"
@@ -275,6 +279,10 @@ Public Class TicketJobTests
             Dim job = Saved("TAB050", "Filter vervangen T15", "KEYID, FLD006, FLD050, FLU006, FLD016")
             Assert.Equal({_object.ToString, "1", _jobState.ToString, _supplier.ToString}, {job("FLD006").ToString, job("FLD050").ToString, job("FLU006").ToString, job("FLD016").ToString})
             WaitUntil(Function() _program.OnUi(ctrl, Function() ctrl.ListFailures.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) CInt(r.Cells(0).Value) = CInt(job("KEYID")))), "lijst")
+            ' The new job has its number, in the list and on the screen.
+            Dim number = _program.Value("SELECT IFNULL(FLD_ID, '') FROM TAB050 WHERE KEYID = " & CInt(job("KEYID"))).ToString
+            Assert.NotEqual("", number)
+            Assert.Equal({number, number}, _program.OnUi(ctrl, Function() {ctrl.ListFailures.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = CInt(job("KEYID"))).Cells("Storing").Value.ToString, ctrl.txtID.Value.ToString}))
             _program.OnUi(ctrl, Sub()
                                     ctrl.txtRemarks.Value = "Ook de pakking"
                                     ctrl.btnSave.PerformClick()
@@ -347,6 +355,9 @@ Public Class TicketJobTests
             Dim jobs = _program.Rows("SELECT FLD006, FLU006 FROM TAB050 WHERE FLD_OM = 'Jaarlijkse schouw T15' ORDER BY FLD006")
             Assert.Equal({_object.ToString, _object2.ToString}, jobs.Rows.Cast(Of DataRow).Select(Function(r) r("FLD006").ToString).ToArray)
             Assert.All(jobs.Rows.Cast(Of DataRow), Sub(r) Assert.Equal(_jobState.ToString, r("FLU006").ToString))
+            ' They are jobs of their objects: the object's Acties tab lists them.
+            Dim actions = FindOne(Of ObjectFailureCtrl)(OpenObjectTab("Actions", _object2))
+            WaitUntil(Function() _program.OnUi(actions, Function() actions.ListFailures.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) r.Cells("Omschrijving").Value.ToString = "Jaarlijkse schouw T15")), "acties van het object")
         Finally
             CloseWindows()
         End Try
@@ -467,6 +478,18 @@ Public Class TicketJobTests
                 Dim total = Enumerable.Range(5, sheet.LastRowNum - 4).Select(Function(r) sheet.GetRow(r)).First(Function(r) r IsNot Nothing AndAlso Enumerable.Range(0, Math.Max(0, r.LastCellNum)).Any(Function(c) r.GetCell(c)?.ToString = "Totale vervangingskosten"))
                 Dim expected = _program.OnUi(list, Function() list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Sum(Function(r) CDbl(r.Cells(CStr(year + 2)).Value)))
                 Assert.Equal(expected, evaluator.Evaluate(total.GetCell(column)).NumberValue)
+                ' Below it, each component adds its own rows, and the grand total adds every row once (the
+                ' exploitation costs are 0 until they are filled in), in each of the five years.
+                Dim label = Enumerable.Range(0, total.LastCellNum).First(Function(c) total.GetCell(c)?.ToString = "Totale vervangingskosten")
+                Dim first = Enumerable.Range(0, header.LastCellNum).First(Function(c) header.GetCell(c)?.ToString = CStr(year + 1))
+                Dim years = Function(r As NPOI.SS.UserModel.IRow) Enumerable.Range(first, 5).Select(Function(c) evaluator.Evaluate(r.GetCell(c)).NumberValue).ToArray
+                Dim lines = Enumerable.Range(total.RowNum + 1, sheet.LastRowNum - total.RowNum).Select(Function(r) sheet.GetRow(r)).Where(Function(r) r?.GetCell(label) IsNot Nothing).ToList
+                Dim rows = _program.OnUi(list, Function() list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Select(Function(r) New With {.Component = r.Cells("Component").Value.ToString, .Years = Enumerable.Range(year + 1, 5).Select(Function(y) CDbl(r.Cells(CStr(y)).Value)).ToArray}).ToList)
+                Dim sum = Function(component As String) Enumerable.Range(0, 5).Select(Function(y) rows.Where(Function(r) component Is Nothing OrElse r.Component = component).Sum(Function(r) r.Years(y))).ToArray
+                For Each component In rows.Select(Function(r) r.Component).Distinct
+                    Assert.Equal(sum(component), years(lines.First(Function(r) r.GetCell(label).ToString = component)))
+                Next
+                Assert.Equal(sum(Nothing), years(lines.Single(Function(r) r.GetCell(label).ToString = "Totale vervangings en exploitatiekosten")))
             End Using
         Finally
             CloseWindows()
