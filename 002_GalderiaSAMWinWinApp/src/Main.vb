@@ -12,7 +12,7 @@ Public Module Main
 
     Public Const TABOBJECT As String = "TAB033"
     Public Const FLD_GPSX As String = "FLU003"
-    Public Const FLD_GPSZ As String = "FLU005"
+    Public Const FLD_GPSZ As String = "FLU004"
 
     Public Enum ActionFlag
         Copy = 16

@@ -640,7 +640,7 @@ Partial Public Class ObjectDetailsCtrl
                         stationPropertyBinder.ButtonProperty("btnPrint").Enabled = True
                         stationPropertyBinder.ButtonProperty("btnToPDF").Enabled = True
                         stationPropertyBinder.ButtonProperty("btnAddDocuments").Enabled = True
-                        stationPropertyBinder.ButtonProperty("btnAddRelations").Enabled = True
+                        stationPropertyBinder.ButtonProperty("btnAddRelation").Enabled = True
 
                         stationPropertyBinder.ButtonProperty("btnMaps").Visible = False
                         stationPropertyBinder.ButtonProperty("btnShowStreetView").Enabled = True

@@ -1201,6 +1201,7 @@ Public Class ConnectTo
 							If unzip Then
 								Dim m As New System.IO.MemoryStream
 								If Global.BelmeDex.Shared.Library.PkZip.Unzip(dir, m, 0, [error]) Then
+									m.Position = 0
 									Dim br As New System.IO.BinaryReader(m)
 									f = br.ReadBytes(CInt(m.Length))
 									br.Close()

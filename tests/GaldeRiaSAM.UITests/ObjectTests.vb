@@ -163,7 +163,18 @@ Public Class ObjectTests
         _program.OnUi(main, Sub()
                                 Assert.False(details.IsAddMode)
                                 Assert.Equal("Gemaal: I13-03 - Gemaal Nieuwbouw", form.GetTitle)
+                                Assert.True(details.btnAddRelation.Enabled)
                             End Sub)
+        ' Relatie toevoegen works on the saved object at once.
+        _program.Press(main, Sub() details.btnAddRelation.PerformClick())
+        Dim dialog = OpenedDialog(Of AddObjectRelation)()
+        Soon(dialog, Function() CType(dialog.txtObject1, ComboBox).DataSource)
+        _program.OnUi(dialog, Sub()
+                                  dialog.txtRelationType.Value = 13001
+                                  dialog.txtObject2.Value = 13002
+                                  dialog.Ok.PerformClick()
+                              End Sub)
+        Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU037 WHERE FLU001 = " & key & " AND FLU002 = 13002", "1"))
     End Sub
 
     <Fact>
@@ -558,6 +569,43 @@ Public Class ObjectTests
                                 Dim mainMap = Part(Of GMap.NET.WindowsForms.GMapControl)(main.windowContainer.GetWindowObject("GIS"))
                                 Assert.Contains(mainMap.Overlays.Cast(Of GMap.NET.WindowsForms.GMapOverlay).SelectMany(Function(o) o.Markers), Function(m) Math.Abs(m.Position.Lat - Double.Parse(stored(0), nl)) < 0.0001)
                             End Sub)
+    End Sub
+
+    ''' <summary>Version 2: the place clicked on the map is the object's latitude and longitude (TAB033 FLU003/FLU004),
+    ''' shown again when the passport is opened afresh.</summary>
+    <Fact>
+    Public Sub Version2LinksTheObjectToTheMap()
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
+        Try
+            Dim open = Function()
+                           _program.OnUi(main, Sub()
+                                                   If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13002") Then main.CloseObjectWindow("13002")
+                                                   main.OpenObject("13002")
+                                               End Sub)
+                           Return _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible)).ObjectDetailsCivielCtrl1
+                       End Function
+            Dim details = open()
+            _program.OnUi(main, Sub()
+                                    details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Container Is details.btnMaps.Parent).Expanded = True
+                                    details.btnChange.PerformClick()
+                                End Sub)
+            _program.Press(main, Sub() details.btnMaps.PerformClick())
+            Dim pick = OpenedDialog(Of FormConnect2Map)()
+            Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick))
+            _program.OnUi(pick, Sub()
+                                    GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
+                                    pick.UltraButton1.PerformClick()
+                                    pick.Close()
+                                End Sub)
+            _program.OnUi(main, Sub() details.btnChange.PerformClick())
+            Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13002")
+            Assert.Matches("^-?[0-9]+,[0-9]+\|-?[0-9]+,[0-9]+$", stored)
+            details = open()
+            Assert.Equal(stored, _program.OnUi(main, Function() details.txtGPSX.Text & "|" & details.txtGPSY.Text))
+        Finally
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
+        End Try
     End Sub
 
     ''' <summary>Street View: the picture cannot be fetched here (no network); the passport goes on without it.</summary>
