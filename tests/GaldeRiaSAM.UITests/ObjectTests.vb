@@ -13,7 +13,7 @@ Public Class ObjectTests
     Public Sub New(ByVal program As ProgramFixture)
         _program = program
         If _seeded Then Exit Sub
-        ' Keys 13001 and up are this class's own: kinds, types, places, two objects, two pumps, component
+        ' Keys 13001 and up are this class's own: kinds, types, places, objects, two pumps, component
         ' types with their field layout, components, values, conditions and postcodes.
         For Each statement In {
             "INSERT INTO TAB002 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'GEM', 'Gemaal', 1)",
@@ -40,6 +40,7 @@ Public Class ObjectTests
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13002, 1, 13001, 13001, 'Pomp 1', 13002)",
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13003, 1, 13001, 13002, 'Pomp 2', 13002)",
             "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13003, 'I13-04', 'Oude put', 1, 13001, 13001, 13002, '1')",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13004, 'I13-06', 'Put Molenweg', 1, 13001, 13001, 13002, '1')",
             "INSERT INTO TBU036 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002) VALUES (13001, 'Loost op', 1, 'Gemaal', 'Ontvangende put')",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU003) VALUES (13001, 1, 13001, 13001, 13001)",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU004) VALUES (13002, 1, 13002, 13002, '15 kW')",
@@ -165,7 +166,9 @@ Public Class ObjectTests
                                 Assert.Equal("Gemaal: I13-03 - Gemaal Nieuwbouw", form.GetTitle)
                                 Assert.True(details.btnAddRelation.Enabled)
                             End Sub)
-        ' Relatie toevoegen works on the saved object at once.
+        ' Relatie toevoegen works on the saved object at once; the dialog's list of objects comes from the program's
+        ' cache, which an earlier test may have filled before the object was there (it expires after CacheTime).
+        _program.OnUi(main, Sub() Galderia.SAM.Win.WinApp.Main.Cache.ClearWithTag("TAB033"))
         _program.Press(main, Sub() details.btnAddRelation.PerformClick())
         Dim dialog = OpenedDialog(Of AddObjectRelation)()
         Soon(dialog, Function() CType(dialog.txtObject1, ComboBox).DataSource)
@@ -580,8 +583,8 @@ Public Class ObjectTests
         Try
             Dim open = Function()
                            _program.OnUi(main, Sub()
-                                                   If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13002") Then main.CloseObjectWindow("13002")
-                                                   main.OpenObject("13002")
+                                                   If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13004") Then main.CloseObjectWindow("13004")
+                                                   main.OpenObject("13004")
                                                End Sub)
                            Return _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible)).ObjectDetailsCivielCtrl1
                        End Function
@@ -592,14 +595,15 @@ Public Class ObjectTests
                                 End Sub)
             _program.Press(main, Sub() details.btnMaps.PerformClick())
             Dim pick = OpenedDialog(Of FormConnect2Map)()
-            Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick))
+            ' The dialog's Load puts the marker the click moves.
+            Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick, Function(m) m.Overlays.Count > 0))
             _program.OnUi(pick, Sub()
                                     GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
                                     pick.UltraButton1.PerformClick()
                                     pick.Close()
                                 End Sub)
             _program.OnUi(main, Sub() details.btnChange.PerformClick())
-            Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13002")
+            Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13004")
             Assert.Matches("^-?[0-9]+,[0-9]+\|-?[0-9]+,[0-9]+$", stored)
             details = open()
             Assert.Equal(stored, _program.OnUi(main, Function() details.txtGPSX.Text & "|" & details.txtGPSY.Text))
