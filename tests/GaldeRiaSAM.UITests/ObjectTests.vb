@@ -13,7 +13,7 @@ Public Class ObjectTests
     Public Sub New(ByVal program As ProgramFixture)
         _program = program
         If _seeded Then Exit Sub
-        ' Keys 13001 and up are this class's own: kinds, types, places, two objects, two pumps, component
+        ' Keys 13001 and up are this class's own: kinds, types, places, objects, two pumps, component
         ' types with their field layout, components, values, conditions and postcodes.
         For Each statement In {
             "INSERT INTO TAB002 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13001, 'GEM', 'Gemaal', 1)",
@@ -40,6 +40,7 @@ Public Class ObjectTests
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13002, 1, 13001, 13001, 'Pomp 1', 13002)",
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13003, 1, 13001, 13002, 'Pomp 2', 13002)",
             "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13003, 'I13-04', 'Oude put', 1, 13001, 13001, 13002, '1')",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13004, 'I13-06', 'Put Molenweg', 1, 13001, 13001, 13002, '1')",
             "INSERT INTO TBU036 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002) VALUES (13001, 'Loost op', 1, 'Gemaal', 'Ontvangende put')",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU003) VALUES (13001, 1, 13001, 13001, 13001)",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU004) VALUES (13002, 1, 13002, 13002, '15 kW')",
@@ -163,7 +164,20 @@ Public Class ObjectTests
         _program.OnUi(main, Sub()
                                 Assert.False(details.IsAddMode)
                                 Assert.Equal("Gemaal: I13-03 - Gemaal Nieuwbouw", form.GetTitle)
+                                Assert.True(details.btnAddRelation.Enabled)
                             End Sub)
+        ' Relatie toevoegen works on the saved object at once; the dialog's list of objects comes from the program's
+        ' cache, which an earlier test may have filled before the object was there (it expires after CacheTime).
+        _program.OnUi(main, Sub() Galderia.SAM.Win.WinApp.Main.Cache.ClearWithTag("TAB033"))
+        _program.Press(main, Sub() details.btnAddRelation.PerformClick())
+        Dim dialog = OpenedDialog(Of AddObjectRelation)()
+        Soon(dialog, Function() CType(dialog.txtObject1, ComboBox).DataSource)
+        _program.OnUi(dialog, Sub()
+                                  dialog.txtRelationType.Value = 13001
+                                  dialog.txtObject2.Value = 13002
+                                  dialog.Ok.PerformClick()
+                              End Sub)
+        Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU037 WHERE FLU001 = " & key & " AND FLU002 = 13002", "1"))
     End Sub
 
     <Fact>
@@ -558,6 +572,44 @@ Public Class ObjectTests
                                 Dim mainMap = Part(Of GMap.NET.WindowsForms.GMapControl)(main.windowContainer.GetWindowObject("GIS"))
                                 Assert.Contains(mainMap.Overlays.Cast(Of GMap.NET.WindowsForms.GMapOverlay).SelectMany(Function(o) o.Markers), Function(m) Math.Abs(m.Position.Lat - Double.Parse(stored(0), nl)) < 0.0001)
                             End Sub)
+    End Sub
+
+    ''' <summary>Version 2: the place clicked on the map is the object's latitude and longitude (TAB033 FLU003/FLU004),
+    ''' shown again when the passport is opened afresh.</summary>
+    <Fact>
+    Public Sub Version2LinksTheObjectToTheMap()
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
+        Try
+            Dim open = Function()
+                           _program.OnUi(main, Sub()
+                                                   If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13004") Then main.CloseObjectWindow("13004")
+                                                   main.OpenObject("13004")
+                                               End Sub)
+                           Return _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible)).ObjectDetailsCivielCtrl1
+                       End Function
+            Dim details = open()
+            _program.OnUi(main, Sub()
+                                    details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Container Is details.btnMaps.Parent).Expanded = True
+                                    details.btnChange.PerformClick()
+                                End Sub)
+            _program.Press(main, Sub() details.btnMaps.PerformClick())
+            Dim pick = OpenedDialog(Of FormConnect2Map)()
+            ' The dialog's Load puts the marker the click moves.
+            Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick, Function(m) m.Overlays.Count > 0))
+            _program.OnUi(pick, Sub()
+                                    GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
+                                    pick.UltraButton1.PerformClick()
+                                    pick.Close()
+                                End Sub)
+            _program.OnUi(main, Sub() details.btnChange.PerformClick())
+            Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13004")
+            Assert.Matches("^-?[0-9]+,[0-9]+\|-?[0-9]+,[0-9]+$", stored)
+            details = open()
+            Assert.Equal(stored, _program.OnUi(main, Function() details.txtGPSX.Text & "|" & details.txtGPSY.Text))
+        Finally
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
+        End Try
     End Sub
 
     ''' <summary>Street View: the picture cannot be fetched here (no network); the passport goes on without it.</summary>
