@@ -2,7 +2,7 @@ Imports Galderia.SAM.Win.WinApp
 Imports Infragistics.Win.Misc
 Imports Infragistics.Win.UltraWinEditors
 
-''' <summary>Jobs 83-97: the configuration groups of the management bar and the lists on their tabs, as Bea Beheer
+''' <summary>Jobs 4 and 83-97: the connection settings and the configuration groups of the management bar and the lists on their tabs, as Bea Beheer
 ''' (member of "Configuration") works them.</summary>
 <Collection("Programma")>
 Public Class ConfigTests
@@ -397,7 +397,7 @@ Public Class ConfigTests
     End Sub
 
     ''' <summary>Job 97: the shortcut to upload documents, for members of SAMBEH. (The other shortcut, to the
-    ''' connection settings, opens a form that tests servers on the internet as it loads; it is not tried here.)</summary>
+    ''' connection settings, is tried with job 4.)</summary>
     <Fact>
     Public Sub DocumentsAreUploadedFromTheConfiguration()
         _program.MainWindow()
@@ -429,6 +429,71 @@ Public Class ConfigTests
         CloseGroup(1)
         Execute("DELETE FROM UserRole WHERE [Role] = 611")
         IO.File.Delete(file)
+    End Sub
+
+    ''' <summary>Presses a button that opens the connection settings and gives them once their tests have run: the
+    ''' dialog shows while they still run, the Google chart test last.</summary>
+    Private Function OpenConnectionSettings(ByVal screen As Control, ByVal button As UltraButton) As ConnectionForm
+        _program.Press(screen, Sub() button.PerformClick())
+        Dim form = _program.WaitFor(Of ConnectionForm)()
+        For i = 1 To 300
+            If _program.OnUi(form, Function() form.lblResultGoogleChart.Text <> "NVT") Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return form
+    End Function
+
+    ''' <summary>Job 4, from the management group and from job 97's shortcut: the connection settings test the data
+    ''' service (the check on organisation Base as the System user), the update server and the licence server (neither
+    ''' is to be had here, so FOUT with the reason behind its button), and keep the proxy settings in the registry.</summary>
+    <Fact>
+    Public Sub ConnectionSettingsTestTheServersAndKeepTheProxy()
+        Const proxyKey As String = "Software\GaldeRia systems\SAM\WinApp\Proxy"
+        Dim earlier = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(proxyKey)
+        Dim values = earlier.GetValueNames.ToDictionary(Function(n) n, Function(n) earlier.GetValue(n))
+        Dim main = _program.MainWindow()
+        Execute("INSERT INTO Admins ([Key], Name, Description, Dirty) VALUES (70, 'Base', 'Basis', 0)",
+                "INSERT INTO Authorizations (Admin, UserRole, [Application], Granted, Denied) VALUES (70, 1, 1, 1, 0)")
+        Try
+            _program.OnUi(main, Sub() ProgramFixture.Find(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBar)(main, "NavigatorBar").Groups.Item("Management").Expanded = True)
+            Dim form = OpenConnectionSettings(main, main.UltraButton1)
+            Assert.Equal({"Verbindingsinstellingen (test, 2)", "OK", "FOUT", "FOUT"}, _program.OnUi(form, Function() {form.Text, form.lblResultData.Text, form.lblResultUpdate.Text, form.lblResultLicense.Text}))
+            Assert.StartsWith("Result TestService: ", _program.OnUi(form, Function() CStr(form.btnShowDataError.Tag)))
+            For Each button In {form.btnShowUpdateError, form.btnShowLicenceError}
+                _program.Press(form, Sub() button.PerformClick())
+                Assert.Contains("Failure", Answer(form))
+            Next
+            _program.OnUi(form, Sub()
+                                    form.txtWebserviceUrl.Text = "http://localhost:1/SmartWare.asmx"
+                                    form.btnTestConnection.PerformClick()
+                                End Sub)
+            Assert.Equal("FOUT", _program.OnUi(form, Function() form.lblResultData.Text))
+            ' A proxy on this machine that nothing answers, which other programs pass by for this machine.
+            _program.OnUi(form, Sub()
+                                    form.ServerTextBox.Text = "localhost"
+                                    form.PortTextBox.Text = "1"
+                                    form.UsernameTextBox.Text = "bea"
+                                    form.PasswordTextBox.Text = "geheim"
+                                    form.DomainTextBox.Text = "GEMEENTE"
+                                    form.chkByPass.Checked = True
+                                End Sub)
+            _program.Press(form, Sub() form.OK.PerformClick())
+            _program.WaitClosed(form)
+            Assert.Equal({"localhost", "1", "bea", "GEMEENTE", "1"}, {"Server", "Port", "UserName", "Domain", "ByPassUrl"}.Select(Function(n) Microsoft.Win32.Registry.CurrentUser.OpenSubKey(proxyKey).GetValue(n).ToString))
+            Assert.NotEqual("geheim", CStr(Microsoft.Win32.Registry.CurrentUser.OpenSubKey(proxyKey).GetValue("PassWord")))
+            Dim settings = ShowTab(Of ConfigSettingsCtrl)(OpenGroup(1), "Settings")
+            form = OpenConnectionSettings(settings, settings.btnConnectionSettings)
+            Assert.Equal({"localhost", "1", "bea", "geheim", "GEMEENTE", "True"}, _program.OnUi(form, Function() {form.ServerTextBox.Text, form.PortTextBox.Text, form.UsernameTextBox.Text, form.PasswordTextBox.Text, form.DomainTextBox.Text, form.chkByPass.Checked.ToString}))
+            _program.Press(form, Sub() form.Cancel.PerformClick())
+            _program.WaitClosed(form)
+            CloseGroup(1)
+        Finally
+            Dim key = Microsoft.Win32.Registry.CurrentUser.CreateSubKey(proxyKey)
+            For Each name In key.GetValueNames
+                If values.ContainsKey(name) Then key.SetValue(name, values(name)) Else key.DeleteValue(name)
+            Next
+            Execute("DELETE FROM Authorizations WHERE Admin = 70", "DELETE FROM Admins WHERE [Key] = 70")
+        End Try
     End Sub
 
     Private Shared Function Descendants(ByVal control As Control) As IEnumerable(Of Control)
