@@ -252,6 +252,7 @@ Namespace Infragistics.Win.UltraWinTabControl
         Private _sharedPage As UltraTabSharedControlsPage
         Private _selected As UltraTab
         Private _initializing As Boolean
+        Private _scaling As Boolean
         Private ReadOnly _toolTip As New ToolTip()
 
         Public Event ActiveTabChanging(sender As Object, e As ActiveTabChangingEventArgs)
@@ -409,9 +410,16 @@ Namespace Infragistics.Win.UltraWinTabControl
             Next
         End Sub
 
+        ' A form's scaling scales the pages after the control; laid out meanwhile, their anchored controls would move twice.
+        Protected Overrides Sub ScaleControl(factor As SizeF, specified As BoundsSpecified)
+            _scaling = True
+            MyBase.ScaleControl(factor, specified)
+            _scaling = False
+        End Sub
+
         Protected Overrides Sub OnSizeChanged(e As EventArgs)
             MyBase.OnSizeChanged(e)
-            LayoutPages()
+            If Not _scaling Then LayoutPages()
         End Sub
 
         Private Function ShowsClose(t As UltraTab) As Boolean
