@@ -170,7 +170,10 @@ Partial Public Class Session
                 Do While table.Columns.Contains(unique)
                     unique = name & k : k += 1
                 Loop
-                table.Columns.Add(unique, ColumnType(declared(i), rows.Select(Function(r) r(i))))
+                Dim type = ColumnType(declared(i), rows.Select(Function(r) r(i)))
+                If declared(i) = "" AndAlso (type Is GetType(Double) OrElse type Is GetType(Integer) OrElse type Is GetType(Long) OrElse rows.All(Function(r) IsDBNull(r(i)))) AndAlso
+                    ReadsDecimal(sql, name, args) Then type = GetType(Decimal)
+                table.Columns.Add(unique, type)
             Next
             For Each values In rows
                 Dim row = table.NewRow
@@ -182,6 +185,40 @@ Partial Public Class Session
         End Using
         table.AcceptChanges()
         Return table
+    End Function
+
+    ''' <summary>SQL Server gives a numeric expression over a decimal column (ISNULL(TBU007.FLU006, 0), SUM(TAB028.FLU006)) as
+    ''' decimal: True when the select item of that name reads a column that is NUMERIC in the query's own FROM.</summary>
+    Private Function ReadsDecimal(ByVal sql As String, ByVal name As String, ByVal args As Object()) As Boolean
+        Dim s = Regex.Replace(sql, "'(?:[^']|'')*'", "''")
+        Dim head = Regex.Match(s, "^\s*SELECT\s+(DISTINCT\s+)?", RegexOptions.IgnoreCase)
+        If Not head.Success Then Return False
+        Dim items As New List(Of String), depth = 0, start = head.Length, from = -1, [end] = s.Length
+        For i = start To s.Length - 1
+            If s(i) = "("c Then depth += 1
+            If s(i) = ")"c Then depth -= 1
+            If depth <> 0 Then Continue For
+            Dim word = Regex.Match(s.Substring(i, Math.Min(10, s.Length - i)), "^\s(FROM|ORDER\s+BY)\s", RegexOptions.IgnoreCase).Groups(1).Value.ToUpperInvariant
+            If from < 0 AndAlso (s(i) = ","c OrElse word = "FROM") Then items.Add(s.Substring(start, i - start).Trim) : start = i + 1
+            If from < 0 AndAlso word = "FROM" Then from = i
+            If from >= 0 AndAlso word.StartsWith("ORDER") Then [end] = i : Exit For
+        Next
+        If from < 0 Then Return False
+        ' The columns the expression names are looked up through SQLite, so that aliases and views resolve as in the query.
+        For Each item In items
+            Dim m = Regex.Match(item, "^(.+?)\s+(?:AS\s+)?(\[[^\]]+\]|\w+)$", RegexOptions.IgnoreCase Or RegexOptions.Singleline)
+            Dim expression = If(m.Success AndAlso m.Groups(2).Value.Trim("["c, "]"c) = name, m.Groups(1).Value, If(item = name, item, Nothing))
+            If expression Is Nothing Then Continue For
+            For Each column As Match In Regex.Matches(expression, "\[[^\]]+\]|\b[A-Za-z_]\w*(\.\w+)?\b(?!\s*\()")
+                Try
+                    Using cmd = Command("SELECT " & column.Value & s.Substring(from, [end] - from), args), reader = cmd.ExecuteReader(CommandBehavior.SchemaOnly)
+                        If ColumnType(reader.GetDataTypeName(0), New Object() {}) Is GetType(Decimal) Then Return True
+                    End Using
+                Catch ex As SqliteException
+                End Try
+            Next
+        Next
+        Return False
     End Function
 
     Private Shared ReadOnly DatePattern As New Regex("^\d{4}-\d{2}-\d{2}([ T]\d{2}:\d{2}(:\d{2}(\.\d+)?)?)?$")

@@ -639,4 +639,37 @@ Public Class ObjectTests
         End Try
     End Sub
 
+    ''' <summary>Version 2 (civil): the passport saved as PDF shows a component's number value and its OHP line.</summary>
+    <Fact>
+    Public Sub SavesTheVersion2PassportAsPdf()
+        For Each statement In {
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13010, 'I13-10', 'Gemaal Havenweg', 1, 13001, 13001, 13001, '1')",
+            "INSERT INTO TBU001 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLU003, FLU006, FLU008, FLU012) VALUES (13010, 'BK10', 'Toegangsdeur', 1, '4', '2', 'Toegangsdeur', 13001)",
+            "INSERT INTO TBU008 (KEYID, FLD_OM, FLD_AD) VALUES (13010, 'Breedte', 1)",
+            "INSERT INTO TBU010 (FLD_OM, FLD_AD, FLU001, FLU002, FLU004, FLU005) VALUES ('Breedte (mm)', 1, 13010, 13010, '5', '1')",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLU004) VALUES (13010, 1, 13010, 13010)",
+            "INSERT INTO TBU007 (FLD_AD, FLU001, FLU002, FLU006) VALUES (1, 13010, 13010, 4321.5)",
+            "INSERT INTO TAB028 (FLD_OM, FLD_AD, FLD004, FLD035, FLD047, FLD025, FLD007, FLD053, FLD033) VALUES ('Deur vervangen', 1, 13010, 'PP', '2031', 15, 3, 125, 375)"}
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+        Dim main = _program.MainWindow()
+        Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 2
+        Try
+            _program.OnUi(main, Sub() main.OpenObject("13010"))
+            Dim details = _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible)).ObjectDetailsCivielCtrl1
+            Dim file = IO.Path.Combine(Folder, "i13-paspoort-civiel.pdf")
+            IO.File.Delete(file)
+            _program.Press(main, Sub() details.btnToPDF.PerformClick())
+            ChooseFile(file)
+            Assert.Equal("PDF", Soon(main, Function() If(IO.File.Exists(file) AndAlso main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F"), "PDF", Nothing)))
+            Dim text = PdfText(file)
+            Assert.Contains("Toegangsdeur", text)
+            Assert.Matches("4[.,]321[.,]50", text)
+            Assert.Contains("Deur vervangen", text)
+            Assert.Matches("€ 375[.,]00", text)
+        Finally
+            Galderia.SAM.Win.WinApp.Main.SAMConfig.Version = 1
+        End Try
+    End Sub
+
 End Class
