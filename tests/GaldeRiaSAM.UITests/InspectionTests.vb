@@ -171,6 +171,42 @@ Public Class InspectionTests
         Assert.Contains("Alles nagelopen", Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14001"))
     End Sub
 
+    ''' <summary>Jobs 41 and 46: a component's condition and remark set in an inspection show in the screen after a reload
+    ''' and in the inspection's report.</summary>
+    <Fact>
+    Public Sub KeepsAComponentsConditionForItsInspection()
+        Dim main = _program.MainWindow()
+        Dim ohpFields = Function(control As ObjectInspectionV2Ctrl)
+                            control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text.StartsWith("Bouwkundig")).Expanded = True
+                            Dim fields = AllControls(control.UltraExplorerBar1).ToList
+                            Return Tuple.Create(fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).First(Function(c) c.Items.Count = 3),
+                                                fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionOHPComponent))
+                        End Function
+        Dim inspection = OpenInspection(main, "14001", 14003)
+        _program.OnUi(main, Sub()
+                                Dim ohp = ohpFields(inspection)
+                                ohp.Item1.Value = 14001
+                                ohp.Item2.Value = "Goot lekt"
+                                Leave(ohp.Item2)
+                            End Sub)
+        _program.Press(main, Sub() inspection.btnSave.PerformClick())
+        WaitUntil(Function() Not _program.OnUi(main, Function() inspection.Inspection.IsChanged))
+        _program.OnUi(main, Sub() main.CloseObjectWindow("14001"))
+        inspection = OpenInspection(main, "14001", 14003)
+        Assert.Equal("14001|Goot lekt", _program.OnUi(main, Function()
+                                                                 Dim ohp = ohpFields(inspection)
+                                                                 Return ohp.Item1.Value.ToString & "|" & ohp.Item2.Value.ToString
+                                                             End Function))
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie14003.pdf")
+        IO.File.Delete(file)
+        ClickTool(main, inspection.UltraToolbarsManager1, "To PDF")
+        AnswerDialog(file)
+        WaitUntil(Function() IO.File.Exists(file) AndAlso _program.OnUi(main, Function() main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F")))
+        Dim text = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+        Assert.Contains("Uitstekend", text)
+        Assert.Contains("Goot lekt", text)
+    End Sub
+
     ''' <summary>Job 42: closing asks for the inspection date first (a harmless mistake), then closes and locks the inspection.</summary>
     <Fact>
     Public Sub ClosesAnInspectionOnceItHasADate()
@@ -456,6 +492,36 @@ Public Class InspectionTests
                                 RaiseOf(list.UltraGrid1, "DoubleClickRow", New Infragistics.Win.UltraWinGrid.DoubleClickRowEventArgs(row, Infragistics.Win.UltraWinGrid.RowArea.Cell))
                             End Sub)
         Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("O14001")))
+    End Sub
+
+    ''' <summary>Job 54: the inspection analysis filtered on the component kind, with the last two assessments of the component's
+    ''' inspection lines (Conditie) and the last two conditions of its history (beoordeling), each on the list's own scale.</summary>
+    <Fact>
+    Public Sub AnalysesInspectionsByComponentKind()
+        For Each statement In {"INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14005, 'I14-5', 'Analysegemaal', 1, 14001, 14001, '1')",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14040, '014040', 'Ronde 2023', 14005, '2023-04-01 00:00:00', '2', 1), (14041, '014041', 'Ronde 2024', 14005, '2024-04-01 00:00:00', '2', 1)",
+                               "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14005, 14005, 14002), (14006, 14005, 14001)",
+                               "INSERT INTO TBU005 (KEYID, FLU001, FLU002, FLU004) VALUES (14040, 14005, '2', 14040), (14041, 14006, '1', 14040), (14042, 14005, '4', 14041), (14043, 14006, '1', 14041)",
+                               "INSERT INTO TBU034 (FLU001, FLU002, FLU003, FLU004) VALUES (14005, '2023-04-01 00:00:00', 14001, 14040), (14005, '2024-04-01 00:00:00', 14002, 14041)"}
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+        Dim main = _program.MainWindow()
+        Dim list = _program.OnUi(main, Function()
+                                           GetType(FormMain).GetMethod("openList", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main, {-1})
+                                           Return CType(main.windowContainer.GetWindowObject("L-1"), ListBRLDetailsCtrl)
+                                       End Function)
+        _program.OnUi(main, Sub() list.tvwFields.Nodes("Filters").Nodes("Components").Nodes("TBU001.FLU003_4").CheckedState = CheckState.Checked)
+        ClickTool(main, list.UltraToolbarsManager1, "Refresh")
+        Dim rows As List(Of Infragistics.Win.UltraWinGrid.UltraGridRow) = Nothing
+        WaitUntil(Function() _program.OnUi(main, Function()
+                                                     rows = list.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).ToList
+                                                     Return rows.Any(Function(r) CInt(r.Cells("ID").Value) = 14005)
+                                                 End Function))
+        _program.OnUi(main, Sub()
+                                Assert.All(rows, Sub(r) Assert.Equal("Bouwkundig", r.Cells("ComponentType").Text))
+                                Dim row = rows.Single(Function(r) CInt(r.Cells("ID").Value) = 14005)
+                                Assert.Equal("Vervangen|Redelijk|Onvoldoende|Slecht", String.Join("|", {"Conditie", "Conditie -1", "Huidige beoordeling", "Vorige beoordeling"}.Select(Function(c) row.Cells(c).Text)))
+                            End Sub)
     End Sub
 
     ''' <summary>Job 48: inspections in version 2: a header field and a condition saved at once, new, switch, copy and close.</summary>
