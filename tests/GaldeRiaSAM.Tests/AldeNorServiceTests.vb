@@ -92,6 +92,17 @@ Public Class AldeNorServiceTests
         Assert.Equal("GetDataDB: Geen records gevonden!", err)
     End Sub
 
+    ''' <summary>As in SQL Server, a numeric expression that reads a decimal column is decimal, also a whole number, through a
+    ''' table's alias and with an ORDER BY on its own name; one that reads none stays whole.</summary>
+    <Fact>
+    Public Sub ExpressionsOverDecimalColumnsAreDecimal()
+        Assert.True(_sw.ExecuteDB("INSERT INTO TBU007 (FLU001, FLU006) VALUES (-7, 12)", False))
+        Dim table As DataTable = Nothing, err As String = ""
+        Assert.True(_sw.GetDataDB(table, "SELECT ISNULL(V.FLU006, 0) AS N, ISNULL(V.KEYID, -1) AS K, SUM(FLU006) * 2 AS S FROM TBU007 AS V WHERE V.FLU001 = -7 GROUP BY V.KEYID ORDER BY N", "X", err), err)
+        Assert.Equal({GetType(Decimal), GetType(Integer), GetType(Decimal)}, table.Columns.Cast(Of DataColumn).Select(Function(c) c.DataType).ToArray)
+        Assert.Equal(24D, table.Rows(0)("S"))
+    End Sub
+
     <Fact>
     Public Sub ExecuteDBAndGetDataSysChangeAndReadTheSameDatabase()
         Assert.True(_sw.ExecuteDB("INSERT INTO Users (Name, Description, [Type], Password) VALUES ('Beheer', 'Beheerder', 1, 'geheim')", False))
@@ -140,6 +151,38 @@ Public Class AldeNorServiceTests
         Assert.True(copy.Delete(copyId, err), err)
         Assert.False(copy.Load(copyId))
         Assert.False(copy.Delete(copyId, err))
+    End Sub
+
+    ''' <summary>The condition history (TBU034) keeps one row per component and inspection, dated as the inspection also when
+    ''' its date comes later, and left as it was once the inspection is closed.</summary>
+    <Fact>
+    Public Sub ConditionHistoryKeepsOneRowPerComponentAndInspection()
+        Dim id = NewObject("CH1", "Gemaal Historie")
+        Dim record = _sw.GetRecord("TBU004"), err As String = ""
+        Assert.True(record.Add())
+        record.PutField("FLU001", id)
+        record.PutField("FLU003", "1")
+        Assert.True(record.Save(err), err)
+        Dim inspection = CInt(record.GetField("KEYID"))
+        Dim component = _sw.GetRecord("TAB034")
+        Assert.True(component.Add())
+        component.PutField("FLD001", id)
+        Assert.True(component.Save(err), err)
+        For Each change In {Tuple.Create("FLU002", CObj(3)), Tuple.Create("FLU007", CObj("Roest"))}
+            component.PutField("FLU006", inspection)
+            component.PutField(change.Item1, change.Item2)
+            Assert.True(component.Save(err), err)
+        Next
+        Assert.True(_sw.ExecuteDB("UPDATE TBU004 SET FLU002 = '01-03-2024' WHERE KEYID = " & inspection, False))
+        Dim history = "SELECT COUNT(*) || '|' || MAX(FLU003) || '|' || MAX(FLD_OM) || '|' || MAX(FLU004) || '|' || MAX(FLU002) AS H FROM TBU034 WHERE FLU001 = " & component.GetField("KEYID")
+        Dim row As DataRow = Nothing
+        Assert.True(_sw.GetDataDB(row, history, "X", err), err)
+        Assert.Equal("1|3|Roest|" & inspection & "|2024-03-01 00:00:00", row("H"))
+        Assert.True(_sw.ExecuteDB("UPDATE TBU004 SET FLU003 = '2' WHERE KEYID = " & inspection, False))
+        component.PutField("FLU002", 4)
+        Assert.True(component.Save(err), err)
+        Assert.True(_sw.GetDataDB(row, history, "X", err), err)
+        Assert.Equal("1|3|Roest|" & inspection & "|2024-03-01 00:00:00", row("H"))
     End Sub
 
     <Fact>
