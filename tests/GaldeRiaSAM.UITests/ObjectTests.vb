@@ -581,15 +581,20 @@ Public Class ObjectTests
     Public Sub SavesThePassportAsPdf()
         Dim main = _program.MainWindow()
         Dim details = OpenPassport(main, "13001").ObjectDetailsCtrl1
-        Dim file = IO.Path.Combine(Folder, "i13-paspoort.pdf")
-        IO.File.Delete(file)
-        _program.Press(main, Sub() details.btnToPDF.PerformClick())
-        ChooseFile(file)
-        Assert.Equal("PDF", Soon(main, Function() If(IO.File.Exists(file) AndAlso main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F"), "PDF", Nothing)))
-        Dim text = PdfText(file)
+        Dim text = SavedPdf(main, Sub() details.btnToPDF.PerformClick(), "i13-paspoort.pdf")
         Assert.Contains("I13-01", text)
         Assert.Contains("Dorpsstraat", text)
     End Sub
+
+    ''' <summary>The text of the PDF that the click saves under this name, once the program shows it in a tab.</summary>
+    Private Function SavedPdf(ByVal main As FormMain, ByVal click As Action, ByVal name As String) As String
+        Dim file = IO.Path.Combine(Folder, name)
+        IO.File.Delete(file)
+        _program.Press(main, click)
+        ChooseFile(file)
+        Assert.Equal("PDF", Soon(main, Function() If(IO.File.Exists(file) AndAlso main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F"), "PDF", Nothing)))
+        Return PdfText(file)
+    End Function
 
     Private Shared Function PdfText(ByVal file As String) As String
         Dim run = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
@@ -657,12 +662,7 @@ Public Class ObjectTests
         Try
             _program.OnUi(main, Sub() main.OpenObject("13010"))
             Dim details = _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible)).ObjectDetailsCivielCtrl1
-            Dim file = IO.Path.Combine(Folder, "i13-paspoort-civiel.pdf")
-            IO.File.Delete(file)
-            _program.Press(main, Sub() details.btnToPDF.PerformClick())
-            ChooseFile(file)
-            Assert.Equal("PDF", Soon(main, Function() If(IO.File.Exists(file) AndAlso main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F"), "PDF", Nothing)))
-            Dim text = PdfText(file)
+            Dim text = SavedPdf(main, Sub() details.btnToPDF.PerformClick(), "i13-paspoort-civiel.pdf")
             Assert.Contains("Toegangsdeur", text)
             Assert.Matches("4[.,]321[.,]50", text)
             Assert.Contains("Deur vervangen", text)
