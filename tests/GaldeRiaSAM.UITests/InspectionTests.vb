@@ -536,6 +536,17 @@ Public Class InspectionTests
                 AnswerDialog(photo)
                 WaitUntil(Function() Value("SELECT COUNT(*) FROM TBU013 WHERE FLU007 = " & order) = "1")
                 WaitUntil(Function() Not _program.OnUi(main, Function() add.Visible))
+                ' A second work order lies below the first, past the group's first 82 pixels, and takes an edit.
+                _program.OnUi(main, Sub() tagged("AddWOTag").PerformClick())
+                Dim second = Value("SELECT MAX(KEYID) FROM TAB050 WHERE FLU001 = 14020 AND FLD089 = '14003'")
+                _program.OnUi(main, Sub()
+                                        Dim container = control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text = "Dak en gevel").Container
+                                        Dim description = AllControls(container).OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) t.Tag IsNot Nothing AndAlso t.Tag.GetType.Name = "TableFieldTag" AndAlso Equals(t.Value, "Inspectiebeschrijving"))
+                                        Assert.True(container.RectangleToScreen(container.ClientRectangle).Contains(description.Parent.RectangleToScreen(description.Bounds)))
+                                        description.Value = "Hemelwaterafvoer vervangen"
+                                        Leave(description)
+                                    End Sub)
+                Assert.Equal("Hemelwaterafvoer vervangen", Value("SELECT FLD_OM FROM TAB050 WHERE KEYID = " & second))
             End Sub)
     End Sub
 

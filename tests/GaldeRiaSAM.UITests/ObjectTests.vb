@@ -47,7 +47,10 @@ Public Class ObjectTests
             "INSERT INTO TAB052 (KEYID, FLD_ID, FLD_OM, FLD_AD) VALUES (13002, '3', 'Matig', 1)",
             "INSERT INTO TBU019 (FLU001, FLU004, FLU005, FLU007, FLU008) VALUES ('1234AB', 'Dorpsstraat', 'Teststad', '52,2', '5,2')",
             "INSERT INTO TBU019 (FLU001, FLU004, FLU005, FLU007, FLU008) VALUES ('9999ZZ', 'Nieuwe Weg', 'Nieuwdorp', '53,1', '6,1')",
-            "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) SELECT 1, 2, 1, f, 8191, 0 FROM (SELECT 'FRA008' AS f UNION SELECT 'FRA009' UNION SELECT 'FRA023' UNION SELECT 'FRA034')"}
+            "INSERT INTO Authorizations (Admin, UserRole, [Application], [Form], Granted, Denied) SELECT 1, 2, 1, f, 8191, 0 FROM (SELECT 'FRA008' AS f UNION SELECT 'FRA009' UNION SELECT 'FRA023' UNION SELECT 'FRA034')",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13004, 'I13-06', 'Gemaal Lange Rij', 1, 13001, 13001, 13001, '1')",
+            "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLU004) VALUES (13004, 1, 13004, 13001), (13005, 1, 13004, 13001), (13006, 1, 13004, 13001), (13007, 1, 13004, 13001)",
+            "INSERT INTO TAB028 (KEYID, FLD_OM, FLD_AD, FLD004, FLD035) VALUES (13001, 'Filter reinigen', 1, 13001, 'PP'), (13002, 'Motor smeren', 1, 13001, 'PP')"}
             Assert.True(_program.Data.ExecuteDB(statement, False), statement)
         Next
         _seeded = True
@@ -122,6 +125,17 @@ Public Class ObjectTests
             Threading.Thread.Sleep(100)
         Loop While Date.Now < until
         Return If(row Is Nothing, Nothing, row(0).ToString)
+    End Function
+
+    ''' <summary>Whether a field lies wholly within the visible part of a container, and of every panel between.</summary>
+    Private Shared Function Reachable(ByVal field As Control, ByVal container As Control) As Boolean
+        Dim area = field.Parent.RectangleToScreen(field.Bounds)
+        Dim c = field.Parent
+        Do
+            If Not c.RectangleToScreen(c.ClientRectangle).Contains(area) Then Return False
+            If c Is container Then Return True
+            c = c.Parent
+        Loop
     End Function
 
     <Fact>
@@ -296,6 +310,34 @@ Public Class ObjectTests
         Assert.Equal("13002|Deur klemt", Field("SELECT FLU002 || '|' || FLU007 FROM TAB034 WHERE KEYID = 13001"))
     End Sub
 
+    ''' <summary>Jobs 22 and 23 on a passport with four components: the fourth condition row and the last component
+    ''' value lie past the first 82 pixels of their groups, are shown and take an edit.</summary>
+    <Fact>
+    Public Sub ReachesAndEditsEveryRowOfALongPassport()
+        Dim main = _program.MainWindow()
+        Dim details = OpenPassport(main, "13004").ObjectDetailsCtrl1
+        Dim fourth = _program.OnUi(main, Function()
+                                             Dim groups = details.ebPassPort.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup)
+                                             Dim conditions = groups.First(Function(g) g.Text = "Algehele beoordelingen")
+                                             Dim values = groups.First(Function(g) g.Text.StartsWith("Elektra"))
+                                             conditions.Expanded = True
+                                             values.Expanded = True
+                                             details.btnEditStart.PerformClick()
+                                             Dim combos = conditions.Container.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).ToList
+                                             Assert.Equal(4, combos.Count)
+                                             Assert.True(Reachable(combos(3), conditions.Container))
+                                             combos(3).Value = 13002
+                                             Dim power = values.Container.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).Last
+                                             Assert.True(Reachable(power, values.Container))
+                                             power.Text = "30 kW"
+                                             Leave(power)
+                                             details.btnEditFinish.PerformClick()
+                                             Return CInt(combos(3).Tag)
+                                         End Function)
+        Assert.Equal("13002", Field("SELECT FLU002 FROM TAB034 WHERE KEYID = " & fourth))
+        Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU007 WHERE FLU001 BETWEEN 13004 AND 13007 AND FLU004 = '30 kW'"))
+    End Sub
+
     <Fact>
     Public Sub CopiesAnObject()
         Dim main = _program.MainWindow()
@@ -344,6 +386,7 @@ Public Class ObjectTests
                                 ProgramFixture.Find(Of Infragistics.Win.UltraWinEditors.UltraComboEditor)(pumps, "comboTo").Value = 13001
                             End Sub)
         Dim copy = _program.OnUi(main, Function() pumps.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).First(Function(b) b.Text = "Kopieer" AndAlso b.Visible))
+        Assert.True(_program.OnUi(main, Function() Reachable(copy, pumps)))
         _program.Press(main, Sub() copy.PerformClick())
         Assert.Contains("moeten verschillend zijn", _program.AnswerMessage())
         _program.OnUi(main, Sub()
@@ -543,6 +586,7 @@ Public Class ObjectTests
         Dim pick = OpenedDialog(Of FormConnect2Map)()
         Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick))
         _program.OnUi(pick, Sub()
+                                Assert.True(Reachable(pick.UltraButton1, pick))
                                 GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
                                 pick.UltraButton1.PerformClick()
                                 pick.Close()
@@ -628,6 +672,19 @@ Public Class ObjectTests
             Assert.Equal("Hoofdkast", Field("SELECT FLU003 FROM TAB034 WHERE KEYID = 13001"))
             Dim added = Field("SELECT MAX(KEYID) || '|' || COUNT(*) FROM TAB034 WHERE FLD001 = 13001 AND FLU004 = 13001 AND FLD009 IS NULL").Split("|"c)
             Assert.Equal("2", added(1))
+            ' The added component and the second OHP line of the first lie past the group's first 82 pixels.
+            _program.OnUi(main, Sub()
+                                    Dim title = group.Container.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).Last(Function(t) t.Left = 0)
+                                    Assert.True(Reachable(title, group.Container))
+                                    title.Text = "Reservekast"
+                                    Leave(title)
+                                    Dim line = Part(Of Infragistics.Win.UltraWinEditors.UltraTextEditor)(group.Container, Function(t) Equals(t.Value, "Motor smeren"))
+                                    Assert.True(Reachable(line, group.Container))
+                                    line.Text = "Motor en lagers smeren"
+                                    Leave(line)
+                                End Sub)
+            Assert.Equal("Reservekast", Field("SELECT FLU003 FROM TAB034 WHERE KEYID = " & added(0)))
+            Assert.Equal("Motor en lagers smeren", Field("SELECT FLD_OM FROM TAB028 WHERE KEYID = 13002"))
             _program.OnUi(main, Sub()
                                     Dim delete = group.Container.Controls.OfType(Of Infragistics.Win.Misc.UltraButton).Last(Function(b) b.Text = "-")
                                     delete.PerformClick()

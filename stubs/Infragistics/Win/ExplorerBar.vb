@@ -69,16 +69,40 @@ Namespace Infragistics.Win.UltraWinExplorerBar
     End Class
 
     Public Class UltraExplorerBarGroupSettings
+        Private _containerHeight As Integer = -1
+        Friend Group As UltraExplorerBarGroup
+
         Public Property Style As GroupStyle
-        Public Property ContainerHeight As Integer = -1
+
+        ' A changed height lays the group's bar out again.
+        Public Property ContainerHeight As Integer
+            Get
+                Return _containerHeight
+            End Get
+            Set(value As Integer)
+                _containerHeight = value
+                If Group IsNot Nothing Then Group.Changed()
+            End Set
+        End Property
+
         Public Property ShowExpansionIndicator As DefaultableBoolean
         Public ReadOnly Property AppearancesSmall As New AppearancesSmall()
         Public ReadOnly Property AppearancesLarge As New AppearancesLarge()
         Public ReadOnly Property ItemAreaInnerMargins As New UltraExplorerBarMargins()
     End Class
 
+    ' A height given to the container of a group becomes the group's ContainerHeight, at which the bar
+    ' lays the group out; the bar's own layout leaves it as it is.
     Public Class UltraExplorerBarContainerControl
         Inherits Panel
+        Friend Group As UltraExplorerBarGroup
+
+        Protected Overrides Sub SetBoundsCore(x As Integer, y As Integer, width As Integer, height As Integer, specified As BoundsSpecified)
+            Dim resized = Group IsNot Nothing AndAlso Group._container Is Me AndAlso (specified And BoundsSpecified.Height) <> 0 AndAlso height <> Me.Height AndAlso
+                          Not (Group.Bar IsNot Nothing AndAlso Group.Bar.LayingOut)
+            MyBase.SetBoundsCore(x, y, width, height, specified)
+            If resized Then Group.Settings.ContainerHeight = height
+        End Sub
     End Class
 
     Public Class UltraExplorerBarItem
@@ -149,6 +173,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
 
         Public Sub New()
             _items = New UltraExplorerBarItemsCollection(Me)
+            _settings.Group = Me
         End Sub
 
         Public Property Key As String
@@ -217,6 +242,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             End Get
             Set(value As UltraExplorerBarContainerControl)
                 _container = value
+                If value IsNot Nothing Then value.Group = Me
                 If Bar IsNot Nothing AndAlso value IsNot Nothing AndAlso value.Parent IsNot Bar Then Bar.Controls.Add(value)
                 Changed()
             End Set
@@ -372,6 +398,7 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         Private ReadOnly _margins As New UltraExplorerBarMargins()
         Private _initializing As Boolean
         Private _style As UltraExplorerBarStyle
+        Friend LayingOut As Boolean
 
         Public Event GroupExpanding(sender As Object, e As CancelableGroupEventArgs)
         Public Event GroupCollapsing(sender As Object, e As CancelableGroupEventArgs)
@@ -492,6 +519,16 @@ Namespace Infragistics.Win.UltraWinExplorerBar
         End Sub
 
         Protected Overrides Sub OnLayout(levent As LayoutEventArgs)
+            Dim outer = LayingOut
+            LayingOut = True
+            Try
+                LayOut(levent)
+            Finally
+                LayingOut = outer
+            End Try
+        End Sub
+
+        Private Sub LayOut(levent As LayoutEventArgs)
             MyBase.OnLayout(levent)
             If _initializing Then Return
             Dim width = ClientSize.Width - _margins.Left - _margins.Right

@@ -163,6 +163,13 @@ Namespace Infragistics.Win.Misc
             a.ApplyTo(Me)
             _clientArea.BackgroundImage = a.ImageValue
         End Sub
+
+        ' The client area takes the panel's size at once, also while the panel's layout is suspended, so that
+        ' the controls anchored in it keep their distances to the panel's edges.
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            _clientArea.Bounds = DisplayRectangle
+        End Sub
     End Class
 
     ' A button that drops down the PopupMenuTool named by PopupItemKey from PopupItemProvider.
