@@ -40,7 +40,7 @@ Public Class ObjectTests
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13002, 1, 13001, 13001, 'Pomp 1', 13002)",
             "INSERT INTO TAB034 (KEYID, FLD_AD, FLD001, FLD009, FLU001, FLU004) VALUES (13003, 1, 13001, 13002, 'Pomp 2', 13002)",
             "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13003, 'I13-04', 'Oude put', 1, 13001, 13001, 13002, '1')",
-            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13004, 'I13-06', 'Put Molenweg', 1, 13001, 13001, 13002, '1')",
+            "INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD005, FLD006, FLU060) VALUES (13005, 'I13-07', 'Put Molenweg', 1, 13001, 13001, 13002, '1')",
             "INSERT INTO TBU036 (KEYID, FLD_OM, FLD_AD, FLU001, FLU002) VALUES (13001, 'Loost op', 1, 'Gemaal', 'Ontvangende put')",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU003) VALUES (13001, 1, 13001, 13001, 13001)",
             "INSERT INTO TBU007 (KEYID, FLD_AD, FLU001, FLU002, FLU004) VALUES (13002, 1, 13002, 13002, '15 kW')",
@@ -627,8 +627,8 @@ Public Class ObjectTests
         Try
             Dim open = Function()
                            _program.OnUi(main, Sub()
-                                                   If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13004") Then main.CloseObjectWindow("13004")
-                                                   main.OpenObject("13004")
+                                                   If main.windowContainer IsNot Nothing AndAlso main.windowContainer.WindowExists("O13005") Then main.CloseObjectWindow("13005")
+                                                   main.OpenObject("13005")
                                                End Sub)
                            Return _program.OnUi(main, Function() Part(Of ObjectFormCiviel)(main.windowContainer, Function(f) f.Visible)).ObjectDetailsCivielCtrl1
                        End Function
@@ -647,7 +647,7 @@ Public Class ObjectTests
                                     pick.Close()
                                 End Sub)
             _program.OnUi(main, Sub() details.btnChange.PerformClick())
-            Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13004")
+            Dim stored = Field("SELECT FLU003 || '|' || FLU004 FROM TAB033 WHERE KEYID = 13005")
             Assert.Matches("^-?[0-9]+,[0-9]+\|-?[0-9]+,[0-9]+$", stored)
             details = open()
             Assert.Equal(stored, _program.OnUi(main, Function() details.txtGPSX.Text & "|" & details.txtGPSY.Text))
