@@ -312,6 +312,36 @@ Public Class MainWindowTests
         Assert.Empty(Tabs(main))
     End Sub
 
+    ''' <summary>Job 15: closing an object whose inspection is not saved asks once; answered No, the tab closes.</summary>
+    <Fact>
+    Public Sub ClosingAnObjectWithAnUnsavedInspectionAsksOnce()
+        Dim main = MainWithObjects()
+        Dim code = Key("MW-G1")
+        If Not Exists("SELECT KEYID FROM TBU004 WHERE FLD_ID = 'MW-I1'") Then
+            Assert.True(_program.Data.ExecuteDB("INSERT INTO TBU004 (FLD_ID, FLD_OM, FLU001, FLU003) VALUES ('MW-I1', 'Ronde', " & code & ", '1')", False))
+        End If
+        Dim inspection = _program.OnUi(main, Function()
+                                                 main.OpenObject(code)
+                                                 Dim form = CType(main.windowContainer.GetWindowObject("O" & code), ObjectForm)
+                                                 ProgramFixture.Find(Of Infragistics.Win.UltraWinTabControl.UltraTabStripControl)(form, "MainTabStrip").Tabs("Inspection").Selected = True
+                                                 Dim control = ProgramFixture.Find(Of ObjectInspectionV2Ctrl)(form, "ObjectInspectionV2Ctrl")
+                                                 control.ListInspections.UltraGrid1.ActiveRow = control.ListInspections.UltraGrid1.Rows(0)
+                                                 control.txtRemarks.Value = "Niet bewaard"
+                                                 Raise(control.txtRemarks, "OnValidated", EventArgs.Empty)
+                                                 Return control
+                                             End Function)
+        Assert.True(_program.OnUi(main, Function() inspection.Inspection.IsChanged))
+        _program.Press(main, Sub() main.windowContainer.CloseWindow("O" & code))
+        Refuse()
+        Dim until = Date.Now.AddSeconds(10)
+        Do While Tabs(main).Contains("O" & code) AndAlso Date.Now < until
+            Threading.Thread.Sleep(100)
+        Loop
+        Threading.Thread.Sleep(1000)
+        Assert.False(Application.OpenForms.Cast(Of Form).Any(Function(f) f.GetType.Name = "MessageBoxForm"), "De vraag kwam een tweede keer")
+        Assert.DoesNotContain("O" & code, Tabs(main))
+    End Sub
+
     <Fact>
     Public Sub SelectingAnotherTabHidesTheObjectRibbonAndBackShowsIt()
         Dim main = MainWithObjects()

@@ -182,6 +182,18 @@ Namespace Infragistics.Win.UltraWinGrid
             If _syncPending Then BeginInvoke(New MethodInvoker(AddressOf SyncView))
         End Sub
 
+        ''' <summary>Moved or removed, the view binds again and moves its current cell: no row is activated or deactivated by that.</summary>
+        Protected Overrides Sub OnBindingContextChanged(e As EventArgs)
+            Dim was = _syncing
+            _syncing = True
+            Try
+                MyBase.OnBindingContextChanged(e)
+            Finally
+                _syncing = was
+            End Try
+            SelectEntryOf(_activeRow)
+        End Sub
+
         Private ReadOnly Property ShowFilterRow As Boolean
             Get
                 Return DisplayLayout.Override.FilterUIType = FilterUIType.FilterRow AndAlso DisplayLayout.Override.AllowRowFiltering <> DefaultableBoolean.False

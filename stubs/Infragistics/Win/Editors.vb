@@ -163,7 +163,7 @@ Namespace Infragistics.Win.UltraWinEditors
     End Class
 
     ' A combo of ValueListItems (or of a bound DataSource); Value is the selected item's DataValue
-    ' (or the typed text when that is not in the list), DBNull when nothing is selected.
+    ' (or the typed text when that is not in the list), Nothing when nothing is selected and no text typed.
     Public Class UltraComboEditor
         Inherits ComboBox
         Implements ISupportInitialize
@@ -221,7 +221,7 @@ Namespace Infragistics.Win.UltraWinEditors
                     Return DirectCast(MyBase.SelectedItem, ValueListItem).DataValue
                 End If
                 If _dropDownStyle <> DropDownStyle.DropDownList AndAlso Text <> "" Then Return Text
-                Return DBNull.Value
+                Return Nothing
             End Get
             Set(value As Object)
                 SetValue(value, True)
@@ -398,13 +398,15 @@ Namespace Infragistics.Win.UltraWinEditors
 
     ' The shared part of the numeric and currency editors: a text box that accepts a number, shows it
     ' with the decimals of MaskInput ("nnnnn.nn", "{double:2.2}", "{currency:7.2}") and gives it as Value
-    ' (Integer, Double or Decimal; DBNull when empty).
+    ' (Integer, Double or Decimal; DBNull when empty, except for the numeric editor: see KeepsLastValue).
+    ' No ValueChanged is raised between BeginInit and EndInit.
     Public MustInherit Class UltraNumericEditorBase
         Inherits TextBox
         Implements ISupportInitialize
         Private _maskInput As String = ""
         Private _settingValue As Boolean
         Private _lastValue As Object = DBNull.Value
+        Private _initializing As Boolean
 
         Public Event ValueChanged As EventHandler
 
@@ -434,6 +436,13 @@ Namespace Infragistics.Win.UltraWinEditors
             End Get
         End Property
 
+        ' True when an emptied editor keeps its last valid value (0 when it never had one) instead of DBNull.
+        Protected Overridable ReadOnly Property KeepsLastValue As Boolean
+            Get
+                Return False
+            End Get
+        End Property
+
         Protected Overridable ReadOnly Property ValueType As NumericType
             Get
                 Return If(IsCurrency, NumericType.Decimal, NumericType.Double)
@@ -456,9 +465,11 @@ Namespace Infragistics.Win.UltraWinEditors
             Get
                 Dim t = Text.Trim()
                 If IsCurrency Then t = t.Replace(CultureInfo.CurrentCulture.NumberFormat.CurrencySymbol, "").Trim()
-                If t = "" Then Return DBNull.Value
+                If t = "" AndAlso Not KeepsLastValue Then Return DBNull.Value
                 Dim d As Decimal
-                If Not Decimal.TryParse(t, NumberStyles.Number Or NumberStyles.AllowCurrencySymbol, CultureInfo.CurrentCulture, d) Then Return _lastValue
+                If t = "" OrElse Not Decimal.TryParse(t, NumberStyles.Number Or NumberStyles.AllowCurrencySymbol, CultureInfo.CurrentCulture, d) Then
+                    If Not (KeepsLastValue AndAlso IsNull(_lastValue)) Then Return _lastValue
+                End If
                 Select Case ValueType
                     Case NumericType.Integer : Return CInt(Math.Round(d))
                     Case NumericType.Decimal : Return d
@@ -472,8 +483,9 @@ Namespace Infragistics.Win.UltraWinEditors
                 Finally
                     _settingValue = False
                 End Try
+                If IsNull(value) Then _lastValue = DBNull.Value
                 _lastValue = Me.Value
-                RaiseEvent ValueChanged(Me, EventArgs.Empty)
+                If Not _initializing Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
             End Set
         End Property
 
@@ -519,9 +531,11 @@ Namespace Infragistics.Win.UltraWinEditors
         End Sub
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
+            _initializing = True
         End Sub
 
         Public Sub EndInit() Implements ISupportInitialize.EndInit
+            _initializing = False
         End Sub
     End Class
 
@@ -535,6 +549,12 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides ReadOnly Property ValueType As NumericType
             Get
                 Return NumericType
+            End Get
+        End Property
+
+        Protected Overrides ReadOnly Property KeepsLastValue As Boolean
+            Get
+                Return True
             End Get
         End Property
     End Class
