@@ -156,6 +156,25 @@ Public Class ConfigTests
         Execute("DELETE FROM TBU016 WHERE FLD_ID IN ('NAMESUPPLIER', 'PASSPORTCOMPACT', 'INDEXATIE')")
     End Sub
 
+    ''' <summary>Job 84: the first save of an organisation without settings, the indexation left untouched, is read back.</summary>
+    <Fact>
+    Public Sub GeneralSettingsAreSavedOnANewOrganisation()
+        _program.MainWindow()
+        Execute("DELETE FROM TBU016 WHERE FLD_ID IN ('NAMESUPPLIER', 'PASSPORTCOMPACT', 'INDEXATIE')")
+        Dim config = OpenGroup(1)
+        Dim settings = ShowTab(Of ConfigSettingsCtrl)(config, "Settings")
+        Type(settings, "txtNameSupplier", "Uitvoerder")
+        Click(settings, "btnSave")
+        Assert.Equal("Uitvoerder", Main.GetAdminInfo("NAMESUPPLIER", "Leverancier"))
+        CloseGroup(1)
+        config = OpenGroup(1)
+        settings = ShowTab(Of ConfigSettingsCtrl)(config, "Settings")
+        Assert.Equal("Uitvoerder", _program.OnUi(settings, Function() settings.txtNameSupplier.Text))
+        Assert.Equal(0.0, _program.OnUi(settings, Function() CDbl(settings.numIndexatie.Value)))
+        CloseGroup(1)
+        Execute("DELETE FROM TBU016 WHERE FLD_ID IN ('NAMESUPPLIER', 'PASSPORTCOMPACT', 'INDEXATIE')")
+    End Sub
+
     <Fact>
     Public Sub PersonnelAreAddedEditedAndNeedALastName()
         Execute("INSERT INTO TAB016 (FLD_OM, FLD_AD) VALUES ('Cfg monteur', 1)")

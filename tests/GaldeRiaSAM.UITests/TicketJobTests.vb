@@ -197,6 +197,37 @@ Public Class TicketJobTests
         End Try
     End Sub
 
+    ''' <summary>Jobs 56, 60 and 62: a new ticket, job or V2 maintenance item without an Omschrijving gives the screen's message and saves nothing.</summary>
+    <Fact>
+    Public Sub TicketJobAndMaintenanceWithoutDescriptionAreRefused()
+        Dim tickets = _program.Rows("SELECT KEYID FROM TBU038").Rows.Count
+        Dim jobs = _program.Rows("SELECT KEYID FROM TAB050").Rows.Count
+        Try
+            Dim ticket = FindOne(Of ObjectTicketCtrl)(OpenObjectTab("Tickets"))
+            _program.OnUi(ticket, Sub() ticket.btnNew.PerformClick())
+            _program.Press(ticket, Sub() ticket.btnSave.PerformClick())
+            Assert.Contains("Omschrijving is een verplicht veld.", _program.AnswerMessage())
+            Dim job = FindOne(Of ObjectFailureCtrl)(OpenObjectTab("Actions"))
+            _program.OnUi(job, Sub() job.btnNew.PerformClick())
+            _program.Press(job, Sub() job.btnSave.PerformClick())
+            Assert.Contains("Omschrijving is een verplicht veld.", _program.AnswerMessage())
+            CloseWindows()
+            Main.SAMConfig.Version = 2
+            Dim window = _program.MainWindow()
+            _program.OnUi(window, Sub() window.OpenObject(_object2.ToString))
+            Dim form = _program.OnUi(window, Function() CType(window.windowContainer.UltraTabControl1.Tabs("O" & _object2).Tag, ObjectFormCiviel))
+            _program.OnUi(form, Sub() form.MainTabStrip.Tabs("Failures").Selected = True)
+            Dim maintenance = FindOne(Of ObjectFailureCivielCtrl)(form)
+            _program.OnUi(maintenance, Sub() maintenance.btnNew.PerformClick())
+            _program.Press(maintenance, Sub() maintenance.btnSave.PerformClick())
+            Assert.Contains("Omschrijving is een verplicht veld.", _program.AnswerMessage())
+            Assert.Equal({tickets, jobs}, {_program.Rows("SELECT KEYID FROM TBU038").Rows.Count, _program.Rows("SELECT KEYID FROM TAB050").Rows.Count})
+        Finally
+            CloseWindows()
+            Main.SAMConfig.Version = 1
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TicketDocumentIsAddedOpenedAndDeleted()
         Dim ticket = AddTicket("T15-M57", "Deksel klemt", _object2)
@@ -378,6 +409,30 @@ Public Class TicketJobTests
         End Try
     End Sub
 
+    ''' <summary>Job 64: with the state emptied, the batch says the state is required and changes no job.</summary>
+    <Fact>
+    Public Sub JobStatusInBatchNeedsAState()
+        Dim job = Add("TAB050", "T15-B3", "FLD_OM, FLD006, FLD050, FLU006", "'Batch drie', " & _object2 & ", '1', 1")
+        Dim main = _program.MainWindow()
+        Try
+            _program.OnUi(main, Sub() main.OpenConfig(ConfigurationGroups.Jobs))
+            Dim config = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("CONFIG" & CInt(ConfigurationGroups.Jobs)).Tag, ConfigForm))
+            _program.OnUi(config, Sub() config.MainTabStrip.Tabs("BatchJobs").Selected = True)
+            Dim ctrl = FindOne(Of BatchJobsCtrl)(config)
+            _program.OnUi(ctrl, Sub()
+                                    ctrl.RefreshList()
+                                    ctrl.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = job).Cells("CheckBox").Value = True
+                                    ctrl.cmbProgressState.Value = _jobState
+                                    ctrl.cmbProgressState.Value = DBNull.Value
+                                End Sub)
+            _program.Press(ctrl, Sub() ctrl.btnAction.PerformClick())
+            Assert.Contains("Status is verplicht", _program.AnswerMessage())
+            Assert.Equal("1", _program.Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & job).ToString)
+        Finally
+            CloseWindows()
+        End Try
+    End Sub
+
     <Fact>
     Public Sub JobsListDoubleClickOpensTheObjectAtTheJob()
         Dim job = Add("TAB050", "T15-A65", "FLD_OM, FLD006, FLD050", "'Kast schilderen', " & _object2 & ", '1'")
@@ -435,6 +490,25 @@ Public Class TicketJobTests
             Dim line = _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15-2'").Rows(0)
             Assert.Equal({"3", "1250", Date.Now.Year.ToString}, {line("FLU009").ToString, line("FLU006").ToString, line("FLU007").ToString})
             Assert.Equal(1250, _program.OnUi(ctrl, Function() CInt(ctrl.ListObjectOHPCtrl1.UltraGrid1.Rows(0).Cells("€Kosten").Value)))
+        Finally
+            CloseWindows()
+        End Try
+    End Sub
+
+    ''' <summary>Job 67: an emptied interval leaves the item as it was.</summary>
+    <Fact>
+    Public Sub MaintenancePlanItemKeepsItsIntervalWhenEmptied()
+        Dim before = _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15'").Rows(0).ItemArray
+        Try
+            Dim ctrl = FindOne(Of ObjectOHPCtrl)(OpenObjectTab("OHP"))
+            _program.OnUi(ctrl, Sub()
+                                    ctrl.ListObjectOHPCtrl1.UltraGrid1.ActiveRow = ctrl.ListObjectOHPCtrl1.UltraGrid1.Rows(0)
+                                    ctrl.btnEdit.PerformClick()
+                                    ctrl.txtInterval.Text = ""
+                                    Validate(ctrl.txtInterval)
+                                    ctrl.btnSave.PerformClick()
+                                End Sub)
+            Assert.Equal(before, _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15'").Rows(0).ItemArray)
         Finally
             CloseWindows()
         End Try
