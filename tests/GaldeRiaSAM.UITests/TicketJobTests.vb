@@ -165,6 +165,15 @@ Public Class TicketJobTests
         Return _program.Rows(sql).Rows(0)
     End Function
 
+    ''' <summary>Opens the batch tab of the jobs configuration and gives its list.</summary>
+    Private Function OpenBatchJobs() As BatchJobsCtrl
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.OpenConfig(ConfigurationGroups.Jobs))
+        Dim config = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("CONFIG" & CInt(ConfigurationGroups.Jobs)).Tag, ConfigForm))
+        _program.OnUi(config, Sub() config.MainTabStrip.Tabs("BatchJobs").Selected = True)
+        Return FindOne(Of BatchJobsCtrl)(config)
+    End Function
+
     <Fact>
     Public Sub ObjectTicketIsAddedWithCauseAndSolutionThenEdited()
         Try
@@ -387,12 +396,8 @@ Public Class TicketJobTests
     Public Sub JobStatusIsChangedInBatch()
         Dim jobs = {Add("TAB050", "T15-B1", "FLD_OM, FLD006, FLD050", "'Batch een', " & _object2 & ", '1'"),
                     Add("TAB050", "T15-B2", "FLD_OM, FLD006, FLD050", "'Batch twee', " & _object2 & ", '1'")}
-        Dim main = _program.MainWindow()
         Try
-            _program.OnUi(main, Sub() main.OpenConfig(ConfigurationGroups.Jobs))
-            Dim config = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("CONFIG" & CInt(ConfigurationGroups.Jobs)).Tag, ConfigForm))
-            _program.OnUi(config, Sub() config.MainTabStrip.Tabs("BatchJobs").Selected = True)
-            Dim ctrl = FindOne(Of BatchJobsCtrl)(config)
+            Dim ctrl = OpenBatchJobs()
             _program.OnUi(ctrl, Sub()
                                     ctrl.RefreshList()
                                     For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In ctrl.UltraGrid1.Rows
@@ -413,12 +418,8 @@ Public Class TicketJobTests
     <Fact>
     Public Sub JobStatusInBatchNeedsAState()
         Dim job = Add("TAB050", "T15-B3", "FLD_OM, FLD006, FLD050, FLU006", "'Batch drie', " & _object2 & ", '1', 1")
-        Dim main = _program.MainWindow()
         Try
-            _program.OnUi(main, Sub() main.OpenConfig(ConfigurationGroups.Jobs))
-            Dim config = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("CONFIG" & CInt(ConfigurationGroups.Jobs)).Tag, ConfigForm))
-            _program.OnUi(config, Sub() config.MainTabStrip.Tabs("BatchJobs").Selected = True)
-            Dim ctrl = FindOne(Of BatchJobsCtrl)(config)
+            Dim ctrl = OpenBatchJobs()
             _program.OnUi(ctrl, Sub()
                                     ctrl.RefreshList()
                                     ctrl.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = job).Cells("CheckBox").Value = True

@@ -468,6 +468,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 If t = "" AndAlso Not KeepsLastValue Then Return DBNull.Value
                 Dim d As Decimal
                 If t = "" OrElse Not Decimal.TryParse(t, NumberStyles.Number Or NumberStyles.AllowCurrencySymbol, CultureInfo.CurrentCulture, d) Then
+                    ' Without a last valid value the numeric editor gives 0 (d is 0 here).
                     If Not (KeepsLastValue AndAlso IsNull(_lastValue)) Then Return _lastValue
                 End If
                 Select Case ValueType
@@ -483,6 +484,7 @@ Namespace Infragistics.Win.UltraWinEditors
                 Finally
                     _settingValue = False
                 End Try
+                ' Set to DBNull or Nothing, the numeric editor shows nothing and gives 0.
                 If IsNull(value) Then _lastValue = DBNull.Value
                 _lastValue = Me.Value
                 If Not _initializing Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
