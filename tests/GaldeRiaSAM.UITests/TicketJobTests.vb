@@ -165,6 +165,15 @@ Public Class TicketJobTests
         Return _program.Rows(sql).Rows(0)
     End Function
 
+    ''' <summary>Opens the batch tab of the jobs configuration and gives its list.</summary>
+    Private Function OpenBatchJobs() As BatchJobsCtrl
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.OpenConfig(ConfigurationGroups.Jobs))
+        Dim config = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("CONFIG" & CInt(ConfigurationGroups.Jobs)).Tag, ConfigForm))
+        _program.OnUi(config, Sub() config.MainTabStrip.Tabs("BatchJobs").Selected = True)
+        Return FindOne(Of BatchJobsCtrl)(config)
+    End Function
+
     <Fact>
     Public Sub ObjectTicketIsAddedWithCauseAndSolutionThenEdited()
         Try
@@ -198,6 +207,37 @@ Public Class TicketJobTests
             Assert.Equal(1, _program.Rows("SELECT KEYID FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'").Rows.Count)
         Finally
             CloseWindows()
+        End Try
+    End Sub
+
+    ''' <summary>Jobs 56, 60 and 62: a new ticket, job or V2 maintenance item without an Omschrijving gives the screen's message and saves nothing.</summary>
+    <Fact>
+    Public Sub TicketJobAndMaintenanceWithoutDescriptionAreRefused()
+        Dim tickets = _program.Rows("SELECT KEYID FROM TBU038").Rows.Count
+        Dim jobs = _program.Rows("SELECT KEYID FROM TAB050").Rows.Count
+        Try
+            Dim ticket = FindOne(Of ObjectTicketCtrl)(OpenObjectTab("Tickets"))
+            _program.OnUi(ticket, Sub() ticket.btnNew.PerformClick())
+            _program.Press(ticket, Sub() ticket.btnSave.PerformClick())
+            Assert.Contains("Omschrijving is een verplicht veld.", _program.AnswerMessage())
+            Dim job = FindOne(Of ObjectFailureCtrl)(OpenObjectTab("Actions"))
+            _program.OnUi(job, Sub() job.btnNew.PerformClick())
+            _program.Press(job, Sub() job.btnSave.PerformClick())
+            Assert.Contains("Omschrijving is een verplicht veld.", _program.AnswerMessage())
+            CloseWindows()
+            Main.SAMConfig.Version = 2
+            Dim window = _program.MainWindow()
+            _program.OnUi(window, Sub() window.OpenObject(_object2.ToString))
+            Dim form = _program.OnUi(window, Function() CType(window.windowContainer.UltraTabControl1.Tabs("O" & _object2).Tag, ObjectFormCiviel))
+            _program.OnUi(form, Sub() form.MainTabStrip.Tabs("Failures").Selected = True)
+            Dim maintenance = FindOne(Of ObjectFailureCivielCtrl)(form)
+            _program.OnUi(maintenance, Sub() maintenance.btnNew.PerformClick())
+            _program.Press(maintenance, Sub() maintenance.btnSave.PerformClick())
+            Assert.Contains("Omschrijving is een verplicht veld.", _program.AnswerMessage())
+            Assert.Equal({tickets, jobs}, {_program.Rows("SELECT KEYID FROM TBU038").Rows.Count, _program.Rows("SELECT KEYID FROM TAB050").Rows.Count})
+        Finally
+            CloseWindows()
+            Main.SAMConfig.Version = 1
         End Try
     End Sub
 
@@ -367,12 +407,8 @@ Public Class TicketJobTests
     Public Sub JobStatusIsChangedInBatch()
         Dim jobs = {Add("TAB050", "T15-B1", "FLD_OM, FLD006, FLD050", "'Batch een', " & _object2 & ", '1'"),
                     Add("TAB050", "T15-B2", "FLD_OM, FLD006, FLD050", "'Batch twee', " & _object2 & ", '1'")}
-        Dim main = _program.MainWindow()
         Try
-            _program.OnUi(main, Sub() main.OpenConfig(ConfigurationGroups.Jobs))
-            Dim config = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("CONFIG" & CInt(ConfigurationGroups.Jobs)).Tag, ConfigForm))
-            _program.OnUi(config, Sub() config.MainTabStrip.Tabs("BatchJobs").Selected = True)
-            Dim ctrl = FindOne(Of BatchJobsCtrl)(config)
+            Dim ctrl = OpenBatchJobs()
             _program.OnUi(ctrl, Sub()
                                     ctrl.RefreshList()
                                     For Each row As Infragistics.Win.UltraWinGrid.UltraGridRow In ctrl.UltraGrid1.Rows
@@ -384,6 +420,26 @@ Public Class TicketJobTests
             CloseProgress()
             WaitUntil(Function() jobs.All(Function(j) _program.Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString = _jobState.ToString), "status")
             Assert.All(jobs, Sub(j) Assert.Equal(_jobState.ToString, _program.Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & j).ToString))
+        Finally
+            CloseWindows()
+        End Try
+    End Sub
+
+    ''' <summary>Job 64: with the state emptied, the batch says the state is required and changes no job.</summary>
+    <Fact>
+    Public Sub JobStatusInBatchNeedsAState()
+        Dim job = Add("TAB050", "T15-B3", "FLD_OM, FLD006, FLD050, FLU006", "'Batch drie', " & _object2 & ", '1', 1")
+        Try
+            Dim ctrl = OpenBatchJobs()
+            _program.OnUi(ctrl, Sub()
+                                    ctrl.RefreshList()
+                                    ctrl.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Single(Function(r) CInt(r.Cells(0).Value) = job).Cells("CheckBox").Value = True
+                                    ctrl.cmbProgressState.Value = _jobState
+                                    ctrl.cmbProgressState.Value = DBNull.Value
+                                End Sub)
+            _program.Press(ctrl, Sub() ctrl.btnAction.PerformClick())
+            Assert.Contains("Status is verplicht", _program.AnswerMessage())
+            Assert.Equal("1", _program.Value("SELECT FLU006 FROM TAB050 WHERE KEYID = " & job).ToString)
         Finally
             CloseWindows()
         End Try
@@ -446,6 +502,25 @@ Public Class TicketJobTests
             Dim line = _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15-2'").Rows(0)
             Assert.Equal({"3", "1250", Date.Now.Year.ToString}, {line("FLU009").ToString, line("FLU006").ToString, line("FLU007").ToString})
             Assert.Equal(1250, _program.OnUi(ctrl, Function() CInt(ctrl.ListObjectOHPCtrl1.UltraGrid1.Rows(0).Cells("€Kosten").Value)))
+        Finally
+            CloseWindows()
+        End Try
+    End Sub
+
+    ''' <summary>Job 67: an emptied interval leaves the item as it was.</summary>
+    <Fact>
+    Public Sub MaintenancePlanItemKeepsItsIntervalWhenEmptied()
+        Dim before = _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15'").Rows(0).ItemArray
+        Try
+            Dim ctrl = FindOne(Of ObjectOHPCtrl)(OpenObjectTab("OHP"))
+            _program.OnUi(ctrl, Sub()
+                                    ctrl.ListObjectOHPCtrl1.UltraGrid1.ActiveRow = ctrl.ListObjectOHPCtrl1.UltraGrid1.Rows(0)
+                                    ctrl.btnEdit.PerformClick()
+                                    ctrl.txtInterval.Text = ""
+                                    Validate(ctrl.txtInterval)
+                                    ctrl.btnSave.PerformClick()
+                                End Sub)
+            Assert.Equal(before, _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15'").Rows(0).ItemArray)
         Finally
             CloseWindows()
         End Try
