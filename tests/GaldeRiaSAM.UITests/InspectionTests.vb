@@ -356,8 +356,7 @@ Public Class InspectionTests
         IO.File.Delete(file)
         ClickTool(main, control.UltraToolbarsManager1, "To PDF")
         AnswerDialog(file)
-        WaitUntil(Function() IO.File.Exists(file) AndAlso New IO.FileInfo(file).Length > 0)
-        Dim pdf = Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(file))
+        Dim pdf = Text.Encoding.ASCII.GetString(_program.Written(file))
         Assert.StartsWith("%PDF", pdf)
     End Sub
 

@@ -346,11 +346,7 @@ Public Class ListTests
         Dim details = _program.OnUi(main, Function() main.Controls.Find("btnToPDF", True).First)
         _program.Press(details, Sub() DirectCast(details, Button).PerformClick())
         Choose(file)
-        Dim until = Date.Now.AddSeconds(30)
-        While Not IO.File.Exists(file) AndAlso Date.Now < until
-            Threading.Thread.Sleep(200)
-        End While
-        Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(IO.File.ReadAllBytes(file), 0, 4))
+        Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(_program.Written(file), 0, 4))
         ' The PDF is shown in a tab of its own, titled with the file name (the whole path here, where "\" separates nothing).
         Assert.Contains(_program.OnUi(main, Function() main.windowContainer.UltraTabControl1.Tabs.Cast(Of Infragistics.Win.UltraWinTabControl.UltraTab).Where(Function(t) t.Key.StartsWith("F")).Select(Function(t) t.Text).ToList), Function(title) title.EndsWith(Path.GetFileName(file)))
         _program.OnUi(main, Sub()

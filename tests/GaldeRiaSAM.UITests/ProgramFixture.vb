@@ -115,6 +115,19 @@ Public Class ProgramFixture
         Loop
     End Sub
 
+    ''' <summary>The bytes of a file the program writes, once it has closed it: Mono refuses a read while the writer has it open.</summary>
+    Public Function Written(ByVal file As String) As Byte()
+        Dim until = Date.Now.AddSeconds(30)
+        Do
+            Try
+                If IO.File.Exists(file) AndAlso New IO.FileInfo(file).Length > 0 Then Return IO.File.ReadAllBytes(file)
+            Catch ex As IOException When Date.Now < until
+            End Try
+            Thread.Sleep(100)
+        Loop While Date.Now < until
+        Return IO.File.ReadAllBytes(file)
+    End Function
+
     Public Function WaitFor(Of T As Form)(ByVal seconds As Integer, ByVal match As Func(Of Form, Boolean)) As Form
         Dim until = Date.Now.AddSeconds(seconds)
         Do

@@ -280,8 +280,7 @@ Public Class TicketJobTests
             _program.OnUi(ctrl, Sub() ctrl.ListTickets.GotoKeyID(ticket))
             _program.Press(ctrl, Sub() ClickTool(ctrl.UltraToolbarsManager1, "To PDF"))
             AnswerFileDialog(file)
-            WaitUntil(Function() IO.File.Exists(file) AndAlso New IO.FileInfo(file).Length > 0, "pdf")
-            Dim pdf = IO.File.ReadAllBytes(file)
+            Dim pdf = _program.Written(file)
             Assert.Equal("%PDF", Text.Encoding.ASCII.GetString(pdf, 0, 4))
         Finally
             CloseWindows()
