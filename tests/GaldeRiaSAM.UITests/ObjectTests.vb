@@ -185,12 +185,13 @@ Public Class ObjectTests
         _program.OnUi(main, Sub() Galderia.SAM.Win.WinApp.Main.Cache.ClearWithTag("TAB033"))
         _program.Press(main, Sub() details.btnAddRelation.PerformClick())
         Dim dialog = OpenedDialog(Of AddObjectRelation)()
-        Soon(dialog, Function() CType(dialog.txtObject1, ComboBox).DataSource)
-        _program.OnUi(dialog, Sub()
-                                  dialog.txtRelationType.Value = 13001
-                                  dialog.txtObject2.Value = 13002
-                                  dialog.Ok.PerformClick()
-                              End Sub)
+        ' Through the main window: Mono runs Invoke of a dialog whose window is still being made on the calling thread.
+        Soon(main, Function() CType(dialog.txtObject1, ComboBox).DataSource)
+        _program.OnUi(main, Sub()
+                                dialog.txtRelationType.Value = 13001
+                                dialog.txtObject2.Value = 13002
+                                dialog.Ok.PerformClick()
+                            End Sub)
         Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU037 WHERE FLU001 = " & key & " AND FLU002 = 13002", "1"))
     End Sub
 

@@ -154,27 +154,20 @@ Public Class ProgramFixture
     ''' <summary>Runs work on the program's thread, as an event of the screen would.</summary>
     Public Sub OnUi(ByVal control As Control, ByVal work As Action)
         Dim failure As Exception = Nothing
-        UiOf(control).Invoke(Sub()
-                                 Try
-                                     work()
-                                 Catch ex As Exception
-                                     failure = ex
-                                 End Try
-                             End Sub)
+        control.Invoke(Sub()
+                           Try
+                               work()
+                           Catch ex As Exception
+                               failure = ex
+                           End Try
+                       End Sub)
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
     ''' <summary>Starts work on the program's thread without waiting for it, for a click that may open a dialog.</summary>
     Public Sub Press(ByVal control As Control, ByVal work As Action)
-        UiOf(control).BeginInvoke(work)
+        control.BeginInvoke(work)
     End Sub
-
-    ''' <summary>The control through which work reaches the program's thread: the main window while it is open. Mono runs
-    ''' Invoke on the calling thread for a window whose handle is still being made (a dialog that is opening).</summary>
-    Private Shared Function UiOf(ByVal control As Control) As Control
-        Dim main = Galderia.SAM.Win.WinApp.Main.MainForm
-        Return If(main IsNot Nothing AndAlso Not main.IsDisposed AndAlso main.IsHandleCreated, main, control)
-    End Function
 
     Public Function OnUi(Of T)(ByVal control As Control, ByVal work As Func(Of T)) As T
         Dim result As T
