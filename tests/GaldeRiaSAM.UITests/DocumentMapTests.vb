@@ -380,10 +380,8 @@ Public Class DocumentMapTests
 
     ''' <summary>Answers the message box and waits until it has gone, so that a next one is not taken for it.</summary>
     Private Function Answer() As String
-        Dim text = _program.AnswerMessage()
-        Dim boxes = Application.OpenForms.Cast(Of Form).ToList.Where(Function(f) f.GetType.Name = "MessageBoxForm").ToList
-        WaitUntil(Function() boxes.All(Function(f) f.IsDisposed OrElse Not f.Visible))
-        Return text
+        ' AnswerMessage waits until the answered box is gone; a next message may already stand open.
+        Return _program.AnswerMessage()
     End Function
 
     ''' <summary>Closes the program's main window (saying yes to closing) and signs in again.</summary>
