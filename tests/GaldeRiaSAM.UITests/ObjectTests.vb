@@ -640,8 +640,8 @@ Public Class ObjectTests
                                 End Sub)
             _program.Press(main, Sub() details.btnMaps.PerformClick())
             Dim pick = OpenedDialog(Of FormConnect2Map)()
-            ' The dialog's Load puts the marker the click moves.
-            Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick, Function(m) m.Overlays.Count > 0))
+            ' The dialog's Load puts the marker the click moves; its overlay is there before the marker (a fetch of its picture).
+            Dim map = Soon(pick, Function() Part(Of GMap.NET.WindowsForms.GMapControl)(pick, Function(m) m.Overlays.Count > 0 AndAlso m.Overlays(0).Markers.Count > 0))
             _program.OnUi(pick, Sub()
                                     GetType(Control).GetMethod("OnMouseClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(map, {New MouseEventArgs(MouseButtons.Left, 1, map.Width \ 2 + 40, map.Height \ 2 - 30, 0)})
                                     pick.UltraButton1.PerformClick()
