@@ -267,6 +267,9 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim host As New ToolStripControlHost(_list) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .Size = _list.Size}
             _dropDown = New ToolStripDropDown With {.Padding = Padding.Empty}
             _dropDown.Items.Add(host)
+            ' Each drop-down is new: a closed one goes with its list (Mono's finalizers fail on a list left undisposed).
+            Dim dropDown = _dropDown
+            AddHandler dropDown.Closed, Sub() BeginInvoke(New Action(AddressOf dropDown.Dispose))
             _dropDown.Show(PointToScreen(New Point(0, Height)))
             Dim i0 = If(_selectedRow Is Nothing, -1, DataRows.IndexOf(_selectedRow))
             If i0 >= 0 AndAlso cols.Count > 0 Then _list.CurrentCell = _list.Rows(i0).Cells(0) Else _list.ClearSelection()
