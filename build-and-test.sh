@@ -11,9 +11,9 @@ out=$dir/all
 # A run counts by its summary: Mono's X11 layer may crash while a process shuts down after its summary.
 run() {
     local one=$dir/one
-    timeout 1200 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none >"$one"
-    # A process that ends without any summary crashed in Mono's native graphics (libgdiplus) or hung: it runs once more.
-    grep -aqE "Total: +[0-9]+" "$one" || { echo "No summary, once more: $*" >&2; timeout 1200 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none >"$one"; }
+    timeout 600 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none >"$one"
+    # A process that ends without any summary (Mono crashed in libgdiplus, or hung unloading the tests' domain) runs once more.
+    grep -aqE "Total: +[0-9]+" "$one" || { echo "No summary, once more: $*" >&2; timeout 600 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none >"$one"; }
     cat "$one" >>"$out"
     grep -aqE "Total: +[0-9]+, Errors: +0, Failed: +0" "$one" || { echo "FAILED: $*" >&2; tail -n 40 "$one" >&2; return 1; }
 }
