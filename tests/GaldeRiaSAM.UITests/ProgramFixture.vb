@@ -184,16 +184,6 @@ Public Class ProgramFixture
             _ui.Join(TimeSpan.FromSeconds(30))
         End If
         Service.Stop()
-        ' Mono's web requests each leave a timer (a Task.Delay of their 100-second timeout). Where the tests' domain unloads
-        ' while Mono's timer thread sorts them, that thread's abort reaches the runner, whose exit then waits on the
-        ' unload for ever: they are taken from the timer thread's list first.
-        Dim scheduler = GetType(Timer).GetNestedType("Scheduler", Reflection.BindingFlags.NonPublic)
-        Dim instance = scheduler.GetField("instance", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Dim callback = GetType(Timer).GetField("callback", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-        SyncLock instance
-            CType(scheduler.GetField("list", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(instance), List(Of Timer)).
-                RemoveAll(Function(t) CType(callback.GetValue(t), [Delegate]).Method.DeclaringType Is GetType(Tasks.Task))
-        End SyncLock
     End Sub
 End Class
 
