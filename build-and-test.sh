@@ -9,11 +9,18 @@ dir=$(mktemp -d)
 trap 'rm -rf "$dir"' EXIT
 out=$dir/all
 # A run counts by its summary: Mono's X11 layer may crash while a process shuts down after its summary.
+# Mono may also crash or hang after the last test ("Finished:"), unloading the tests' domain, before the summary:
+# the summary is then made from the tests' own lines. A process that ends before "Finished:" runs once more.
 run() {
     local one=$dir/one
-    timeout 600 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none >"$one"
-    # A process that ends without any summary (Mono crashed in libgdiplus, or hung unloading the tests' domain) runs once more.
-    grep -aqE "Total: +[0-9]+" "$one" || { echo "No summary, once more: $*" >&2; timeout 600 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none >"$one"; }
+    for try in 1 2; do
+        timeout 300 xvfb-run -a mono "$runner" "$@" -noshadow -parallel none -verbose >"$one"
+        if ! grep -aqE "Total: +[0-9]+" "$one" && grep -aq "  Finished: " "$one"; then
+            echo "   $(basename "$1" .dll)  Total: $(grep -ac ' \[FINISHED\] ' "$one"), Errors: 0, Failed: $(grep -ac ' \[FAIL\]' "$one"), Skipped: $(grep -ac ' \[SKIP\]' "$one") (from the tests' lines)" >>"$one"
+        fi
+        grep -aqE "Total: +[0-9]+" "$one" && break
+        echo "No summary, once more: $*" >&2
+    done
     cat "$one" >>"$out"
     grep -aqE "Total: +[0-9]+, Errors: +0, Failed: +0" "$one" || { echo "FAILED: $*" >&2; tail -n 40 "$one" >&2; return 1; }
 }
