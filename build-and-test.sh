@@ -19,7 +19,7 @@ run() {
             echo "   $(basename "$1" .dll)  Total: $(grep -ac ' \[FINISHED\] ' "$one"), Errors: 0, Failed: $(grep -ac ' \[FAIL\]' "$one"), Skipped: $(grep -ac ' \[SKIP\]' "$one") (from the tests' lines)" >>"$one"
         fi
         grep -aqE "Total: +[0-9]+" "$one" && break
-        echo "No summary, once more: $*" >&2
+        [ $try = 1 ] && echo "No summary, once more: $*" >&2
     done
     cat "$one" >>"$out"
     grep -aqE "Total: +[0-9]+, Errors: +0, Failed: +0" "$one" || { echo "FAILED: $*" >&2; tail -n 40 "$one" >&2; return 1; }

@@ -76,7 +76,7 @@ Public Class DocumentMapTests
 
         ' Delete only the link, after a yes.
         ChooseFromMenu(main, secretButton, "Verwijderen")
-        Assert.Contains("Weet u zeker", Answer())
+        Assert.Contains("Weet u zeker", _program.AnswerMessage())
         WaitUntil(Function() Not _program.OnUi(main, Function() secretButton.Visible))
         Assert.Equal(0, Count("SELECT COUNT(*) FROM TBU013 WHERE KEYID = " & secret.link))
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU012 WHERE KEYID = " & secret.document))
@@ -86,7 +86,7 @@ Public Class DocumentMapTests
         IO.File.WriteAllText(upload, "%PDF-1.4")
         _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
         PickFiles(upload)
-        Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
+        Assert.Contains("Er zijn 1 bestand(en) geupload.", _program.AnswerMessage())
         Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU009 = '2' AND FLU003 IS NULL AND FLU001 = " & added))
         Assert.Contains(_program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).ToList), Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = added)
@@ -130,8 +130,8 @@ Public Class DocumentMapTests
             Dim before = Count("SELECT COUNT(*) FROM TBU013")
             _program.Press(main, Sub() button.PerformClick())
             PickFiles(Path.Combine(folder, "Groot.bin"), Path.Combine(folder, "Handleiding.pdf"))
-            Dim refused = Answer()
-            Dim done = Answer()
+            Dim refused = _program.AnswerMessage()
+            Dim done = _program.AnswerMessage()
             Assert.Contains("groter zijn dan 10MB", refused)
             Assert.Contains("Er zijn 1 bestand(en) geupload.", done)
             Dim row = Record("SELECT KEYID, FLU001, FLU002 FROM TBU012 WHERE FLU003 = '" & Path.Combine(folder, "Handleiding.pdf") & "'")
@@ -168,14 +168,14 @@ Public Class DocumentMapTests
         WaitUntil(Function() Field("TBU012", photo.document, "FLD_OM") = "Voorgevel")
         Assert.Equal("Voorgevel", _program.OnUi(main, Function() button.Text))
         ChooseFromMenu(main, button, "Verwijderen")
-        Assert.Contains("Weet u zeker", Answer())
+        Assert.Contains("Weet u zeker", _program.AnswerMessage())
         WaitUntil(Function() Count("SELECT COUNT(*) FROM TBU013 WHERE KEYID = " & photo.link) = 0)
 
         Dim upload = Path.Combine(NewFolder(), "Tekening.docx")
         IO.File.WriteAllText(upload, "tekening")
         _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
         PickFiles(upload)
-        Assert.Contains("Er zijn 1 bestand(en) geupload.", Answer())
+        Assert.Contains("Er zijn 1 bestand(en) geupload.", _program.AnswerMessage())
         Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
         Assert.Equal("2", Field("TBU012", added, "FLU001"))
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU003 = 9103 AND FLU001 = " & added))
@@ -248,7 +248,7 @@ Public Class DocumentMapTests
         Try
             _program.Press(main, Sub() ProgramFixture.Find(Of Infragistics.Win.Misc.UltraButton)(main, "btnObjectsOnMap").PerformClick())
             ' DM04 has no usable coordinate: the program says so and goes on with the others.
-            Assert.Contains("Het laden van object DM04 in PDOK gaat fout.", Answer())
+            Assert.Contains("Het laden van object DM04 in PDOK gaat fout.", _program.AnswerMessage())
             WaitUntil(Function() _program.OnUi(main, Function() main.windowContainer.WindowExists("PDOK")))
             Dim pdok = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("PDOK"), PDOKMapControl))
             Dim page = _program.OnUi(main, Function() CType(GetType(PDOKMapControl).GetField("pdokBuilder", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(pdok), Galderia.SAM.Library.PDOK.PDOKBuilder).GetHTML)
@@ -378,18 +378,12 @@ Public Class DocumentMapTests
         _program.Press(box, Sub() ok.PerformClick())
     End Sub
 
-    ''' <summary>Answers the message box and waits until it has gone, so that a next one is not taken for it.</summary>
-    Private Function Answer() As String
-        ' AnswerMessage waits until the answered box is gone; a next message may already stand open.
-        Return _program.AnswerMessage()
-    End Function
-
     ''' <summary>Closes the program's main window (saying yes to closing) and signs in again.</summary>
     Private Sub Restart(ByVal user As String, ByVal password As String)
         Dim main = Galderia.SAM.Win.WinApp.Main.MainForm
         If main IsNot Nothing AndAlso Not main.IsDisposed Then
             _program.Press(main, Sub() main.Close())
-            Assert.Contains("SAM sluiten?", Answer())
+            Assert.Contains("SAM sluiten?", _program.AnswerMessage())
             WaitUntil(Function() main.IsDisposed)
         End If
         _program.SignIn(_program.Start(), user, password)
