@@ -177,11 +177,18 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub PersonnelAreAddedEditedAndNeedALastName()
-        Execute("INSERT INTO TAB016 (FLD_OM, FLD_AD) VALUES ('Cfg monteur', 1)")
+        Execute("INSERT INTO TAB016 (FLD_OM, FLD_AD) VALUES ('Cfg monteur', 1)", "INSERT INTO TAB022 (FLD_OM, FLD_AD) VALUES ('Cfg aannemer', 1)")
         Dim monteur = KeyOf("TAB016", "Cfg monteur")
+        Dim aannemer = KeyOf("TAB022", "Cfg aannemer")
         Dim config = OpenGroup(1)
         Dim personel = ShowTab(Of ConfigPersonelCtrl)(config, "Personel")
         Click(personel, "btnNew")
+        ' The supplier, last in the form, is shown once its bar is scrolled down as far as it goes.
+        Dim bar = personel.UltraExplorerBar1
+        _program.OnUi(personel, Sub()
+                                    bar.AutoScrollPosition = New Drawing.Point(0, bar.VerticalScroll.Maximum)
+                                    Assert.True(bar.ClientRectangle.Contains(bar.RectangleToClient(personel.cmbSupplier.RectangleToScreen(personel.cmbSupplier.ClientRectangle))))
+                                End Sub)
         Type(personel, "txtSurname", "Karel")
         Assert.Contains("Achternaam is een verplicht veld.", ClickForMessage(personel, "btnSave"))
         For Each name In {"Cfgdijk", "Cfgberg"}
@@ -189,7 +196,10 @@ Public Class ConfigTests
             Type(personel, "txtSurname", "Karel")
             Type(personel, "txtMiddleName", "van")
             Type(personel, "txtLastName", name)
-            _program.OnUi(personel, Sub() personel.cmbFunction.Value = monteur)
+            _program.OnUi(personel, Sub()
+                                        personel.cmbFunction.Value = monteur
+                                        personel.cmbSupplier.Value = aannemer
+                                    End Sub)
             Click(personel, "btnSave")
         Next
         Dim dijk = KeyOf("TAB031", "Karel van Cfgdijk")
@@ -199,8 +209,8 @@ Public Class ConfigTests
         ChooseRow(personel, "ListPersonel", dijk)
         Type(personel, "txtEmail", "karel@cfgdijk.example")
         Click(personel, "btnSave")
-        Dim row = _program.Rows("SELECT FLD012, FLD017, FLD011, FLD_AD FROM TAB031 WHERE KEYID = " & dijk).Rows(0)
-        Assert.Equal({"Cfgdijk", "karel@cfgdijk.example", CStr(monteur), "1"}, row.ItemArray.Select(Function(v) v.ToString))
+        Dim row = _program.Rows("SELECT FLD012, FLD017, FLD011, FLD_AD, FLU001 FROM TAB031 WHERE KEYID = " & dijk).Rows(0)
+        Assert.Equal({"Cfgdijk", "karel@cfgdijk.example", CStr(monteur), "1", CStr(aannemer)}, row.ItemArray.Select(Function(v) v.ToString))
         CloseGroup(1)
     End Sub
 

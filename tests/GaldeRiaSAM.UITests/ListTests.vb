@@ -194,6 +194,21 @@ Public Class ListTests
         CloseList(list, "LST Algemeen")
     End Sub
 
+    ''' <summary>Job 98 on the display: one click into a column's filter cell, and what is typed filters that column.</summary>
+    <Fact>
+    Public Sub OneClickIntoAFilterCellFiltersItsColumn()
+        Dim list = OpenList("LST Objecten")
+        Dim view = _program.OnUi(list, Function() list.UltraGrid1.Controls.OfType(Of DataGridView).First)
+        Dim soort = _program.OnUi(list, Function() view.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.HeaderText = "Soort").Index)
+        Dim cell = _program.OnUi(list, Function() view.GetCellDisplayRectangle(soort, 0, False))
+        _program.ClickOn(view, cell.X + 5, cell.Y + cell.Height \ 2)
+        _program.User("type", "Lijstgemaal")
+        _program.User("key", "Return")
+        Assert.Equal("Lijstgemaal", _program.OnUi(list, Function() view.Rows(0).Cells(soort).Value))
+        Assert.Equal({"LST-1", "LST-2"}, GridRows(list).Select(Function(r) CStr(r("Code"))).OrderBy(Function(c) c))
+        CloseList(list, "LST Objecten")
+    End Sub
+
     ''' <summary>Job 98: select all and the action button of a list with selection boxes (the offline inspections).</summary>
     <Fact>
     Public Sub SelectAllCountsTheRowsAndTheActionButtonGivesTheTickedKeys()

@@ -195,6 +195,36 @@ Public Class ObjectTests
         Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU037 WHERE FLU001 = " & key & " AND FLU002 = 13002", "1"))
     End Sub
 
+    ''' <summary>Job 18 worked on the display as its user does: a kind picked from its list with the mouse, then typing
+    ''' and clicking go on; the kind picked again with F4, Up and Enter, a type and a place with the mouse; all saved.</summary>
+    <Fact>
+    Public Sub PicksFromTheListsWithTheMouseAndTheKeys()
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.btnNew.PerformClick())
+        Dim details = _program.OnUi(main, Function() Part(Of ObjectForm)(main.windowContainer, Function(f) f.Visible AndAlso f.GetTitle = "Voorziening toevoegen")).ObjectDetailsCtrl1
+        PickWithTheMouse(details.cmbObjectSoort, "Put")
+        _program.ClickOn(details.txtDescription, 5, 5)
+        _program.User("type", "Gemaal Muisweg")
+        _program.ClickOn(details.cmbObjectSoort, 5, 5)
+        _program.User("key", "--delay", "300", "F4", "Up", "Return")
+        PickWithTheMouse(details.cmbObjectType, "Rioolgemaal")
+        PickWithTheMouse(details.cmbGemeente, "Teststad")
+        _program.ClickOn(details.txtKey, 5, 5)
+        _program.User("type", "I13-08")
+        _program.OnUi(main, Sub() details.btnSave.PerformClick())
+        Assert.Equal("Gemaal Muisweg|13001|13001", Field("SELECT FLD_OM || '|' || FLD006 || '|' || FLD001 FROM TAB033 WHERE FLD_ID = 'I13-08'"))
+    End Sub
+
+    ''' <summary>Opens a combo's list with F4 and clicks the row with that text.</summary>
+    Private Sub PickWithTheMouse(ByVal combo As Infragistics.Win.UltraWinGrid.UltraCombo, ByVal text As String)
+        _program.ClickOn(combo, 5, 5)
+        _program.User("key", "F4")
+        Dim list = CType(combo.GetType.GetField("_list", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(combo), DataGridView)
+        Dim cell = _program.OnUi(combo, Function() list.GetCellDisplayRectangle(list.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) Equals(c.Value, text)).ColumnIndex,
+                                                                            list.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) Equals(c.Value, text))).Index, False))
+        _program.ClickOn(list, cell.X + 5, cell.Y + cell.Height \ 2)
+    End Sub
+
     <Fact>
     Public Sub EditsTheMainFieldsEachSavedAtOnce()
         Dim main = _program.MainWindow()
@@ -326,7 +356,7 @@ Public Class ObjectTests
     End Sub
 
     ''' <summary>Jobs 22 and 23 on a passport with four components: the fourth condition row and the last component
-    ''' value lie past the first 82 pixels of their groups, are shown and take an edit.</summary>
+    ''' value lie past the first 82 pixels of their groups, are shown, the last with the bar scrolled down as far as it goes, and take an edit.</summary>
     <Fact>
     Public Sub ReachesAndEditsEveryRowOfALongPassport()
         Dim main = _program.MainWindow()
@@ -344,6 +374,8 @@ Public Class ObjectTests
                                              combos(3).Value = 13002
                                              Dim power = values.Container.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).Last
                                              Assert.True(Reachable(power, values.Container))
+                                             details.ebPassPort.AutoScrollPosition = New Drawing.Point(0, details.ebPassPort.VerticalScroll.Maximum)
+                                             Assert.True(Reachable(power, details.ebPassPort))
                                              power.Text = "30 kW"
                                              Leave(power)
                                              details.btnEditFinish.PerformClick()

@@ -164,6 +164,20 @@ Public Class ProgramFixture
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
+    ''' <summary>Works the display as the user does, with xdotool: its clicks and keys go through Mono's message loop.</summary>
+    Public Sub User(ByVal ParamArray words() As String)
+        Using xdotool = Process.Start(New ProcessStartInfo("xdotool", String.Join(" ", words.Select(Function(w) """" & w & """"))) With {.UseShellExecute = False})
+            xdotool.WaitForExit()
+        End Using
+        Thread.Sleep(500)
+    End Sub
+
+    ''' <summary>Clicks a point of a control on the display.</summary>
+    Public Sub ClickOn(ByVal control As Control, ByVal x As Integer, ByVal y As Integer)
+        Dim p = OnUi(control, Function() control.PointToScreen(New Drawing.Point(x, y)))
+        User("mousemove", p.X.ToString, p.Y.ToString, "click", "1")
+    End Sub
+
     ''' <summary>Starts work on the program's thread without waiting for it, for a click that may open a dialog.</summary>
     Public Sub Press(ByVal control As Control, ByVal work As Action)
         control.BeginInvoke(work)

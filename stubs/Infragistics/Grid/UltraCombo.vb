@@ -14,7 +14,7 @@ Namespace Infragistics.Win.UltraWinGrid
         Private ReadOnly _textBox As New TextBox()
         Private ReadOnly _button As New Button()
         Private ReadOnly _checkedListSettings As New CheckedListSettings()
-        Private _dropDown As ToolStripDropDown
+        Private _dropDown As ListDropDown
         Private _list As DataGridView
         Private _value As Object
         Private _lastValidValue As Object
@@ -133,7 +133,7 @@ Namespace Infragistics.Win.UltraWinGrid
 
         Public Sub ToggleDropdown()
             If IsDroppedDown Then
-                _dropDown.Close()
+                _dropDown.Dismiss()
             ElseIf Not [ReadOnly] Then
                 ShowDropDown()
             End If
@@ -237,10 +237,10 @@ Namespace Infragistics.Win.UltraWinGrid
             If ce.Cancel Then Return
             Dim band = DisplayLayout.Bands(0)
             Dim cols = band.VisibleColumns()
-            _list = New DataGridView With {.ReadOnly = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
-                .AllowUserToResizeRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
-                .MultiSelect = False, .BackgroundColor = SystemColors.Window, .BorderStyle = BorderStyle.None,
-                .ColumnHeadersVisible = band.ColHeadersVisible, .AutoGenerateColumns = False}
+            If _dropDown Is Nothing Then MakeDropDown()
+            _list.Rows.Clear()
+            _list.Columns.Clear()
+            _list.ColumnHeadersVisible = band.ColHeadersVisible
             For Each col In cols
                 Dim dc As New DataGridViewTextBoxColumn With {.Name = col.Key, .HeaderText = col.Header.Caption, .Width = Math.Max(col.Width, 5), .Tag = col}
                 _list.Columns.Add(dc)
@@ -259,30 +259,66 @@ Namespace Infragistics.Win.UltraWinGrid
             Dim width = Math.Max(Me.Width, cols.Sum(Function(c) Math.Max(c.Width, 5)) + SystemInformation.VerticalScrollBarWidth + 4)
             Dim height = Math.Min(300, If(_list.ColumnHeadersVisible, _list.ColumnHeadersHeight, 0) + Math.Max(1, lines.Count) * _list.RowTemplate.Height + 4)
             _list.Size = New Size(width, height)
-            AddHandler _list.CellClick, Sub(s, e) If e.RowIndex >= 0 Then Choose(DirectCast(_list.Rows(e.RowIndex).Tag, UltraGridRow))
-            AddHandler _list.KeyDown, Sub(s, e)
-                                          If e.KeyCode = Keys.Enter AndAlso _list.CurrentRow IsNot Nothing Then Choose(DirectCast(_list.CurrentRow.Tag, UltraGridRow)) : e.Handled = True
-                                          If e.KeyCode = Keys.Escape Then _dropDown.Close()
-                                      End Sub
-            Dim host As New ToolStripControlHost(_list) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .Size = _list.Size}
-            _dropDown = New ToolStripDropDown With {.Padding = Padding.Empty}
-            _dropDown.Items.Add(host)
-            ' Each drop-down is new: a closed one goes with its list (Mono's finalizers fail on a list left undisposed).
-            Dim dropDown = _dropDown
-            AddHandler dropDown.Closed, Sub() BeginInvoke(New Action(AddressOf dropDown.Dispose))
+            _dropDown.Items(0).Size = _list.Size
             _dropDown.Show(PointToScreen(New Point(0, Height)))
             Dim i0 = If(_selectedRow Is Nothing, -1, DataRows.IndexOf(_selectedRow))
             If i0 >= 0 AndAlso cols.Count > 0 Then _list.CurrentCell = _list.Rows(i0).Cells(0) Else _list.ClearSelection()
             _list.Focus()
         End Sub
 
+        ''' <summary>Makes the combo's one drop-down and list, which stay while the combo does and are disposed with it.</summary>
+        Private Sub MakeDropDown()
+            _list = New DataGridView With {.ReadOnly = True, .AllowUserToAddRows = False, .AllowUserToDeleteRows = False,
+                .AllowUserToResizeRows = False, .RowHeadersVisible = False, .SelectionMode = DataGridViewSelectionMode.FullRowSelect,
+                .MultiSelect = False, .BackgroundColor = SystemColors.Window, .BorderStyle = BorderStyle.None, .AutoGenerateColumns = False}
+            AddHandler _list.CellClick, Sub(s, e) If e.RowIndex >= 0 Then Choose(DirectCast(_list.Rows(e.RowIndex).Tag, UltraGridRow))
+            Dim host As New ToolStripControlHost(_list) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .ControlAlign = ContentAlignment.TopLeft}
+            ' Mono's host disposes its list from its finalizer too, when the list may be finalized already: the combo disposes both.
+            GC.SuppressFinalize(host)
+            _dropDown = New ListDropDown(Me)
+            _dropDown.Items.Add(host)
+        End Sub
+
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso _dropDown IsNot Nothing Then _dropDown.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
+
         Private Sub Choose(row As UltraGridRow)
             _selectedRow = row
             SetValueCore(row.GetValue(ValueColumn()))
             ShowValue()
-            If _dropDown IsNot Nothing Then _dropDown.Close()
+            If _dropDown IsNot Nothing Then _dropDown.Dismiss()
             _textBox.Focus()
         End Sub
+
+        ''' <summary>The drop-down has the keyboard while it is open: Enter chooses the list's current row, the
+        ''' arrow keys move in the list, Escape closes it. It is closed as Escape closes it, which gives the keyboard
+        ''' back (Mono's Close alone leaves it with the closed drop-down).</summary>
+        Private Class ListDropDown
+            Inherits ToolStripDropDown
+            Private ReadOnly _combo As UltraCombo
+
+            Public Sub New(combo As UltraCombo)
+                _combo = combo
+                Padding = Padding.Empty
+            End Sub
+
+            Protected Overrides Function ProcessDialogKey(keyData As Keys) As Boolean
+                Select Case keyData
+                    Case Keys.Enter
+                        If _combo._list.CurrentRow Is Nothing Then Dismiss() Else _combo.Choose(DirectCast(_combo._list.CurrentRow.Tag, UltraGridRow))
+                        Return True
+                    Case Keys.Up, Keys.Down, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End
+                        Return False
+                End Select
+                Return MyBase.ProcessDialogKey(keyData)
+            End Function
+
+            Public Sub Dismiss()
+                If Visible AndAlso Not MyBase.ProcessDialogKey(Keys.Escape) Then Close()
+            End Sub
+        End Class
     End Class
 
 End Namespace

@@ -132,7 +132,7 @@ Namespace Infragistics.Win.UltraWinGrid
             Try
                 If i < 0 OrElse _view.Columns.Count = 0 OrElse i >= _view.Rows.Count Then
                     _view.CurrentCell = Nothing
-                Else
+                ElseIf _view.CurrentCell Is Nothing OrElse _view.CurrentCell.RowIndex <> i Then
                     _view.CurrentCell = _view.Rows(i).Cells(_view.Columns.Cast(Of DataGridViewColumn)().OrderBy(Function(c) c.DisplayIndex).First().Index)
                 End If
             Catch ex As InvalidOperationException

@@ -169,7 +169,6 @@ Namespace Infragistics.Win.UltraWinEditors
         Implements ISupportInitialize
         Private ReadOnly _valueList As New ValueList()
         Private _readOnly As Boolean
-        Private _lastIndex As Integer = -1
         Private _lastValidValue As Object = DBNull.Value
         Private _filling As Boolean
         Private _dropDownStyle As DropDownStyle = DropDownStyle.DropDown
@@ -248,7 +247,6 @@ Namespace Infragistics.Win.UltraWinEditors
             Finally
                 _filling = False
             End Try
-            _lastIndex = index
             _lastValidValue = Me.Value
             If raise Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
@@ -259,13 +257,8 @@ Namespace Infragistics.Win.UltraWinEditors
         End Function
 
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
-            If _readOnly AndAlso Not _filling Then
-                SelectedIndex = _lastIndex
-                Return
-            End If
             MyBase.OnSelectedIndexChanged(e)
             If _filling Then Return
-            _lastIndex = SelectedIndex
             RaiseEvent SelectionChanged(Me, EventArgs.Empty)
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
@@ -278,6 +271,19 @@ Namespace Infragistics.Win.UltraWinEditors
         Protected Overrides Sub OnKeyPress(e As KeyPressEventArgs)
             If _readOnly Then e.Handled = True
             MyBase.OnKeyPress(e)
+        End Sub
+
+        ' Read-only stops the user, not the program: the keys and the wheel that choose another item do nothing.
+        Protected Overrides Sub OnKeyDown(e As KeyEventArgs)
+            If _readOnly AndAlso {Keys.Up, Keys.Down, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End}.Contains(e.KeyCode) Then
+                e.Handled = True
+                Return
+            End If
+            MyBase.OnKeyDown(e)
+        End Sub
+
+        Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
+            If Not _readOnly Then MyBase.OnMouseWheel(e)
         End Sub
 
         Protected Overrides Sub OnDropDown(e As EventArgs)
@@ -571,7 +577,7 @@ Namespace Infragistics.Win.UltraWinEditors
         End Property
     End Class
 
-    ' A date picker whose Value is a Date, or DBNull (shown blank) when no date is set.
+    ' A date picker whose Value is a Date, or Nothing (shown blank) when no date is set.
     Public Class UltraDateTimeEditor
         Inherits DateTimePicker
         Implements ISupportInitialize
@@ -585,11 +591,15 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Sub New()
             ApplyFormat()
+            ' Mono's picker raises no event when its calendar picks the date it holds already: an empty editor
+            ' takes that date when the calendar says a date is picked.
+            Dim calendar = TryCast(GetType(DateTimePicker).GetField("month_calendar", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(Me), MonthCalendar)
+            If calendar IsNot Nothing Then AddHandler calendar.DateSelected, Sub(s, e) If _isNull AndAlso Not _readOnly Then OnValueChanged(EventArgs.Empty)
         End Sub
 
         Public Shadows Property Value As Object
             Get
-                If _isNull Then Return DBNull.Value
+                If _isNull Then Return Nothing
                 Return MyBase.Value
             End Get
             Set(value As Object)
@@ -656,6 +666,8 @@ Namespace Infragistics.Win.UltraWinEditors
                 Dim f = CultureInfo.CurrentCulture.DateTimeFormat
                 CustomFormat = If(_maskInput.Contains("{time}"), f.ShortDatePattern & " " & f.ShortTimePattern, f.ShortDatePattern)
             End If
+            ' Mono's picker does not paint a new format by itself (an emptied editor went on showing its date).
+            Invalidate()
         End Sub
 
         Protected Overrides Sub OnValueChanged(eventargs As EventArgs)

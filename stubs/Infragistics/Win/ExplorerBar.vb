@@ -528,10 +528,16 @@ Namespace Infragistics.Win.UltraWinExplorerBar
             End Try
         End Sub
 
+        ' The groups are placed before the base control's layout, which sizes the scroll range to them; groups
+        ' higher than the bar leave room for its scroll bar (Mono's client area takes the scroll bar in).
         Private Sub LayOut(levent As LayoutEventArgs)
+            If Not _initializing AndAlso PlaceGroups(ClientSize.Width) > ClientSize.Height Then PlaceGroups(ClientSize.Width - SystemInformation.VerticalScrollBarWidth)
             MyBase.OnLayout(levent)
-            If _initializing Then Return
-            Dim width = ClientSize.Width - _margins.Left - _margins.Right
+        End Sub
+
+        ' Places the groups in that width and gives the height they take.
+        Private Function PlaceGroups(clientWidth As Integer) As Integer
+            Dim width = clientWidth - _margins.Left - _margins.Right
             Dim visibleGroups = _groups.Cast(Of UltraExplorerBarGroup)().Where(Function(g) g.Visible).ToList()
             Dim fill = 0
             If _style = UltraExplorerBarStyle.OutlookNavigationPane Then fill = Math.Max(0, ClientSize.Height - visibleGroups.Count * HeaderHeight)
@@ -570,7 +576,8 @@ Namespace Infragistics.Win.UltraWinExplorerBar
                 End If
             Next
             AutoScrollMinSize = New Size(0, y - AutoScrollPosition.Y)
-        End Sub
+            Return AutoScrollMinSize.Height
+        End Function
 
         Public Sub BeginInit() Implements ISupportInitialize.BeginInit
             _initializing = True
