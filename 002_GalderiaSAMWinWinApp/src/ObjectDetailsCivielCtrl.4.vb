@@ -103,6 +103,7 @@ Partial Public Class ObjectDetailsCivielCtrl
 
         If (Not pnlDetail Is Nothing) Then
           nextlabeltop += pnlDetail.Size.Height
+          pnlDetail = Nothing
         End If
         y = 1
 

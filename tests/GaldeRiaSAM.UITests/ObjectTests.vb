@@ -701,7 +701,7 @@ Public Class ObjectTests
     End Function
 
     ''' <summary>Version 2 (civil): the passport opens in ObjectFormCiviel; a field, a component title and a value
-    ''' are saved; a component is added to its group and deleted again.</summary>
+    ''' are saved; a component is added to its group, under the OHP lines of the one before, and deleted again.</summary>
     <Fact>
     Public Sub Version2PassportEditsAddsAndDeletesComponents()
         Dim main = _program.MainWindow()
@@ -730,9 +730,13 @@ Public Class ObjectTests
             Assert.Equal("Hoofdkast", Field("SELECT FLU003 FROM TAB034 WHERE KEYID = 13001"))
             Dim added = Field("SELECT MAX(KEYID) || '|' || COUNT(*) FROM TAB034 WHERE FLD001 = 13001 AND FLU004 = 13001 AND FLD009 IS NULL").Split("|"c)
             Assert.Equal("2", added(1))
-            ' The added component and the second OHP line of the first lie past the group's first 82 pixels.
+            ' The added component and the second OHP line of the first lie past the group's first 82 pixels; the OHP
+            ' lines stand one line under the first component's fields, and the added component (no lines) follows them.
             _program.OnUi(main, Sub()
                                     Dim title = group.Container.Controls.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).Last(Function(t) t.Left = 0)
+                                    Dim lines = group.Container.Controls.OfType(Of Infragistics.Win.Misc.UltraPanel).Single
+                                    Assert.Equal(Part(Of Infragistics.Win.UltraWinGrid.UltraCombo)(group.Container).Top + 28, lines.Top)
+                                    Assert.Equal(lines.Bottom + 10, title.Top)
                                     Assert.True(Reachable(title, group.Container))
                                     title.Text = "Reservekast"
                                     Leave(title)
