@@ -171,20 +171,22 @@ Public Class InspectionTests
         Assert.Contains("Alles nagelopen", Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14001"))
     End Sub
 
+    ''' <summary>The condition box and remark field of the inspection's OHP component (Bouwkundig group opened).</summary>
+    Private Shared Function OhpFields(ByVal control As ObjectInspectionV2Ctrl) As Tuple(Of Infragistics.Win.UltraWinEditors.UltraComboEditor, Infragistics.Win.UltraWinEditors.UltraTextEditor)
+        control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text.StartsWith("Bouwkundig")).Expanded = True
+        Dim fields = AllControls(control.UltraExplorerBar1).ToList
+        Return Tuple.Create(fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).First(Function(c) c.Items.Count = 3),
+                            fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionOHPComponent))
+    End Function
+
     ''' <summary>Jobs 41 and 46: a component's condition and remark set in an inspection show in the screen after a reload
     ''' and in the inspection's report.</summary>
     <Fact>
     Public Sub KeepsAComponentsConditionForItsInspection()
         Dim main = _program.MainWindow()
-        Dim ohpFields = Function(control As ObjectInspectionV2Ctrl)
-                            control.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).First(Function(g) g.Text.StartsWith("Bouwkundig")).Expanded = True
-                            Dim fields = AllControls(control.UltraExplorerBar1).ToList
-                            Return Tuple.Create(fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraComboEditor).First(Function(c) c.Items.Count = 3),
-                                                fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionOHPComponent))
-                        End Function
         Dim inspection = OpenInspection(main, "14001", 14003)
         _program.OnUi(main, Sub()
-                                Dim ohp = ohpFields(inspection)
+                                Dim ohp = OhpFields(inspection)
                                 ohp.Item1.Value = 14001
                                 ohp.Item2.Value = "Goot lekt"
                                 Leave(ohp.Item2)
@@ -194,7 +196,7 @@ Public Class InspectionTests
         _program.OnUi(main, Sub() main.CloseObjectWindow("14001"))
         inspection = OpenInspection(main, "14001", 14003)
         Assert.Equal("14001|Goot lekt", _program.OnUi(main, Function()
-                                                                 Dim ohp = ohpFields(inspection)
+                                                                 Dim ohp = OhpFields(inspection)
                                                                  Return ohp.Item1.Value.ToString & "|" & ohp.Item2.Value.ToString
                                                              End Function))
         Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie14003.pdf")
@@ -205,6 +207,52 @@ Public Class InspectionTests
         Dim text = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
         Assert.Contains("Uitstekend", text)
         Assert.Contains("Goot lekt", text)
+    End Sub
+
+    ''' <summary>Jobs 41, 46 and 54: a component in two inspections, then one field edited in each: each inspection's history row,
+    ''' screen and report keep that inspection's own condition and remark.</summary>
+    <Fact>
+    Public Sub KeepsEachInspectionsConditionWhenOneFieldIsEdited()
+        For Each statement In {"INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14006, 'I14-6', 'Dakgemaal', 1, 14001, 14001, '1')",
+                               "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14007, 14006, 14002)",
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14060, '014060', 'Najaar', 14006, '2026-12-15 00:00:00', '1', 1), (14061, '014061', 'Herfst', 14006, '2026-11-15 00:00:00', '1', 1)"}
+            Assert.True(_program.Data.ExecuteDB(statement, False), statement)
+        Next
+        Dim main = _program.MainWindow()
+        Dim edit = Sub(inspectionKey As Integer, condition As Object, remark As String)
+                       Dim control = OpenInspection(main, "14006", inspectionKey)
+                       _program.OnUi(main, Sub()
+                                               Dim ohp = OhpFields(control)
+                                               If condition IsNot Nothing Then ohp.Item1.Value = condition
+                                               If remark IsNot Nothing Then ohp.Item2.Value = remark : Leave(ohp.Item2)
+                                           End Sub)
+                       _program.Press(main, Sub() control.btnSave.PerformClick())
+                       WaitUntil(Function() Not _program.OnUi(main, Function() control.Inspection.IsChanged))
+                       _program.OnUi(main, Sub() main.CloseObjectWindow("14006"))
+                   End Sub
+        edit(14060, 14002, "Mos op dakrand")
+        edit(14061, 14001, "Lekkage bij dakrand")
+        edit(14060, Nothing, "Mos en lekkage")
+        edit(14061, 14002, Nothing)
+        For Each expected In {New String() {"14060", "14002|Mos en lekkage", "Lekkage bij dakrand"}, New String() {"14061", "14002|Lekkage bij dakrand", "Mos en lekkage"}}
+            Assert.Equal(expected(1), Value("SELECT FLU003 || '|' || FLD_OM FROM TBU034 WHERE FLU001 = 14007 AND FLU004 = " & expected(0)))
+            Dim inspection = OpenInspection(main, "14006", CInt(expected(0)))
+            Assert.Equal(expected(1), _program.OnUi(main, Function()
+                                                               Dim ohp = OhpFields(inspection)
+                                                               Return ohp.Item1.Value.ToString & "|" & ohp.Item2.Value.ToString
+                                                           End Function))
+            Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie" & expected(0) & ".pdf")
+            IO.File.Delete(file)
+            ClickTool(main, inspection.UltraToolbarsManager1, "To PDF")
+            AnswerDialog(file)
+            WaitUntil(Function() IO.File.Exists(file) AndAlso _program.OnUi(main, Function() main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F")))
+            Dim text = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+            Assert.Contains("Goed", text)
+            Assert.DoesNotContain("Uitstekend", text)
+            Assert.Contains(expected(1).Split("|"c)(1), text)
+            Assert.DoesNotContain(expected(2), text)
+            _program.OnUi(main, Sub() main.CloseObjectWindow("14006"))
+        Next
     End Sub
 
     ''' <summary>Job 42: closing asks for the inspection date first (a harmless mistake), then closes and locks the inspection.</summary>
