@@ -215,7 +215,7 @@ Public Class InspectionTests
     Public Sub KeepsEachInspectionsConditionWhenOneFieldIsEdited()
         For Each statement In {"INSERT INTO TAB033 (KEYID, FLD_ID, FLD_OM, FLD_AD, FLD001, FLD006, FLU060) VALUES (14006, 'I14-6', 'Dakgemaal', 1, 14001, 14001, '1')",
                                "INSERT INTO TAB034 (KEYID, FLD001, FLU004) VALUES (14007, 14006, 14002)",
-                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14060, '014060', 'Najaar', 14006, '2026-12-15 00:00:00', '1', 1), (14061, '014061', 'Herfst', 14006, '2026-11-15 00:00:00', '1', 1)"}
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14960, '014960', 'Najaar', 14006, '2026-12-15 00:00:00', '1', 1), (14961, '014961', 'Herfst', 14006, '2026-11-15 00:00:00', '1', 1)"}
             Assert.True(_program.Data.ExecuteDB(statement, False), statement)
         Next
         Dim main = _program.MainWindow()
@@ -230,11 +230,11 @@ Public Class InspectionTests
                        WaitUntil(Function() Not _program.OnUi(main, Function() control.Inspection.IsChanged))
                        _program.OnUi(main, Sub() main.CloseObjectWindow("14006"))
                    End Sub
-        edit(14060, 14002, "Mos op dakrand")
-        edit(14061, 14001, "Lekkage bij dakrand")
-        edit(14060, Nothing, "Mos en lekkage")
-        edit(14061, 14002, Nothing)
-        For Each expected In {New String() {"14060", "14002|Mos en lekkage", "Lekkage bij dakrand"}, New String() {"14061", "14002|Lekkage bij dakrand", "Mos en lekkage"}}
+        edit(14960, 14002, "Mos op dakrand")
+        edit(14961, 14001, "Lekkage bij dakrand")
+        edit(14960, Nothing, "Mos en lekkage")
+        edit(14961, 14002, Nothing)
+        For Each expected In {New String() {"14960", "14002|Mos en lekkage", "Lekkage bij dakrand"}, New String() {"14961", "14002|Lekkage bij dakrand", "Mos en lekkage"}}
             Assert.Equal(expected(1), Value("SELECT FLU003 || '|' || FLD_OM FROM TBU034 WHERE FLU001 = 14007 AND FLU004 = " & expected(0)))
             Dim inspection = OpenInspection(main, "14006", CInt(expected(0)))
             Assert.Equal(expected(1), _program.OnUi(main, Function()
