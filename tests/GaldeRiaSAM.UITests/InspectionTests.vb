@@ -168,7 +168,8 @@ Public Class InspectionTests
         Assert.Equal("Deur klemt", Value("SELECT FLU003 FROM TBU005 WHERE KEYID = 14001"))
         Assert.Equal("14002", Value("SELECT FLU002 FROM TAB034 WHERE KEYID = 14002"))
         Assert.Equal("Mos op dak", Value("SELECT FLU007 FROM TAB034 WHERE KEYID = 14002"))
-        Assert.Contains("Alles nagelopen", Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14001"))
+        ' The inspection's XML is written last, by the save's background work.
+        WaitUntil(Function() Value("SELECT FLU005 FROM TBU004 WHERE KEYID = 14001").Contains("Alles nagelopen"))
     End Sub
 
     ''' <summary>The condition box and remark field of the inspection's OHP component (Bouwkundig group opened).</summary>
