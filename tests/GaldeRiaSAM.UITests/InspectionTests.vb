@@ -200,15 +200,20 @@ Public Class InspectionTests
                                                                  Dim ohp = OhpFields(inspection)
                                                                  Return ohp.Item1.Value.ToString & "|" & ohp.Item2.Value.ToString
                                                              End Function))
-        Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie14003.pdf")
+        Dim text = ReportText(main, inspection, "14003")
+        Assert.Contains("Uitstekend", text)
+        Assert.Contains("Goot lekt", text)
+    End Sub
+
+    ''' <summary>The text of the inspection's report, saved as PDF through its toolbar.</summary>
+    Private Function ReportText(ByVal main As FormMain, ByVal inspection As ObjectInspectionV2Ctrl, ByVal key As String) As String
+        Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie" & key & ".pdf")
         IO.File.Delete(file)
         ClickTool(main, inspection.UltraToolbarsManager1, "To PDF")
         AnswerDialog(file)
         WaitUntil(Function() IO.File.Exists(file) AndAlso _program.OnUi(main, Function() main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F")))
-        Dim text = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
-        Assert.Contains("Uitstekend", text)
-        Assert.Contains("Goot lekt", text)
-    End Sub
+        Return Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+    End Function
 
     ''' <summary>Jobs 41, 46 and 54: a component in two inspections, then one field edited in each: each inspection's history row,
     ''' screen and report keep that inspection's own condition and remark.</summary>
@@ -242,12 +247,7 @@ Public Class InspectionTests
                                                                Dim ohp = OhpFields(inspection)
                                                                Return ohp.Item1.Value.ToString & "|" & ohp.Item2.Value.ToString
                                                            End Function))
-            Dim file = IO.Path.Combine(IO.Path.GetTempPath, "inspectie" & expected(0) & ".pdf")
-            IO.File.Delete(file)
-            ClickTool(main, inspection.UltraToolbarsManager1, "To PDF")
-            AnswerDialog(file)
-            WaitUntil(Function() IO.File.Exists(file) AndAlso _program.OnUi(main, Function() main.windowContainer.UltraTabControl1.SelectedTab.Key.StartsWith("F")))
-            Dim text = Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
+            Dim text = ReportText(main, inspection, expected(0))
             Assert.Contains("Goed", text)
             Assert.DoesNotContain("Uitstekend", text)
             Assert.Contains(expected(1).Split("|"c)(1), text)
