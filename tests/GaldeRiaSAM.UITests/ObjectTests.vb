@@ -220,8 +220,10 @@ Public Class ObjectTests
         _program.ClickOn(combo, 5, 5)
         _program.User("key", "F4")
         Dim list = CType(combo.GetType.GetField("_list", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(combo), DataGridView)
-        Dim cell = _program.OnUi(combo, Function() list.GetCellDisplayRectangle(list.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) Equals(c.Value, text)).ColumnIndex,
-                                                                            list.Rows.Cast(Of DataGridViewRow).First(Function(r) r.Cells.Cast(Of DataGridViewCell).Any(Function(c) Equals(c.Value, text))).Index, False))
+        Dim cell = _program.OnUi(combo, Function()
+                                            Dim found = list.Rows.Cast(Of DataGridViewRow).SelectMany(Function(r) r.Cells.Cast(Of DataGridViewCell)).First(Function(c) Equals(c.Value, text))
+                                            Return list.GetCellDisplayRectangle(found.ColumnIndex, found.RowIndex, False)
+                                        End Function)
         _program.ClickOn(list, cell.X + 5, cell.Y + cell.Height \ 2)
     End Sub
 
