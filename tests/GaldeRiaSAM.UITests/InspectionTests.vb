@@ -275,15 +275,15 @@ Public Class InspectionTests
         Assert.True(_program.OnUi(main, Function() control.txtRemarks.ReadOnly))
     End Sub
 
-    ''' <summary>Jobs 39 and 42 in version 1: an open inspection opened after a closed one shows its own description;
-    ''' its empty date is left without harm, and today's date, which the empty box still holds, is taken when it is
-    ''' picked from the calendar on the display, then saved.</summary>
+    ''' <summary>Jobs 39 and 42 in version 1: an open inspection opened after a closed one shows its own, empty description,
+    ''' which is left so and saved as nothing; its empty date is left without harm, and today's date, which the empty box
+    ''' still holds, is taken when it is picked from the calendar on the display, then saved.</summary>
     <Fact>
     Public Sub AnOpenInspectionAfterAClosedOneShowsItsOwnFieldsAndTakesTodayFromTheCalendar()
         Dim today = Date.Today.ToString("yyyy-MM-dd")
-        ' Both descriptions are standard ones, in the list of the description box.
+        ' Standard descriptions, in the list of the description box; the open inspection has none.
         For Each statement In {"INSERT INTO TBU017 (FLD_OM, FLU001, FLD_AD) VALUES ('Afgesloten ronde', '2', 1), ('Open ronde', '2', 1)",
-                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14902, '014902', 'Afgesloten ronde', 14002, '" & today & " 00:00:00', '2', 1), (14901, '014901', 'Open ronde', 14002, NULL, '1', 1)"}
+                               "INSERT INTO TBU004 (KEYID, FLD_ID, FLD_OM, FLU001, FLU002, FLU003, FLD_AD) VALUES (14902, '014902', 'Afgesloten ronde', 14002, '" & today & " 00:00:00', '2', 1), (14901, '014901', NULL, 14002, NULL, '1', 1)"}
             Assert.True(_program.Data.ExecuteDB(statement, False), statement)
         Next
         Dim main = _program.MainWindow()
@@ -292,7 +292,8 @@ Public Class InspectionTests
         Dim control = OpenInspection(main, "14002", 14901)
         Dim editor = control.txtInspectionDate
         _program.OnUi(main, Sub()
-                                Assert.Equal("Open ronde", control.txtDescription.Text)
+                                Assert.Equal("", control.txtDescription.Text)
+                                Leave(control.txtDescription)
                                 Leave(editor)
                             End Sub)
         _program.ClickOn(editor, editor.Width - 8, editor.Height \ 2)
@@ -306,6 +307,7 @@ Public Class InspectionTests
                             End Sub)
         WaitUntil(Function() Value("SELECT FLU002 FROM TBU004 WHERE KEYID = 14901") <> "")
         Assert.Equal(Date.Today, CDate(Value("SELECT FLU002 FROM TBU004 WHERE KEYID = 14901")))
+        Assert.Equal("", Value("SELECT IFNULL(FLD_OM, '') FROM TBU004 WHERE KEYID = 14901"))
     End Sub
 
     ''' <summary>Job 43: a copy of a saved inspection: a new open inspection without date, shown as itself.</summary>

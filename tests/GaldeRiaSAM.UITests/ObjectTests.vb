@@ -195,20 +195,26 @@ Public Class ObjectTests
         Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU037 WHERE FLU001 = " & key & " AND FLU002 = 13002", "1"))
     End Sub
 
-    ''' <summary>Job 18 worked on the display as its user does: a kind picked from its list with the mouse, then typing
-    ''' and clicking go on; the kind picked again with F4, Up and Enter, a type and a place with the mouse; all saved.</summary>
+    ''' <summary>Job 18 worked on the display as its user does: F4, Down and Enter in the empty kind take its first row; a kind
+    ''' picked from its list with the mouse, then typing and clicking go on; the kind picked again with F4, Up and Enter, a type
+    ''' with the mouse; the place typed after F4 and Escape; all saved.</summary>
     <Fact>
     Public Sub PicksFromTheListsWithTheMouseAndTheKeys()
         Dim main = _program.MainWindow()
         _program.OnUi(main, Sub() main.btnNew.PerformClick())
         Dim details = _program.OnUi(main, Function() Part(Of ObjectForm)(main.windowContainer, Function(f) f.Visible AndAlso f.GetTitle = "Voorziening toevoegen")).ObjectDetailsCtrl1
+        _program.ClickOn(details.cmbObjectSoort, 5, 5)
+        _program.User("key", "--delay", "300", "F4", "Down", "Return")
+        Assert.Equal("Gemaal", _program.OnUi(main, Function() details.cmbObjectSoort.Text))
         PickWithTheMouse(details.cmbObjectSoort, "Put")
         _program.ClickOn(details.txtDescription, 5, 5)
         _program.User("type", "Gemaal Muisweg")
         _program.ClickOn(details.cmbObjectSoort, 5, 5)
         _program.User("key", "--delay", "300", "F4", "Up", "Return")
         PickWithTheMouse(details.cmbObjectType, "Rioolgemaal")
-        PickWithTheMouse(details.cmbGemeente, "Teststad")
+        _program.ClickOn(details.cmbGemeente, 5, 5)
+        _program.User("key", "--delay", "300", "F4", "Escape")
+        _program.User("type", "Teststad")
         _program.ClickOn(details.txtKey, 5, 5)
         _program.User("type", "I13-08")
         _program.OnUi(main, Sub() details.btnSave.PerformClick())

@@ -33,7 +33,7 @@ Public Class TicketJobTests
                                "INSERT INTO TAB029 (FLD_ID, FLD_OM, FLU001, FLU002) VALUES ('T15', 'Verstopping T15', '6', '1')",
                                "INSERT INTO TAB041 (FLD_ID, FLD_OM) VALUES ('T15', 'Doorspuiten T15')",
                                "INSERT INTO TBU046 (FLU001, FLU002, FLU003) SELECT TAB029.KEYID, TAB041.KEYID, '1' FROM TAB029, TAB041 WHERE TAB029.FLD_ID = 'T15' AND TAB041.FLD_ID = 'T15'",
-                               "INSERT INTO TAB031 (FLD_ID, FLD_OM, FLD_AD) VALUES ('T15', 'Mees Monteur', 1)",
+                               "INSERT INTO TAB031 (FLD_ID, FLD_OM, FLD_AD) VALUES ('T15', 'Mees Monteur', 1), ('T15B', 'Piet Pomp', 1)",
                                "INSERT INTO TAB022 (FLD_ID, FLD_OM, FLD_AD, FLU008) VALUES ('T15', 'Pompservice T15', 1, '1')",
                                "INSERT INTO TBU043 (FLD_OM, FLU001) VALUES ('T15 in uitvoering', '1')",
                                "INSERT INTO TBU016 (FLD_ID, FLD_OM, FLD_AD) VALUES ('TICKETS', '2', 1)",
@@ -181,8 +181,11 @@ Public Class TicketJobTests
             _program.OnUi(ctrl, Sub()
                                     ctrl.btnNew.PerformClick()
                                     ctrl.txtDescription.Value = "Pomp maakt lawaai"
-                                    ctrl.cmbCause.Value = _cause
                                 End Sub)
+            ' The component kind is chosen with the keyboard in its open list, on the display.
+            _program.ClickOn(ctrl.cmbComponentType, 5, 5)
+            _program.User("key", "--delay", "300", "F4", "Down", "Return")
+            _program.OnUi(ctrl, Sub() ctrl.cmbCause.Value = _cause)
             ' A chosen cause offers the solutions linked to it.
             Assert.Equal(1, _program.OnUi(ctrl, Function() CType(ctrl.cmbSolution.DataSource, DataTable).Rows.Count))
             _program.OnUi(ctrl, Sub()
@@ -191,8 +194,8 @@ Public Class TicketJobTests
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
             WaitUntil(Function() _program.Rows("SELECT KEYID FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'").Rows.Count = 1, "melding opgeslagen")
-            Dim ticket = _program.Rows(String.Format("SELECT KEYID, FLU003, FLU028, FLU029, FLU004 FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'")).Rows(0)
-            Assert.Equal({_object, _cause, _solution, _person}, {CInt(ticket("FLU003")), CInt(ticket("FLU028")), CInt(ticket("FLU029")), CInt(ticket("FLU004"))})
+            Dim ticket = _program.Rows(String.Format("SELECT KEYID, FLU003, FLU028, FLU029, FLU004, FLU030 FROM TBU038 WHERE FLD_OM = 'Pomp maakt lawaai'")).Rows(0)
+            Assert.Equal({_object, _cause, _solution, _person, 2}, {CInt(ticket("FLU003")), CInt(ticket("FLU028")), CInt(ticket("FLU029")), CInt(ticket("FLU004")), CInt(ticket("FLU030"))})
             WaitUntil(Function() _program.OnUi(ctrl, Function() ctrl.ListTickets.UltraGrid1.Rows.Cast(Of Infragistics.Win.UltraWinGrid.UltraGridRow).Any(Function(r) CInt(r.Cells(0).Value) = CInt(ticket("KEYID")))), "lijst")
             ' The new ticket has its number, in the list and on the screen.
             Dim number = _program.Value("SELECT IFNULL(FLD_ID, '') FROM TBU038 WHERE KEYID = " & CInt(ticket("KEYID"))).ToString
@@ -646,14 +649,21 @@ Public Class TicketJobTests
             Dim ctrl = FindOne(Of ObjectFailureCivielCtrl)(form)
             _program.OnUi(ctrl, Sub()
                                     ctrl.btnNew.PerformClick()
-                                    ctrl.txtBy.Value = "Mees Monteur"
+                                    ctrl.txtBy.Value = "Piet Pomp"
                                     ctrl.txtDescription.Value = "Kademuur herstellen T15"
                                     ctrl.cmdAddDesc.PerformClick()
                                     ctrl.btnSave.PerformClick()
                                 End Sub)
             Assert.Equal("1", _program.Value("SELECT FLU001 FROM TBU017 WHERE FLD_OM = 'Kademuur herstellen T15'").ToString)
             Dim job = Saved("TAB050", "Kademuur herstellen T15", "FLD006, FLD050, FLD003")
-            Assert.Equal({_object2.ToString, "3", "Mees Monteur"}, {job("FLD006").ToString, job("FLD050").ToString, job("FLD003").ToString})
+            Assert.Equal({_object2.ToString, "3", "Piet Pomp"}, {job("FLD006").ToString, job("FLD050").ToString, job("FLD003").ToString})
+            ' A new item without a person stores none (not the list's first).
+            _program.OnUi(ctrl, Sub()
+                                    ctrl.btnNew.PerformClick()
+                                    ctrl.txtDescription.Value = "Kademuur schilderen T15"
+                                    ctrl.btnSave.PerformClick()
+                                End Sub)
+            Assert.True(IsDBNull(Saved("TAB050", "Kademuur schilderen T15", "FLD003")("FLD003")))
         Finally
             CloseWindows()
             Main.SAMConfig.Version = 1

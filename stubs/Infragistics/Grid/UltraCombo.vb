@@ -262,7 +262,7 @@ Namespace Infragistics.Win.UltraWinGrid
             _dropDown.Items(0).Size = _list.Size
             _dropDown.Show(PointToScreen(New Point(0, Height)))
             Dim i0 = If(_selectedRow Is Nothing, -1, DataRows.IndexOf(_selectedRow))
-            If i0 >= 0 AndAlso cols.Count > 0 Then _list.CurrentCell = _list.Rows(i0).Cells(0) Else _list.ClearSelection()
+            If i0 >= 0 AndAlso cols.Count > 0 Then _list.CurrentCell = _list.Rows(i0).Cells(0) Else _list.CurrentCell = Nothing
             _list.Focus()
         End Sub
 
@@ -309,11 +309,22 @@ Namespace Infragistics.Win.UltraWinGrid
                     Case Keys.Enter
                         If _combo._list.CurrentRow Is Nothing Then Dismiss() Else _combo.Choose(DirectCast(_combo._list.CurrentRow.Tag, UltraGridRow))
                         Return True
-                    Case Keys.Up, Keys.Down, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End
+                    Case Keys.Down
+                        ' With no row current, the first Down marks the first row.
+                        If _combo._list.CurrentRow IsNot Nothing OrElse _combo._list.RowCount = 0 Then Return False
+                        _combo._list.CurrentCell = _combo._list.Rows(0).Cells(0)
+                        Return True
+                    Case Keys.Up, Keys.PageUp, Keys.PageDown, Keys.Home, Keys.End
                         Return False
                 End Select
                 Return MyBase.ProcessDialogKey(keyData)
             End Function
+
+            ' However it is closed, the typed keys go to the combo's text box again.
+            Protected Overrides Sub OnClosed(e As ToolStripDropDownClosedEventArgs)
+                MyBase.OnClosed(e)
+                _combo._textBox.Focus()
+            End Sub
 
             Public Sub Dismiss()
                 If Visible AndAlso Not MyBase.ProcessDialogKey(Keys.Escape) Then Close()

@@ -213,11 +213,12 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Public Property Value As Object
             Get
-                If SelectedIndex >= 0 Then
+                Dim index = ItemIndex()
+                If index >= 0 Then
                     If DataSource IsNot Nothing Then
-                        Return If(String.IsNullOrEmpty(ValueMember), MyBase.SelectedItem, SelectedValue)
+                        Return If(String.IsNullOrEmpty(ValueMember), MyBase.Items(index), FilterItemOnProperty(MyBase.Items(index), ValueMember))
                     End If
-                    Return DirectCast(MyBase.SelectedItem, ValueListItem).DataValue
+                    Return DirectCast(MyBase.Items(index), ValueListItem).DataValue
                 End If
                 If _dropDownStyle <> DropDownStyle.DropDownList AndAlso Text <> "" Then Return Text
                 Return Nothing
@@ -226,6 +227,13 @@ Namespace Infragistics.Win.UltraWinEditors
                 SetValue(value, True)
             End Set
         End Property
+
+        ' The item the text stands for: the selected one while the text is its text, else the item with exactly that text
+        ' (Mono keeps the selection when the text is typed over, and drops a row chosen with Enter in the open list).
+        Private Function ItemIndex() As Integer
+            If SelectedIndex >= 0 AndAlso GetItemText(MyBase.Items(SelectedIndex)) = Text Then Return SelectedIndex
+            Return FindStringExact(Text)
+        End Function
 
         Private Sub SetValue(value As Object, raise As Boolean)
             Dim index = -1
@@ -257,7 +265,8 @@ Namespace Infragistics.Win.UltraWinEditors
         End Function
 
         Protected Overrides Sub OnSelectedIndexChanged(e As EventArgs)
-            MyBase.OnSelectedIndexChanged(e)
+            ' Mono moves a bound list's position along, which can't be -1: its first row would be selected again.
+            If SelectedIndex >= 0 OrElse DataSource Is Nothing Then MyBase.OnSelectedIndexChanged(e)
             If _filling Then Return
             RaiseEvent SelectionChanged(Me, EventArgs.Empty)
             RaiseEvent ValueChanged(Me, EventArgs.Empty)
@@ -265,6 +274,8 @@ Namespace Infragistics.Win.UltraWinEditors
 
         Protected Overrides Sub OnTextChanged(e As EventArgs)
             MyBase.OnTextChanged(e)
+            ' An emptied box has nothing selected (Mono keeps the selection), so that any item can be picked again.
+            If Not _filling AndAlso Text = "" AndAlso SelectedIndex >= 0 Then SelectedIndex = -1
             If Not _filling AndAlso SelectedIndex < 0 AndAlso _dropDownStyle <> DropDownStyle.DropDownList Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
