@@ -172,9 +172,10 @@ Public Module Main
     End Function
 
     ''' <summary>
-    ''' A setting of the organisation (TBU016: FLD_ID key, FLD_OM value, FLU001 memo value).
+    ''' A setting of the organisation (TBU016: FLD_ID key, FLD_OM value, FLU001 memo value); offline, with no server to ask, its default.
     ''' </summary>
     Public Function GetAdminInfo(ByVal key As String, ByVal [default] As String, Optional ByVal memo As Boolean = False) As String
+        If IsInOfflineMode Then Return [default]
         Return Server.GetAdminInfo(key, [default], memo)
     End Function
 

@@ -234,9 +234,16 @@ Public Class OfflineIViewTests
     <Fact>
     Public Sub WorksOfflineAndSavesTheInspectionInTheFile()
         Dim inspection = SeedInspection("OFL-106", "OFL6")
+        ' Two suppliers: the offline file carries them for the inspection's choice of supplier.
+        Execute("INSERT INTO TAB022 (FLD_OM, FLD_AD, FLU008) VALUES ('Pompservice BV', 1, '1')", "INSERT INTO TAB022 (FLD_OM, FLD_AD, FLU008) VALUES ('Elektro BV', 1, '1')")
+        Dim supplier = Key("TAB022", "FLD_OM = 'Pompservice BV'")
         Dim offlineFile = TakeOffline(_program.MainWindow(), inspection)
         CloseProgram(_program.MainWindow())
 
+        ' A new start with the data service stopped: the program has no server.
+        Dim url = Galderia.SAM.Win.WinApp.My.MySettings.Default("WebServiceUrl")
+        Galderia.SAM.Win.WinApp.My.MySettings.Default("WebServiceUrl") = "http://localhost:1/SmartWare.asmx"
+        Galderia.SAM.Win.WinApp.Main.Server = Nothing
         Dim login = _program.Start()
         Assert.True(_program.OnUi(login, Function() login.btnOffline.Visible))
         _program.Press(login, Sub() login.btnOffline.PerformClick())
@@ -257,21 +264,25 @@ Public Class OfflineIViewTests
             Dim bounds = _program.OnUi(main, Function() node.Bounds)
             Raise(tree, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, bounds.X + 2, bounds.Y + 2, 0))
 
-            ' The inspection opens from the file; a remark is entered and saved back to the file.
+            ' The inspection opens from the file; a remark is entered, a supplier chosen and both saved back to the file.
             Dim page = _program.OnUi(main, Function() DirectCast(main.windowContainer.GetWindowObject("I" & inspection), ObjectInspectionV2Ctrl))
             Assert.Equal("OFL-106", _program.OnUi(main, Function() page.txtObject.Text))
             Assert.False(_program.OnUi(main, Function() page.btnCloseInspection.Visible))
             _program.OnUi(main, Sub() page.txtRemarks.Value = "Pomp 2 maakt lawaai")
             Raise(page.txtRemarks, "OnValidated", EventArgs.Empty)
+            _program.OnUi(main, Sub() page.cmbSupplier.Value = supplier)
+            Raise(page.cmbSupplier, "OnValidated", EventArgs.Empty)
             _program.OnUi(main, Sub() page.btnSave.PerformClick())
             Dim xml As New XmlDocument
             xml.Load(offlineFile)
             Dim remarks = DirectCast(xml.SelectSingleNode("inspections/inspection[fields/field[@name='id']='" & inspection & "']/fields/field[@name='remarks']"), XmlElement)
             Assert.Equal("Pomp 2 maakt lawaai", remarks.InnerText)
             Assert.Equal("1", remarks.GetAttribute("changed"))
+            Assert.Equal(supplier.ToString, remarks.SelectSingleNode("../field[@name='supplier'][@changed='1']/value").InnerText)
             Assert.True(IsDBNull(_program.Value("SELECT FLU008 FROM TBU004 WHERE KEYID = " & inspection)), "offline blijft de database zoals hij was")
         Finally
             CloseProgram(main)
+            Galderia.SAM.Win.WinApp.My.MySettings.Default("WebServiceUrl") = url
         End Try
     End Sub
 
