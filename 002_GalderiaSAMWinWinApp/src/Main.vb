@@ -257,7 +257,7 @@ Public Module Main
         Dim file As String = downloadToTemp(documentId)
         If file Is Nothing Then Exit Sub
         If inApplication Then
-            MainForm.OpenBrowser("D" & documentId, Path.GetFileName(file), file)
+            MainForm.OpenBrowser("F" & documentId, Path.GetFileName(file), file)
         Else
             Process.Start(file)
         End If

@@ -52,7 +52,7 @@ Public Class DocumentMapTests
         ' Open: the document lands in the temporary folder and gets a tab.
         _program.OnUi(main, Sub() openButton.PerformClick())
         Assert.Equal("algemeen", File.ReadAllText(Path.Combine(Path.GetTempPath, open.document & "_Algemeen.txt")))
-        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & open.document)))
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("F" & open.document)))
         OpenDocuments(main)
 
         ' Save as.
@@ -181,6 +181,33 @@ Public Class DocumentMapTests
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU003 = 9103 AND FLU001 = " & added))
         WaitUntil(Function() _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Any(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = added)))
         CloseWindow(main, "O9103")
+    End Sub
+
+    <Fact>
+    Public Sub CloseFilesClosesTheOpenedDocumentsOfAnObject()
+        Dim drawing = AddDocument("Tekening.txt", "tekening", "1", Nothing, 9102)
+        Dim photo = AddDocument("Foto.txt", "foto", "1", Nothing, 9102)
+        Dim main = _program.MainWindow()
+        _program.OnUi(main, Sub() main.OpenObject("9102"))
+        Dim page = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("O9102"), ObjectForm))
+        _program.OnUi(main, Sub() page.MainTabStrip.Tabs("Docs").Selected = True)
+        Dim docs = _program.OnUi(main, Function() FindAll(Of ObjectDocumentsCtrl)(page).Single)
+        Dim tabs = Function() _program.OnUi(main, Function() main.windowContainer.UltraTabControl1.Tabs.Cast(Of Infragistics.Win.UltraWinTabControl.UltraTab).Select(Function(t) t.Key).ToList)
+        Dim before = tabs()
+        ' Each document opens in a tab of its own, from the object's tab.
+        For Each document In {drawing.document, photo.document}
+            _program.OnUi(main, Sub()
+                                    main.windowContainer.ShowWindow("O9102")
+                                    FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Single(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = document).PerformClick()
+                                End Sub)
+        Next
+        Dim opened = tabs().Except(before).ToList
+        Assert.Equal(2, opened.Count)
+        ' "Sluit alle bestanden" of the tabs' menu closes both; the object's tab stays.
+        ClickTool(main, main.windowContainer.UltraToolbarsManager1, "CloseFiles")
+        Assert.Empty(tabs().Intersect(opened))
+        Assert.Contains("O9102", tabs())
+        CloseWindow(main, "O9102")
     End Sub
 
     <Fact>

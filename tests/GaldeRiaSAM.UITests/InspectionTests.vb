@@ -403,7 +403,7 @@ Public Class InspectionTests
                                 control.UltraExplorerBar1.Groups("Documents").Expanded = True
                                 button.PerformClick()
                             End Sub)
-        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & documentId)))
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("F" & documentId)))
         Assert.Equal("Meetstaat gemaal", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_meetstaat14.txt")))
         _program.OnUi(main, Sub() main.windowContainer.ShowWindow("O14001"))
         Dim menu = button.ContextMenu
@@ -425,7 +425,7 @@ Public Class InspectionTests
         Dim control = OpenInspection(main, "14001", 14002)
         Assert.Equal("Keuringsrapport", _program.OnUi(main, Function() If(control.btnReport.Visible, control.btnReport.Text, "")))
         _program.OnUi(main, Sub() control.btnReport.PerformClick())
-        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & documentId)))
+        Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("F" & documentId)))
         Assert.Equal("Rapport 14002", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_rapport14.pdf")))
     End Sub
 
@@ -745,7 +745,7 @@ Public Class InspectionTests
                 Dim documentId = Value("SELECT FLU001 FROM TBU013 WHERE FLU006 = 14020 AND FLU002 = '2'")
                 WaitUntil(Function() _program.OnUi(main, Function() control.btnReport.Visible AndAlso CStr(control.btnReport.Tag) = documentId))
                 _program.OnUi(main, Sub() control.btnReport.PerformClick())
-                Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & documentId)))
+                Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("F" & documentId)))
                 Assert.Equal("Schouwrapport civiel", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_schouw14.txt")))
                 _program.OnUi(main, Sub() main.windowContainer.ShowWindow("O14003"))
                 Dim menu = control.btnReport.ContextMenu

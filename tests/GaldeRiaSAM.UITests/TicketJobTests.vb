@@ -261,7 +261,7 @@ Public Class TicketJobTests
                                     button.PerformClick()
                                 End Sub)
             Dim main = _program.MainWindow()
-            Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("D" & link("FLU001").ToString)))
+            Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("F" & link("FLU001").ToString)))
             _program.Press(ctrl, Sub() button.ContextMenu.MenuItems(0).PerformClick())
             Assert.Contains("Weet u zeker", _program.AnswerMessage())
             WaitUntil(Function() _program.Rows("SELECT KEYID FROM TBU013 WHERE FLU008 = " & ticket).Rows.Count = 0, "document verwijderd")
