@@ -172,9 +172,10 @@ Public Module Main
     End Function
 
     ''' <summary>
-    ''' A setting of the organisation (TBU016: FLD_ID key, FLD_OM value, FLU001 memo value).
+    ''' A setting of the organisation (TBU016: FLD_ID key, FLD_OM value, FLU001 memo value); offline, with no server to ask, its default.
     ''' </summary>
     Public Function GetAdminInfo(ByVal key As String, ByVal [default] As String, Optional ByVal memo As Boolean = False) As String
+        If IsInOfflineMode Then Return [default]
         Return Server.GetAdminInfo(key, [default], memo)
     End Function
 
@@ -256,7 +257,7 @@ Public Module Main
         Dim file As String = downloadToTemp(documentId)
         If file Is Nothing Then Exit Sub
         If inApplication Then
-            MainForm.OpenBrowser("D" & documentId, Path.GetFileName(file), file)
+            MainForm.OpenBrowser("F" & documentId, Path.GetFileName(file), file)
         Else
             Process.Start(file)
         End If
