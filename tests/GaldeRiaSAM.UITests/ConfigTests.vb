@@ -214,6 +214,30 @@ Public Class ConfigTests
         CloseGroup(1)
     End Sub
 
+    ''' <summary>Job 98 in Medewerkers, on the display: after the tab is left and shown again, one click into the Functie filter
+    ''' cell, and what is typed stands in it and filters that column.</summary>
+    <Fact>
+    Public Sub OneClickIntoAFilterCellOfATabShownAgainFiltersItsColumn()
+        Execute("INSERT INTO TAB016 (FLD_OM, FLD_AD) VALUES ('Filtermonteur', 1)")
+        Execute(String.Format("INSERT INTO TAB031 (FLD_OM, FLD011, FLD_AD) VALUES ('Fien Filter', {0}, 1)", KeyOf("TAB016", "Filtermonteur")))
+        Dim config = OpenGroup(1)
+        Dim personel = ShowTab(Of ConfigPersonelCtrl)(config, "Personel")
+        Dim view = _program.OnUi(config, Function() ProgramFixture.Find(Of ListCtrl)(personel, "ListPersonel").UltraGrid1.Controls.OfType(Of DataGridView).First)
+        Dim columns = _program.OnUi(config, Function() view.Columns.Cast(Of DataGridViewColumn).ToDictionary(Function(c) c.HeaderText, Function(c) c.Index))
+        Dim cell = _program.OnUi(config, Function() view.GetCellDisplayRectangle(columns("Functie"), 0, False))
+        ' Typed into the filter cell, then the tabs Instellingen and Medewerkers clicked, then one click into the cell.
+        _program.ClickOn(view, cell.X + 5, cell.Y + cell.Height \ 2)
+        _program.User("type", "x")
+        _program.ClickOn(config.MainTabStrip, 10, 12)
+        _program.ClickOn(config.MainTabStrip, 120, 12)
+        _program.ClickOn(view, cell.X + 5, cell.Y + cell.Height \ 2)
+        _program.User("type", "Filtermon")
+        _program.User("key", "Tab")
+        Assert.Equal("Filtermon", _program.OnUi(config, Function() CStr(view.Rows(0).Cells(columns("Functie")).Value)))
+        Assert.Equal({"Fien Filter"}, _program.OnUi(config, Function() view.Rows.Cast(Of DataGridViewRow).Skip(1).Select(Function(r) CStr(r.Cells(columns("Naam")).Value)).ToArray))
+        CloseGroup(1)
+    End Sub
+
     <Fact>
     Public Sub DuplicatePersonnelAreMergedIntoOne()
         _program.MainWindow()

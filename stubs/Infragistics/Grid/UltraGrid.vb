@@ -79,6 +79,9 @@ Namespace Infragistics.Win.UltraWinGrid
             AddHandler _view.RowPostPaint, AddressOf View_RowPostPaint
             AddHandler _view.DataError, Sub(s, e) e.ThrowException = False
             AddHandler _view.CellMouseDown, Sub(s, e) _dragColumn = If(e.RowIndex = -1 AndAlso e.Button = MouseButtons.Left, ColumnAt(e.ColumnIndex), Nothing)
+            ' A clicked cell takes the keys: Mono raises Enter but leaves the focus where it was when the view is clicked after
+            ' it was shown again (its container still names it active).
+            AddHandler _view.CellMouseDown, Sub(s, e) If Not _view.Focused Then _view.Focus()
             AddHandler _view.MouseUp, Sub(s, e) _dragColumn = Nothing
             AddHandler _view.MouseMove, AddressOf View_MouseMove
             _groupBox.AllowDrop = True
