@@ -289,7 +289,6 @@ Namespace Infragistics.Win.UltraWinGrid
             SetValueCore(row.GetValue(ValueColumn()))
             ShowValue()
             If _dropDown IsNot Nothing Then _dropDown.Dismiss()
-            _textBox.Focus()
         End Sub
 
         ''' <summary>The drop-down has the keyboard while it is open: Enter chooses the list's current row, the
