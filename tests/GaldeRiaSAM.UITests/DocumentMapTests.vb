@@ -382,6 +382,7 @@ Public Class DocumentMapTests
         Dim owner = dialog.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
         ' Mono's dialog reads its folder on a thread of its own, which fails when the window closes before it is done.
         Thread.Sleep(1500)
+        _program.StopThumbnails(dialog)
         _program.Press(dialog, Sub()
                                    GetType(FileDialog).GetField("fileNames", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(owner, names)
                                    ' As its buttons do: closing the window otherwise counts as Cancel.

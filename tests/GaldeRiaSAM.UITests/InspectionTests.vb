@@ -369,6 +369,7 @@ Public Class InspectionTests
             Threading.Thread.Sleep(100)
             form = Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType.Name = "DialogForm").DefaultIfEmpty(form).First
         Loop
+        _program.StopThumbnails(form)
         Dim owner = form.GetType.GetField("owner", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(form)
         Dim field = Function(name As String) owner.GetType.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.FlattenHierarchy).GetValue(owner)
         _program.Press(form, Sub()

@@ -147,6 +147,7 @@ Public Class ListTests
             form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
             If form Is Nothing Then Threading.Thread.Sleep(100)
         Loop While form Is Nothing AndAlso Date.Now < until
+        _program.StopThumbnails(form)
         _program.OnUi(form, Sub()
                                 Dim dialog = form.GetType.GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)
                                 If TypeOf dialog Is FolderBrowserDialog Then

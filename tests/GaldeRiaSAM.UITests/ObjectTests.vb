@@ -534,6 +534,7 @@ Public Class ObjectTests
             Threading.Thread.Sleep(100)
         Next
         Assert.NotNull(dialog)
+        _program.StopThumbnails(dialog)
         _program.Press(dialog, Sub()
                                    Part(Of ComboBox)(dialog, Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.Visible).Text = path
                                    Part(Of Button)(dialog, Function(b) b.Text = "Open" OrElse b.Text = "Save").PerformClick()

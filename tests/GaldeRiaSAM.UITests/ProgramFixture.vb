@@ -183,6 +183,21 @@ Public Class ProgramFixture
         control.BeginInvoke(work)
     End Sub
 
+    ''' <summary>Mono's file dialog makes thumbnails of a folder's pictures on a thread that holds a lock while it waits for
+    ''' the window's thread, and closing the dialog waits for that lock: a dialog answered meanwhile hangs. Once the folder
+    ''' is shown, this stops the thumbnails from the tests' thread, before the dialog is answered.</summary>
+    Public Sub StopThumbnails(ByVal dialog As Form)
+        Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim owner = TryCast(dialog.GetType.GetField("owner", flags).GetValue(dialog), FileDialog)
+        If owner Is Nothing Then Return
+        Dim view = GetType(FileDialog).GetField("mwfFileView", flags).GetValue(owner)
+        Dim until = Date.Now.AddSeconds(5)
+        Do While view.GetType.GetField("thumbCreator", flags).GetValue(view) Is Nothing AndAlso Date.Now < until
+            Thread.Sleep(50)
+        Loop
+        view.GetType.GetMethod("StopThumbnailCreation", flags).Invoke(view, Nothing)
+    End Sub
+
     Public Function OnUi(Of T)(ByVal control As Control, ByVal work As Func(Of T)) As T
         Dim result As T
         OnUi(control, Sub() result = work())

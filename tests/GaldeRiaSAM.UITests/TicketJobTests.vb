@@ -115,6 +115,7 @@ Public Class TicketJobTests
                       dialog = Application.OpenForms.Cast(Of Form).ToList.FirstOrDefault(Function(f) f.GetType.Name = "DialogForm" AndAlso f.Visible)
                       Return dialog IsNot Nothing
                   End Function, "bestandskeuze")
+        _program.StopThumbnails(dialog)
         _program.OnUi(dialog, Sub()
                                   Dim owner = dialog.GetType.GetField("owner", NonPublic).GetValue(dialog)
                                   CType(GetType(FileDialog).GetField("fileNameComboBox", NonPublic).GetValue(owner), ComboBox).Text = file
@@ -449,16 +450,31 @@ Public Class TicketJobTests
 
     <Fact>
     Public Sub JobsListDoubleClickOpensTheObjectAtTheJob()
+        ' The standard descriptions of jobs are bound after the job is shown: its own description stays, in the list or not.
+        Assert.True(_program.Data.ExecuteDB("INSERT INTO TBU017 (FLD_OM, FLU001, FLD_AD) VALUES ('Pomp vervangen T15', '3', 1), ('Rooster reinigen T15', '3', 1)", False))
+        _program.OnUi(_program.MainWindow(), Sub() Main.Cache.ClearWithTag("TBU017"))
         Dim job = Add("TAB050", "T15-A65", "FLD_OM, FLD006, FLD050", "'Kast schilderen', " & _object2 & ", '1'")
+        Dim listed = Add("TAB050", "T15-A65B", "FLD_OM, FLD006, FLD050", "'Rooster reinigen T15', " & _object2 & ", '1'")
         Try
             Dim list = OpenList(Of ListJobsCtrl)("5", "Acties T15", "SELECT TAB050.KEYID AS ID, TAB050.FLD_ID AS Actie, TAB050.FLD_OM AS Omschrijving FROM TAB050 WHERE TAB050.FLD_AD = {0}")
-            _program.OnUi(list, Sub() DoubleClickRow(list.UltraGrid1, job))
             Dim main = _program.MainWindow()
-            Dim form = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("O" & _object2).Tag, ObjectForm))
-            Assert.Equal("Actions", _program.OnUi(form, Function() form.MainTabStrip.SelectedTab.Key))
-            Dim ctrl = FindOne(Of ObjectFailureCtrl)(form)
-            Assert.Equal("Kast schilderen", _program.OnUi(ctrl, Function() ctrl.txtDescription.Value.ToString))
+            For Each pair In {New KeyValuePair(Of Integer, String)(job, "Kast schilderen"), New KeyValuePair(Of Integer, String)(listed, "Rooster reinigen T15")}
+                _program.OnUi(list, Sub() DoubleClickRow(list.UltraGrid1, pair.Key))
+                Dim form = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("O" & _object2).Tag, ObjectForm))
+                Assert.Equal("Actions", _program.OnUi(form, Function() form.MainTabStrip.SelectedTab.Key))
+                Dim ctrl = FindOne(Of ObjectFailureCtrl)(form)
+                Assert.Equal(pair.Value, _program.OnUi(ctrl, Function() ctrl.txtDescription.Value.ToString))
+                _program.OnUi(ctrl, Sub()
+                                        ctrl.txtRemarks.Value = "Bewaard " & pair.Key
+                                        ctrl.btnSave.PerformClick()
+                                    End Sub)
+                WaitUntil(Function() _program.Value("SELECT IFNULL(FLD025, '') FROM TAB050 WHERE KEYID = " & pair.Key).ToString = "Bewaard " & pair.Key, "actie bewaard")
+                Assert.Equal(pair.Value, _program.Value("SELECT FLD_OM FROM TAB050 WHERE KEYID = " & pair.Key).ToString)
+                _program.OnUi(main, Sub() main.windowContainer.CloseWindow("O" & _object2))
+            Next
         Finally
+            Assert.True(_program.Data.ExecuteDB("DELETE FROM TBU017 WHERE FLD_OM IN ('Pomp vervangen T15', 'Rooster reinigen T15')", False))
+            _program.OnUi(_program.MainWindow(), Sub() Main.Cache.ClearWithTag("TBU017"))
             CloseWindows()
         End Try
     End Sub
@@ -647,6 +663,12 @@ Public Class TicketJobTests
             Dim form = _program.OnUi(main, Function() CType(main.windowContainer.UltraTabControl1.Tabs("O" & _object2).Tag, ObjectFormCiviel))
             _program.OnUi(form, Sub() form.MainTabStrip.Tabs("Failures").Selected = True)
             Dim ctrl = FindOne(Of ObjectFailureCivielCtrl)(form)
+            ' Just opened, the form holds a new item with no person chosen: binding the persons chose none.
+            _program.OnUi(ctrl, Sub()
+                                    ctrl.txtDescription.Value = "Kademuur voegen T15"
+                                    ctrl.btnSave.PerformClick()
+                                End Sub)
+            Assert.True(IsDBNull(Saved("TAB050", "Kademuur voegen T15", "FLD003")("FLD003")))
             _program.OnUi(ctrl, Sub()
                                     ctrl.btnNew.PerformClick()
                                     ctrl.txtBy.Value = "Piet Pomp"

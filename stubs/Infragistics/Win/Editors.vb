@@ -259,6 +259,46 @@ Namespace Infragistics.Win.UltraWinEditors
             If raise Then RaiseEvent ValueChanged(Me, EventArgs.Empty)
         End Sub
 
+        ' Binding a list keeps the value: an item that holds it is selected, any other value stays as the text
+        ' (or as nothing); no row is selected by itself (Mono's ComboBox selects the first).
+        Public Shadows Property DataSource As Object
+            Get
+                Return MyBase.DataSource
+            End Get
+            Set(value As Object)
+                KeepValue(Sub() MyBase.DataSource = value)
+            End Set
+        End Property
+
+        Public Shadows Property ValueMember As String
+            Get
+                Return MyBase.ValueMember
+            End Get
+            Set(value As String)
+                KeepValue(Sub() MyBase.ValueMember = value)
+            End Set
+        End Property
+
+        Public Shadows Property DisplayMember As String
+            Get
+                Return MyBase.DisplayMember
+            End Get
+            Set(value As String)
+                KeepValue(Sub() MyBase.DisplayMember = value)
+            End Set
+        End Property
+
+        Private Sub KeepValue(bind As Action)
+            Dim current = Value
+            _filling = True
+            Try
+                bind()
+            Finally
+                _filling = False
+            End Try
+            SetValue(current, False)
+        End Sub
+
         Private Shared Function SameValue(a As Object, b As Object) As Boolean
             If IsNull(a) OrElse IsNull(b) Then Return False
             Return Object.Equals(a, b) OrElse a.ToString() = b.ToString()
