@@ -159,7 +159,7 @@ Public Class AquaViewConnection
                     Dim password As String = decStr.GetToken(2)
                     ' The optional third token is the web-service address. An empty address
                     ' selects the built-in endpoint in GetWCFBinding.
-                    If (decStr.CountTokens > 2) Then decPwd = decStr.GetToken(3)
+                    If (decStr.CountTokens > 2) Then decPwd = decStr.GetToken(3) Else decPwd = ""
 
                     Dim avConn As New AquaViewConnection
                     Console.WriteLine(String.Format("Verbinden met AquaView voor {0} via {1} met {2}", user, decPwd, "***"))
