@@ -159,7 +159,7 @@ Namespace IView
 
         Friend Function GetValuesSince(ByRef oi As ObjectInfo, ByRef si As SensorInfo, ByVal Since As DateTime) As ValueInfoCollection
             Dim vic As New ValueInfoCollection
-            Dim selectedDate As DateTime = Since
+            Dim selectedDate As DateTime = Since.Date
             ' Covers the day of Since through today inclusive, with one request per day. A Since
             ' after today returns an empty collection.
             Do While selectedDate <= Date.Today
@@ -174,7 +174,7 @@ Namespace IView
 
         Friend Function GetAlarmsSince(ByRef oi As ObjectInfo, ByRef si As SensorInfo, ByVal Since As DateTime) As AlarmInfoCollection
             Dim alic As New AlarmInfoCollection
-            Dim selectedDate As DateTime = Since
+            Dim selectedDate As DateTime = Since.Date
             Dim alarm As AlarmInfo = Nothing
             Do While selectedDate <= Date.Today
                 Dim als As iViewService.Alarm() = iView.GetAlarmsBySensor(_iViewKey, _prefix, oi.Key, si.Key, selectedDate.Day, selectedDate.Month, selectedDate.Year)
