@@ -137,7 +137,7 @@ Namespace Models.Asset
 
             _valueItems = New BindingList(Of baseModelValueItem)
             For Each xmlItem As XmlElement In xmlEle.SelectNodes("listvalues/listvalue")
-                ValueItems.Add(New baseModelValueItem(xmlItem.GetAttribute("id"), xmlItem.InnerText))
+                _valueItems.Add(New baseModelValueItem(xmlItem.GetAttribute("id"), xmlItem.InnerText))
             Next
             _xmlElement = xmlEle
 
@@ -167,6 +167,8 @@ Namespace Models.Asset
             AddXMLReadOnlyField(xmlFields, "labeltext", LabelText)
             _value.Save2XML(xmlFields)
             _freeValue.Save2XML(xmlFields)
+            If _numvalue IsNot Nothing Then _numvalue.Save2XML(xmlFields)
+            If _memovalue IsNot Nothing Then _memovalue.Save2XML(xmlFields)
 
             ' Reading ValueItems may query the database first when the list is empty.
             If ValueItems.Count > 0 Then
@@ -302,6 +304,12 @@ Namespace Models.Asset
                     _value.Value = value
                 Else
                     If value.ToString.IsInteger Then
+                        ' Clearing the free text also empties the stored choice, so the choice
+                        ' is written again even when it equals the one held before.
+                        If _freeValue.ToString.Length > 0 Then
+                            _freeValue.Value = ""
+                            _value.ResetValue(Nothing)
+                        End If
                         _value.Value = value.ToString.ToInteger
                     Else
                         _freeValue.Value = value
