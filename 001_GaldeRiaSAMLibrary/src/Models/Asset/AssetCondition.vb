@@ -84,7 +84,7 @@ Namespace Models.Asset
 
         Public Sub New(ByRef parent As Object, ByRef xml As Xml.XmlElement)
             ' The id is 0 until the "id" field is read. The remark and condition exist only if the
-            ' XML has "remarks" and "condition" fields.
+            ' XML has "remark" and "condition" fields.
             MyBase.New(parent, 0)
             init()
             loadComponentFromXML(xml)
@@ -134,8 +134,8 @@ Namespace Models.Asset
                     Case "condition"
                         Me._condition = New BaseModel.baseModelIntegerField(Me, "condition", xmlFld)
                         Me.Fields.Add("condition", Me._condition)
-                    Case "remarks"
-                        ' The remark is read from a field named "remarks".
+                    Case "remark", "remarks"
+                        ' The remark is read from a field named "remark" (or "remarks").
                         Me._remark = New BaseModel.baseModelField(Me, "remark", xmlFld)
                         Me.Fields.Add("remark", Me._remark)
 
