@@ -180,6 +180,7 @@ Namespace Models.Asset
                     record.PutField("FLU003", Me._gpsx.ToString)
                     record.PutField("FLU004", Me._gpsy.ToString)
                     record.PutField("FLU005", Me._gpsz.ToString)
+                    record.PutField("FLU061", "")
                     If record.Save([error]) Then
                         ' The cache is cleared before reloading so loadData reads the row just
                         ' saved.
@@ -350,7 +351,11 @@ Namespace Models.Asset
 
                 ' Check if there is an XML present
                 If drAsset("XML").ToString.Length = 0 Then
-                    Me.loadData(drAsset)
+                    ' A snapshot is built from the row and loaded, so the asset can be saved from XML.
+                    Me.loadData(drAsset, Me._xmlDocument)
+                    Me.Fields.Clear()
+                    Me.loadFromXML(CType(Me._xmlDocument.SelectSingleNode("assets/asset"), Xml.XmlElement))
+                    Me._conditionsLoaded = False
                 Else
                     Me._xmlDocument = New Xml.XmlDocument
                     Me._xmlDocument.LoadXml(CStr(drAsset("XML")))
@@ -379,12 +384,12 @@ Namespace Models.Asset
 
             Me.Fields.Clear()
             Me._id = drAsset("KEYID")
-            Me._key = CStr(drAsset("FLD_ID"))
+            Me._key = drAsset("FLD_ID").ToString
             Me._description = New baseModelField(Me, "description", "FLD_OM", drAsset("FLD_OM").ToString)
             Me.Fields.Add("description", Me._description)
             Me._deleted = New baseModelField(Me, "vervallen", "FLU060", drAsset("FLU060").ToString)
             Me.Fields.Add("vervallen", Me._deleted)
-            Me._assetSortName = CStr(drAsset("AssetSortName"))
+            Me._assetSortName = drAsset("AssetSortName").ToString
             Me._constructionYear = New baseModelField(Me, "constructionyear", "FLD013", drAsset("FLD013").ToString)
             Me.Fields.Add("constructionyear", Me._constructionYear)
             Me._houseNumber = New baseModelField(Me, "housenumber", "FLU001", drAsset("FLU001").ToString)
@@ -463,6 +468,9 @@ Namespace Models.Asset
                     Case "description"
                         Me._description = New baseModelField(Me, field.GetAttribute("name"), field)
                         Me.Fields.Add(field.GetAttribute("name"), Me._description)
+                    Case "vervallen"
+                        Me._deleted = New baseModelField(Me, field.GetAttribute("name"), field)
+                        Me.Fields.Add(field.GetAttribute("name"), Me._deleted)
                     Case "constructionyear"
                         Me._constructionYear = New baseModelField(Me, field.GetAttribute("name"), field)
                         Me.Fields.Add(field.GetAttribute("name"), Me._constructionYear)
@@ -748,7 +756,11 @@ Namespace Models.Asset
                         Me._server.Cache.ClearWithTag("TBU013")
                         ' The cache is cleared before the reload so the navigator receives the
                         ' list including the new document.
-                        Me._imageNavigator.Reload(baseModelDocument.GetDocuments(Me._server, 1, "FLU003", CInt(Me._id)))
+                        If Me._imageNavigator Is Nothing Then
+                            Me.loadImages()
+                        Else
+                            Me._imageNavigator.Reload(baseModelDocument.GetDocuments(Me._server, 1, "FLU003", CInt(Me._id)))
+                        End If
                     Else
                         ' Save errors are kept in _lastError and raised as ErrorOccured with code
                         ' -2; a failed record.Add raises nothing.
@@ -776,6 +788,8 @@ Namespace Models.Asset
             BaseModel.baseModel.AddXMLReadOnlyField(xmlFieldsElement, "id", _id.ToString)
             BaseModel.baseModel.AddXMLReadOnlyField(xmlFieldsElement, "key", Me._key)
             Me._description.Save2XML(xmlFieldsElement)
+            If Me._deleted IsNot Nothing Then Me._deleted.Save2XML(xmlFieldsElement)
+            If Me._houseNumber IsNot Nothing Then Me._houseNumber.Save2XML(xmlFieldsElement)
             Me._constructionYear.Save2XML(xmlFieldsElement)
             Me._assetType.Save2XML(xmlFieldsElement)
             Me._assetSort.Save2XML(xmlFieldsElement)
@@ -851,9 +865,9 @@ Namespace Models.Asset
                 Next
 
                 Me.saveXML()
-                Me.StopBatchMode()
                 _return = True
             End If
+            Me.StopBatchMode()
             Return _return
         End Function
 
