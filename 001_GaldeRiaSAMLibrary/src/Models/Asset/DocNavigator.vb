@@ -85,8 +85,10 @@ Public Class DocNavigator
             ' On a failed or empty download the previous picture stays in CurrentImage and no
             ' CurrentImage change is raised.
             If _server.DownloadImage(d.FileName, _size, im, "") AndAlso im.Length > 0 Then
+                Dim oldImage As Image = _currentImage
                 _currentImage = Image.FromStream(im)
                 RaisePropertyChanged("CurrentImage")
+                If oldImage IsNot Nothing Then oldImage.Dispose()
             End If
 
             If _current > 0 Then
