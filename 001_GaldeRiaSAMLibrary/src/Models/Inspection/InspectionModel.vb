@@ -189,10 +189,12 @@ Namespace Models.Inspection
 
             Dim newRecord As SWRecord = _server.GetRecord("TBU004")
             If newRecord.Copy(_id) Then
-                ' The copy gets no key and no inspection date, and its state goes back to "1".
+                ' The copy gets no key, no inspection date and no stored XML, and its state goes
+                ' back to "1".
                 newRecord.PutField("FLD_ID", Nothing)
                 newRecord.PutField("FLU002", Nothing)
                 newRecord.PutField("FLU003", "1")
+                newRecord.PutField("FLU005", Nothing)
 
                 If newRecord.Save([Error]) Then
                     _server.Cache.ClearWithTag("TBU004")
@@ -361,6 +363,7 @@ Namespace Models.Inspection
                         _server.ExecuteDB(String.Format("UPDATE TBU013 SET FLU002 = '1' WHERE FLU006= {0} AND KEYID <> {1}", SWRecord.GetField("FLU006"), SWRecord.GetField("KEYID")), False)
                         _server.Cache.ClearWithtag("TBU013")
 
+                        If _document Is Nothing Then _document = New InspectionDocument(_server)
                         _document.LoadActiveDocument(CInt(_id))
                         AddDocument = True
                     End If
@@ -562,7 +565,7 @@ Namespace Models.Inspection
                     ' DISTINCT already removes repeats, but this check keeps Add from throwing if
                     ' two values convert to the same string key.
                     If Not _groups.Keys.Contains(DR("Soort").ToString) Then
-                        _groups.Add(CStr(DR("Soort")), New InspectionGroup(Me, DR("Soort").ToString))
+                        _groups.Add(DR("Soort").ToString, New InspectionGroup(Me, DR("Soort").ToString))
                     End If
                 Next
 
