@@ -62,7 +62,7 @@ Namespace Models.Inspection
 
         'voor InspectionDetail(?)
         Public Sub New(ByRef parent As Object, ByRef xml As XmlElement)
-            ' Id starts at 0 and is taken from an "id" field in the XML if one is present.
+            ' Id starts at 0 and is taken from the object's "id" attribute or an "id" field in the XML if one is present.
             MyBase.New(parent, 0)
 
             loadValueFromXML(xml)
@@ -140,6 +140,8 @@ Namespace Models.Inspection
             ' The path is relative to xmlEle, so xmlEle must be the element that contains
             ' <object>, as written by Save2XML. Unknown field names are ignored, and a missing
             ' field leaves its member Nothing.
+            Dim xmlObject As XmlElement = CType(xmlEle.SelectSingleNode("object"), XmlElement)
+            If xmlObject IsNot Nothing AndAlso xmlObject.HasAttribute("id") Then Me._id = xmlObject.GetAttribute("id")
             For Each xmlItem As XmlElement In xmlEle.SelectNodes("object/fields/field")
                 Dim name As String = xmlItem.GetAttribute("name")
                 Select Case name
@@ -175,7 +177,7 @@ Namespace Models.Inspection
             xmlFields = xmlItem.OwnerDocument.CreateElement("fields")
             xmlItem.AppendChild(xmlFields)
 
-            baseModel.AddXMLReadOnlyField(xmlFields, "key", Me._key.ToString)
+            baseModel.AddXMLReadOnlyField(xmlFields, "key", Me._key)
             baseModel.AddXMLReadOnlyField(xmlFields, "description", Me._description)
             baseModel.AddXMLReadOnlyField(xmlFields, "soort", Me._Soort)
             baseModel.AddXMLReadOnlyField(xmlFields, "soortdesc", Me._SoortDesc)
