@@ -249,7 +249,7 @@ Namespace Models.Inspection
                         "TBU011 ON (TBU011.FLU001 = TBU005.KEYID AND TBU010.FLU002 = TBU011.FLU002) LEFT OUTER JOIN " & _
                         "TBU001 ON TAB034X.FLU004 = TBU001.KEYID LEFT OUTER JOIN " & _
                         "TBU008 ON TBU010.FLU002 = TBU008.KEYID WHERE TBU005.FLU004 = {0} AND ISNULL(TAB034X.FLD009,0) = {2} AND {3} = '{1}' " & _
-                        "ORDER BY TBU001.FLU003, {3}, ISNULL(TBU001.FLU001, 0) DESC, TBU001.FLU004 DESC, TBU001.FLU007"
+                        "ORDER BY TBU001.FLU003, {3}, ISNULL(TBU001.FLU001, 0) DESC, TBU001.FLU004 DESC, TBU001.FLU007, TBU005.KEYID"
             If TypeOf Parent Is InspectionPump Then
                 ' The CASE expression here must match the Soort expression in
                 ' InspectionPump.loadGroups. Otherwise the group id, which came from that Soort
