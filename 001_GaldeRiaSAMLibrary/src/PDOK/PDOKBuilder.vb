@@ -199,7 +199,6 @@ Namespace PDOK
             ' config and createPDOKKaart come from the head script, which runs before this call.
             builder.Append("<script>var  api = createPDOKKaart();</script>").AppendLine()
             builder.Append("</body>").AppendLine()
-            builder.Append("</html>").AppendLine()
         End Sub
 
         Private Sub createEndHTML(ByRef builder As StringBuilder)
@@ -395,7 +394,7 @@ Namespace PDOK
             Else
                 ' The markup is entity-escaped before InnerXml, so it is stored as text and not as
                 ' child elements. Single quotes become double quotes.
-                xmlDESCRIPTIONNode.InnerXml = String.Format("<html><body>{0}</body></html>", PDOKMarker.HTMLDescription).Replace("<", "&lt;").Replace("'", """").Replace(">", "&gt;")
+                xmlDESCRIPTIONNode.InnerXml = String.Format("<html><body>{0}</body></html>", PDOKMarker.HTMLDescription).Replace("&", "&amp;").Replace("<", "&lt;").Replace("'", """").Replace(">", "&gt;")
             End If
             xmlDESCRIPTIONNode = Nothing
 
