@@ -97,8 +97,8 @@ Public Class AddObjectRelation
     Private Sub txtRelationType_SelectionChanged(sender As Object, e As EventArgs) Handles txtRelationType.SelectionChanged
         If txtRelationType.SelectedItem Is Nothing Then Exit Sub
         ' The relation type row's FLU001 and FLU002 columns name the role of each side.
-        lblRelation1.Text = CType(txtRelationType.SelectedItem.ListObject, System.Data.DataRowView).Row("FLU001")
-        lblRelation2.Text = CType(txtRelationType.SelectedItem.ListObject, System.Data.DataRowView).Row("FLU002")
+        lblRelation1.Text = CType(txtRelationType.SelectedItem.ListObject, System.Data.DataRowView).Row("FLU001").ToString()
+        lblRelation2.Text = CType(txtRelationType.SelectedItem.ListObject, System.Data.DataRowView).Row("FLU002").ToString()
     End Sub
 
     Private Sub btnSwitchObject_Click(sender As Object, e As EventArgs) Handles btnSwitchObject.Click
