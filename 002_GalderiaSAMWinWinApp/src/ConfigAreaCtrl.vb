@@ -91,6 +91,7 @@ Public Class ConfigAreaCtrl
             MsgBox(msg, MsgBoxStyle.Critical, "Fout bij verwijderen")
         Else
             loadGrid(0)
+            loadValues(0)
         End If
         Me.Cursor = cursor
     End Sub
