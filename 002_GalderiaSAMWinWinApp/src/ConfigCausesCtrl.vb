@@ -134,6 +134,7 @@ Public Class ConfigCausesCtrl
                 MsgBox(sErrorText, MsgBoxStyle.Critical, "Fout bij verwijderen")
             Else
                 loadGrid()
+                loadValues(0)
             End If
             Me.Cursor = oldCursor
         End If
