@@ -150,6 +150,7 @@ Public Class ConfigCityCtrl
                 Else
                     ' Reloaded without a key, so no row is selected afterwards.
                     Me.loadGrid()
+                    Me.loadValues(0)
                 End If
                 Me.Cursor = mouse
 
