@@ -168,6 +168,7 @@ Public Class ConfigDescriptionCtrl
                 MsgBox(errMessage, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Fout bij verwijderen")
             Else
                 Me.loadGrid(0)
+                Me.loadValues(0)
             End If
 
             Me.Cursor = wc
