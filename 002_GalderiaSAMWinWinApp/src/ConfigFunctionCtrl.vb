@@ -154,6 +154,7 @@ Public Class ConfigFunctionCtrl
                 MsgBox(Msg, MsgBoxStyle.Critical, "Fout bij verwijderen")
             Else
                 loadGrid()
+                loadValues(0)
             End If
             Me.Cursor = Wait
         End If
