@@ -126,6 +126,7 @@ Public Class ConfigSolutionsCtrl
             Else
                 '-- refresh gridview
                 loadGrid()
+                loadValues(0)
             End If
 
             Me.Cursor = savedCursor
