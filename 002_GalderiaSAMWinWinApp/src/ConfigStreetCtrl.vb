@@ -114,6 +114,7 @@ Public Class ConfigStreetCtrl
                 MsgBox(errMss, MsgBoxStyle.Critical, "Fout bij verwijderen")
             Else
                 loadGrid()
+                loadValues(0)
             End If
 
             Me.Cursor = oCursor
