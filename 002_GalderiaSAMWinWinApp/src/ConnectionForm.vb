@@ -73,10 +73,10 @@ Public Class ConnectionForm
         End If
 
         ' The bypass list is written only while bypass is checked. It is skipped when the text
-        ' equals bypassUrlList, which Load already uses as the default when no list is stored.
+        ' equals the list Load would read, which is bypassUrlList when no list is stored.
         If chkByPass.Checked Then
             BelmeDex.Shared.Library.Registry.Functions.WriteCU("Software\GaldeRia systems\SAM\WinApp\Proxy", "ByPassUrl", 1)
-            If Not txtChkByPassUrl.Text = bypassUrlList Then
+            If Not txtChkByPassUrl.Text = BelmeDex.Shared.Library.Registry.Functions.ReadCUString("Software\GaldeRia systems\SAM\WinApp\Proxy", "ByPassUrlList", bypassUrlList) Then
                 BelmeDex.Shared.Library.Registry.Functions.WriteCU("Software\GaldeRia systems\SAM\WinApp\Proxy", "ByPassUrlList", txtChkByPassUrl.Text)
             End If
         Else
@@ -148,7 +148,7 @@ Public Class ConnectionForm
             End Try
 
             If Not proxy Is Nothing Then
-                proxyLog = proxyLog & vbCrLf & "IE proxy found url: " & proxy.Address.ToString
+                proxyLog = proxyLog & vbCrLf & "IE proxy found url: " & Convert.ToString(proxy.Address)
 
             Else
                 proxyLog = proxyLog & vbCrLf & "IE proxy not found"
@@ -212,7 +212,7 @@ Public Class ConnectionForm
             End Try
 
             If Not proxyIE Is Nothing Then
-                proxyLog = proxyLog & vbCrLf & "IE proxy found url: " & proxyIE.Address.ToString
+                proxyLog = proxyLog & vbCrLf & "IE proxy found url: " & Convert.ToString(proxyIE.Address)
                 ' With chkByPass checked, this branch is taken even for URLs the system proxy
                 ' would bypass. Or evaluates both sides, so an invalid url throws here whatever
                 ' the checkbox says.
@@ -471,7 +471,7 @@ Public Class ConnectionForm
         req.ReadWriteTimeout = timeout * 6
         req.Accept = "*/*"
 
-        Dim res As System.Net.HttpWebResponse
+        Dim res As System.Net.HttpWebResponse = Nothing
         Try
             res = req.GetResponse
             ' The response must decode as an image. Any failure, including a non-image body, is
@@ -485,6 +485,7 @@ Public Class ConnectionForm
             Me.lblResultGoogleChart.Text = "FOUT"
             Me.btnShowGoogleChartError.Visible = True
             Me.btnShowGoogleChartError.Tag = "Error during get url: " & urlMarker & vbCrLf & ex.Message
+            If res IsNot Nothing Then res.Close()
         End Try
 
     End Sub
@@ -518,7 +519,7 @@ Public Class ConnectionForm
                 req.Referer = "http://www.openstreetmap.org/"
         End Select
 
-        Dim res As System.Net.HttpWebResponse
+        Dim res As System.Net.HttpWebResponse = Nothing
         Try
             res = req.GetResponse
             pbMaps.Image = Image.FromStream(res.GetResponseStream)
@@ -530,6 +531,8 @@ Public Class ConnectionForm
             lblResultMaps.Text = "FOUT"
             btnShowMapsError.Visible = True
             btnShowMapsError.Tag = "Error during get url: " & url & vbCrLf & ex.Message
+        Finally
+            If res IsNot Nothing Then res.Close()
         End Try
 
     End Sub
