@@ -22,7 +22,7 @@ Public Class DashboardCtrl
 
         sql = "SELECT Top 10 TAB033.FLD_ID + ' = ' + TAB033.FLD_OM as ID, (select COUNT(TBU038.KEYID) from TBU038 where TBU038.FLU002 < '5' AND TBU038.FLU003 = TAB033.KEYID) AS Aantal " _
         & "FROM TAB033 " _
-        & "ORDER BY (select COUNT(TBU038.KEYID) from TBU038 where TBU038.FLU003 = TAB033.KEYID) desc"
+        & "ORDER BY (select COUNT(TBU038.KEYID) from TBU038 where TBU038.FLU002 < '5' AND TBU038.FLU003 = TAB033.KEYID) desc"
 
         AddBarChartItem("TOP 10 voorzieningen met meldingen", sql, "TAB033")
 
