@@ -14,6 +14,7 @@ Public Class DashboardMapItem
     End Function
     Public Function loadData(ByVal filter As String) As Boolean
         ObjectsOnMap1.LoadData(0, filter, True)
+        Return True
     End Function
     Public Sub ZoomAndCenterMarkers()
         ObjectsOnMap1.ZoomAndCenterMarkers()
