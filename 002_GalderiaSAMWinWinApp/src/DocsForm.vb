@@ -20,6 +20,7 @@ Public Class DocsForm
 
     Public Sub LoadDocuments()
         Dim DT As DataTable = Nothing
+        Dim errorText As String = ""
         Dim group As String = "-1"
         Dim bInfoFound As Boolean
         bInfoFound = Main.HasWinAuthorizationFromCache(256, "FRU013")
@@ -31,11 +32,11 @@ Public Class DocsForm
             " WHERE TBU013.FLU004 IS NULL AND TBU013.FLU003 IS NULL " &
             "AND TBU013.FLU008 IS NULL AND TBU013.FLU006 IS NULL" &
             " AND TBU013.FLU005 IS NULL AND TBU013.FLU007 IS NULL AND TBU013.FLU009 = '2' ORDER BY TBU013.FLD_AD"
-        If Main.SW.GetDataDB(DT, strSQL, "TBU013", "") Then
+        If Main.SW.GetDataDB(DT, strSQL, "TBU013", errorText) Then
             For Each row As DataRow In DT.Rows
                 ' Rows with Classified "1" are always shown. Rows with "2" are shown only with
                 ' authorization 256 on FRU013. Any other value is never shown.
-                If (bInfoFound And (row.Item("Classified") = "2")) Or (row.Item("Classified") = "1") Then
+                If (bInfoFound And (row.Item("Classified").ToString = "2")) Or (row.Item("Classified").ToString = "1") Then
                     ' group starts as "-1" so the first row opens a group. The query orders by
                     ' FLD_AD, so rows of one Soort arrive together and each Soort gets one group.
                     If group <> row.Item("Soort").ToString Then
@@ -61,6 +62,8 @@ Public Class DocsForm
                     addDocument(row.Item("KeyId").ToString, row.Item("DocumentId").ToString, row.Item("Omschrijving").ToString, row.Item("DocType"), row.Item("Classified"))
                 End If
             Next
+        Else
+            MsgBox(errorText)
         End If
         ' Only members of "Configuration" can add documents.
         btnAddDocument.Visible = Main.IsMemberOf("Configuration", 0)
@@ -253,7 +256,11 @@ Public Class DocsForm
             If record.Save(errorText) Then
                 ' Type "0" shows the generic icon and "1" makes the document visible to everyone.
                 ' The entry goes into the group last built.
-                addDocument(record.GetField("KEYID"), documentId, "Nieuw document", "0", "1")
+                If containerControl Is Nothing Then
+                    LoadDocuments()
+                Else
+                    addDocument(record.GetField("KEYID"), documentId, "Nieuw document", "0", "1")
+                End If
             End If
         End If
     End Sub
