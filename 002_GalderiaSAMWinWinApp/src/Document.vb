@@ -104,6 +104,7 @@ Public Class Document
         Dim counter As Integer
 
         _cursor = Cursors.WaitCursor
+        Cursor.Current = _cursor
 
         ' A cancelled dialog gives an empty FileNames list, so nothing is uploaded and no event is
         ' raised.
@@ -119,6 +120,7 @@ Public Class Document
         Next
 
         _cursor = Cursors.Default
+        Cursor.Current = _cursor
 
         If counter > 0 Then
             RaiseEvent AllDocumentsUploaded(counter)
@@ -169,6 +171,8 @@ Public Class Document
                         documentId = swRecordTBU012.GetField("KEYID")
                         Return True
                     End If
+                Else
+                    RaiseEvent ErrorDuringUploading("Het document kon niet worden toegevoegd.", fileName)
                 End If
             Else
                 'update
