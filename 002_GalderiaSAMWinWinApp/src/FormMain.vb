@@ -439,6 +439,9 @@ Public Class FormMain
                     tmpNode.Expanded = True
                 End If
                 parentNode = tmpNode
+            ElseIf xmlInspection.SelectSingleNode("fields/field[@name='wijk']").InnerText.Length = 0 Then
+                parentNode = naamNode
+                wijk = "x"
             End If
 
             tmpNode = New Infragistics.Win.UltraWinTree.UltraTreeNode
@@ -671,7 +674,7 @@ Public Class FormMain
             Catch ex As Exception
 
             End Try
-            strSQL2 = String.Format("SELECT TAB033.FLD001 AS TAB033_FLD001, TAB033.FLD006 AS TAB033_FLD006, TAB002.FLD001 AS TAB033_FLD006_FLD_OM, TAB033.FLD002 AS TAB033_FLD002, TAB009.FLD_OM AS TAB033_FLD002_FLD_OM FROM TAB009 RIGHT JOIN (TAB002 RIGHT JOIN (TAB008 RIGHT JOIN TAB033 ON TAB008.KEYID = TAB033.FLD003) ON TAB002.KEYID = TAB033.FLD006) ON TAB009.KEYID = TAB033.FLD002 WHERE TAB033.FLD001 = {0} AND {1} GROUP BY TAB033.FLD001, TAB002.FLD001, TAB033.FLD006, TAB009.FLD_OM,  TAB033.FLD002", plaats, strFilter)
+            strSQL2 = String.Format("SELECT TAB033.FLD001 AS TAB033_FLD001, TAB023.FLD_OM AS TAB033_FLD001_FLD_OM, TAB033.FLD006 AS TAB033_FLD006, TAB002.FLD001 AS TAB033_FLD006_FLD_OM, TAB033.FLD002 AS TAB033_FLD002, TAB009.FLD_OM AS TAB033_FLD002_FLD_OM FROM TAB023 RIGHT JOIN (TAB009 RIGHT JOIN (TAB002 RIGHT JOIN (TAB008 RIGHT JOIN TAB033 ON TAB008.KEYID = TAB033.FLD003) ON TAB002.KEYID = TAB033.FLD006) ON TAB009.KEYID = TAB033.FLD002) ON TAB023.KEYID = TAB033.FLD001 WHERE TAB033.FLD001 = {0} AND {1} GROUP BY TAB033.FLD001, TAB023.FLD_OM, TAB002.FLD001, TAB033.FLD006, TAB009.FLD_OM,  TAB033.FLD002", plaats, strFilter)
             If SW.GetDataDB(rsGroups, strSQL2, "TAB033") Then
                 If SW.GetDataDB(rsDetails, String.Format("SELECT KEYID, FLD_ID, FLD_OM, FLD006, FLD001, FLD002 FROM TAB033 WHERE FLD001 = {0} AND {1} ORDER BY FLD_ID", plaats, strFilter), "TAB033") Then
                     hasData = True
@@ -735,6 +738,7 @@ Public Class FormMain
             tmpPictureBox = windowContainer.GetWindowObject(Id)
             Dim fs As New BinaryReader(File.OpenRead(url))
             b = fs.ReadBytes(fs.BaseStream.Length)
+            fs.Close()
             ' The image is decoded from an in-memory copy of the file. GDI+ may read from the
             ' stream for as long as the image lives, so this MemoryStream must not be disposed
             ' while the picture box shows it.
@@ -1342,8 +1346,10 @@ Public Class FormMain
                 CType(tmpList, ListBRLDetailsCtrl).Start()
             End If
 
-            windowContainer.AddWindow("L" & id.ToString, tmpTitle, tmpList)
-            windowContainer.ShowWindow("L" & id.ToString)
+            If Not tmpList Is Nothing Then
+                windowContainer.AddWindow("L" & id.ToString, tmpTitle, tmpList)
+                windowContainer.ShowWindow("L" & id.ToString)
+            End If
         Else
             windowContainer.ShowWindow("L" & id.ToString)
         End If
