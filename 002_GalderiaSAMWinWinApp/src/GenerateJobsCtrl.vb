@@ -120,13 +120,13 @@ Public Class GenerateJobsCtrl
         Dim dtJobDescr As DataRow = Nothing
         ' Single quotes are doubled so the typed text stays one SQL string literal. A matching row
         ' means the description exists and nothing is saved.
-        If Main.SW.GetDataDB(dtJobDescr, String.Format("SELECT KEYID FROM TBU017 WHERE FLU001 = '{1}' AND FLD_OM = '{0}'", Replace(txtDescription.Text, "'", "''"), "1"), "TBU017", "") Then
+        If Main.SW.GetDataDB(dtJobDescr, String.Format("SELECT KEYID FROM TBU017 WHERE FLU001 = '{1}' AND FLD_OM = '{0}'", Replace(txtDescription.Text, "'", "''"), "3"), "TBU017", "") Then
             MsgBox("Omschrijving bestaat al.")
             Return
         End If
         sRec = Main.SW.GetRecord("TBU017", "")
         If sRec.Add Then
-            sRec.PutField("FLU001", "1")
+            sRec.PutField("FLU001", "3")
             sRec.PutField("FLD_OM", txtDescription.Value)
             If sRec.Save(errorstring) = False Then
                 MsgBox(errorstring, MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton1, "Fout bij opslaan")
