@@ -97,6 +97,7 @@ Public Class InspectionGroup
     Public ReadOnly Property Components() As List(Of InspectionBaseComponent)
         Get
             If Not _componentsLoaded Then loadComponents()
+            If _components Is Nothing Then Return New List(Of InspectionBaseComponent)
             Return _components
         End Get
     End Property
