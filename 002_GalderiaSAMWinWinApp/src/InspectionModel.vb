@@ -190,7 +190,14 @@ Public Class InspectionModel
                 inspectionRootElem = xmlDoc.SelectSingleNode("inspections/inspection")
 
                 inspection = New InspectionModel(inspectionRootElem, False)
-                If inspection.SaveXMLToDB Then inspectionsSavedInDB += 1
+                If inspection.SaveXMLToDB Then
+                    inspectionsSavedInDB += 1
+                    If inspectionRootElem.SelectNodes(".//field[@changed='1']").Count = 0 Then
+                        For Each changedField As XmlElement In inspectionElem.SelectNodes(".//field[@changed='1']")
+                            changedField.SetAttribute("changed", "0")
+                        Next
+                    End If
+                End If
                 progressControl.Addvalue()
                 If progressControl.IsCancelled Then
                     Exit For
