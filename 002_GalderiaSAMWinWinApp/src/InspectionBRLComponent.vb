@@ -86,13 +86,16 @@ Public Class InspectionBRLComponent
     ''' </summary>
     Public Overrides Sub SaveXMLToDB()
         If _xmlElement.SelectNodes(".//fields/field[@changed='1']").Count > 0 Then
+            Dim saved As Boolean = True
             ' Remarks are saved before condition here. The OHP component uses the reverse order.
-            If _remarks.isChanged Then _remarks.SaveValue()
-            If _condition.isChanged Then _condition.SaveValue()
+            If _remarks.isChanged Then saved = _remarks.SaveValue()
+            If _condition.isChanged AndAlso Not _condition.SaveValue() Then saved = False
 
-            For Each xmlfield As Xml.XmlElement In _xmlElement.SelectNodes("fields/field[@changed='1']")
-                xmlfield.SetAttribute("changed", "0")
-            Next
+            If saved Then
+                For Each xmlfield As Xml.XmlElement In _xmlElement.SelectNodes("fields/field[@changed='1']")
+                    xmlfield.SetAttribute("changed", "0")
+                Next
+            End If
 
             For Each value As InspectionComponentValue In Values
                 value.SaveXMLToDB()

@@ -11,6 +11,7 @@ Public Class InspectionOHPComponent
     Private _remarks As baseModelField
     Private _condition As baseModelIntegerField
     Private _ObjectDetailId As Integer
+    Private _fieldSaveFailed As Boolean
 
     Public Sub New(ByRef parent As Object, ByVal Id As Integer, ByVal Condition As Integer, ByVal Remarks As String)
         MyBase.New(parent, Id)
@@ -86,12 +87,15 @@ Public Class InspectionOHPComponent
     ''' </summary>
     Public Overrides Sub SaveXMLToDB()
         If _xmlElement.SelectNodes(".//fields/field[@changed='1']").Count > 0 Then
+            _fieldSaveFailed = False
             If _condition.isChanged Then _condition.SaveValue()
             If _remarks.isChanged Then _remarks.SaveValue()
 
-            For Each xmlfield As Xml.XmlElement In _xmlElement.SelectNodes("fields/field[@changed='1']")
-                xmlfield.SetAttribute("changed", "0")
-            Next
+            If Not _fieldSaveFailed Then
+                For Each xmlfield As Xml.XmlElement In _xmlElement.SelectNodes("fields/field[@changed='1']")
+                    xmlfield.SetAttribute("changed", "0")
+                Next
+            End If
 
             For Each value As InspectionComponentValue In Values
                 value.SaveXMLToDB()
@@ -146,6 +150,7 @@ Public Class InspectionOHPComponent
                 End If
             End If
         End If
+        _fieldSaveFailed = True
     End Function
 
     Protected Overrides Sub saveXML()
