@@ -45,7 +45,7 @@ Public Class InspectionObject
     End Sub
     
     ''' <summary>
-    ''' The base gets id 0 here. The real id, if present, comes from the "id" field in the XML.
+    ''' The base gets id 0 here. The real id, if present, comes from the object's "id" attribute or the "id" field in the XML.
     ''' </summary>
     Public Sub New(ByRef parent As Object, ByRef xml As Xml.XmlElement)
         MyBase.New(parent, 0)
@@ -109,6 +109,10 @@ Public Class InspectionObject
     Private Sub LoadValueFromXML(ByRef xmlEle As Xml.XmlElement)
 
         _xmlElement = xmlEle
+        Dim xmlObj As Xml.XmlElement = TryCast(xmlEle.SelectSingleNode("object"), Xml.XmlElement)
+        If xmlObj IsNot Nothing AndAlso xmlObj.HasAttribute("id") Then
+            _id = xmlObj.GetAttribute("id")
+        End If
         For Each xmlField As Xml.XmlElement In xmlEle.SelectNodes("object/fields/field")
             Select Case xmlField.GetAttribute("name")
                 Case "id"
@@ -156,7 +160,7 @@ Public Class InspectionObject
         xmlFields = xmlObject.OwnerDocument.CreateElement("fields")
         xmlObject.AppendChild(xmlFields)
 
-        AddXMLReadOnlyField(xmlFields, "key", _key.ToString)
+        AddXMLReadOnlyField(xmlFields, "key", _key)
         AddXMLReadOnlyField(xmlFields, "description", _description)
         AddXMLReadOnlyField(xmlFields, "soort", _Soort)
         AddXMLReadOnlyField(xmlFields, "soortdesc", _SoortDesc)
