@@ -51,7 +51,7 @@ Public Class InspectionXML
       For Each col As DataColumn In rowInfo.Table.Columns
         node = rootNode.AppendChild(xml.CreateElement("field"))
         node.SetAttribute("name", col.ColumnName)
-        node.InnerText = rowInfo(col.ColumnName)
+        node.InnerText = IIf(IsDBNull(rowInfo(col.ColumnName)), "", rowInfo(col.ColumnName))
       Next
 
       'Pomp
@@ -91,7 +91,7 @@ Public Class InspectionXML
               groupNode = groupsNode.AppendChild(xml.CreateElement("group"))
               ' Column 0 is Soort and column 1 is PumpName, in the order of the SELECT.
               groupNode.SetAttribute("id", rowInfoN(0))
-              groupNode.SetAttribute("name", rowInfoN(1))
+              groupNode.SetAttribute("name", Convert.ToString(rowInfoN(1)))
 
 
               '3 Relatie: Onderdeel - Component - Opname
@@ -141,7 +141,7 @@ Public Class InspectionXML
                   For Each col As DataColumn In dtCmp.Columns
                     node = componentNode.AppendChild(xml.CreateElement("field"))
                     node.SetAttribute("name", col.ColumnName)
-                    node.InnerText = rowAnswer(col.ColumnName)
+                    node.InnerText = IIf(IsDBNull(rowAnswer(col.ColumnName)), "", rowAnswer(col.ColumnName))
                   Next
                   ' Clearing the variable leaves the component attached to the document.
                   componentNode = Nothing
@@ -222,7 +222,7 @@ Public Class InspectionXML
               For Each col As DataColumn In dtCmp.Columns
                 node = componentNode.AppendChild(xml.CreateElement("field"))
                 node.SetAttribute("name", col.ColumnName)
-                node.InnerText = rowAnswer(col.ColumnName)
+                node.InnerText = IIf(IsDBNull(rowAnswer(col.ColumnName)), "", rowAnswer(col.ColumnName))
               Next
               componentNode = Nothing
             Next
