@@ -491,8 +491,6 @@ Partial Public Class ListBRLDetailsCtrl
         Try
             Main.MainForm.OpenObject(e.Row.Cells("_Object").Value, 0, e.Row.Cells("_Inspectie").Value, 0, 0)
         Catch ex As Exception
-
-        Finally
             Main.MainForm.OpenObject(e.Row.Cells("_Object").Value, 0, 0, 0, 0)
         End Try
     End Sub
@@ -566,7 +564,6 @@ Partial Public Class ListBRLDetailsCtrl
                 Dim myNode As Infragistics.Win.UltraWinTree.UltraTreeNode = enumNode.Current
                 If myNode.CheckedState = 1 Then
                     myNode.CheckedState = 0
-                    Exit Sub
                 End If
             End While
         End If
