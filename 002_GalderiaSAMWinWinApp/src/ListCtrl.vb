@@ -207,7 +207,7 @@ Public Class ListCtrl
         If sql.Length > 0 Then
             filterNode = tvwFields.Nodes.Add("filters", "Filters")
             If _sql.ToLower.IndexOf("order by") >= 0 Then
-                sql = String.Format(sql, _sql.Replace("*", "ID").ToLower.Substring(0, _sql.ToLower.IndexOf("order by")))
+                sql = String.Format(sql, _sql.Replace("*", "ID").ToLower.Substring(0, _sql.Replace("*", "ID").ToLower.IndexOf("order by")))
             Else
                 sql = String.Format(sql, _sql.Replace("*", "ID").ToLower)
             End If
@@ -365,6 +365,10 @@ Public Class ListCtrl
             pg = Nothing
             Process.Start(fn)
         Catch ex As Exception
+            If pg IsNot Nothing Then
+                pg.Hide()
+                pg = Nothing
+            End If
             MsgBox("Er is een foutmelding opgetreden tijdens de export naar Excel." & vbCrLf & _
                    "Foutmelding: " & ex.Message, MsgBoxStyle.Critical)
         End Try
@@ -476,6 +480,8 @@ Public Class ListCtrl
             col.DataType = GetType(Boolean)
             col.CellActivation = UltraWinGrid.Activation.AllowEdit
             col.Header.VisiblePosition = 0
+            _checkedCounter = 0
+            refreshActionButton()
         End If
         node = tvwFields.GetNodeByKey("t_base")
         ' initColumn adds the total summaries again, so clearing here prevents duplicates on
@@ -597,7 +603,7 @@ Public Class ListCtrl
                     End With
                     col.Header.Caption = col.Header.Caption.Right(col.Header.Caption.Length - 1)
                 End If
-                If col.Header.Caption.Left(1) = "n" And col.Header.Caption.Substring(1, 1).IsInteger Then
+                If col.Header.Caption.Length > 1 AndAlso col.Header.Caption.Left(1) = "n" AndAlso col.Header.Caption.Substring(1, 1).IsInteger Then
                     Dim decimals As Integer = CInt(col.Header.Caption.Substring(1, 1))
                     col.Format = "#,###,##0." & "000000000".Left(decimals)
                     col.Header.Caption = col.Header.Caption.Right(col.Header.Caption.Length - 2)

@@ -105,7 +105,7 @@ Partial Public Class ListObjectsCtrl
         ' Server rejects ORDER BY in such a subquery unless TOP is used. Replacing * with ID
         ' makes the subquery return the single column IN needs.
         If _sql.ToLower.IndexOf("order by") > 0 Then
-            sql = String.Format(sql, _sql.Replace("*", "ID").ToLower().Substring(0, _sql.ToLower.IndexOf("order by")))
+            sql = String.Format(sql, _sql.Replace("*", "ID").ToLower().Substring(0, _sql.Replace("*", "ID").ToLower.IndexOf("order by")))
         Else
             sql = String.Format(sql, _sql.Replace("*", "ID").ToLower())
         End If
