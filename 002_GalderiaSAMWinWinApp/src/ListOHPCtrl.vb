@@ -26,8 +26,8 @@ Public Class ListOHPCtrl
     ''' </summary>
     Private _OHPYears As Integer
     Private _startYear As Integer
-    Private _listOfStartYears As String()
-    Private _listOfYears As String()
+    Private _listOfStartYears As String() = New String() {}
+    Private _listOfYears As String() = New String() {}
 
 #End Region
 
@@ -60,7 +60,7 @@ Public Class ListOHPCtrl
 
                 ' Without a '!' entry, _OHPYears and _startYear keep 0, and the year loops
                 ' elsewhere then run no iterations. Without the option itself, the list stays
-                ' Nothing, and the load handler iterates both lists.
+                ' empty, and the load handler then adds no items for it.
                 _listOfYears = years.Split(";"c)
             ElseIf options.GetToken(i, ";"c).GetToken(1, ":"c).ToUpper = "STARTYEAR" Then
                 Dim lOptionValue As String = options.GetToken(i, ";"c).GetToken(2, ":"c)
@@ -348,8 +348,12 @@ Public Class ListOHPCtrl
         UltraChart1.DataSource = _chartTable
         UltraChart1.DataBind()
 
+        RemoveHandler UltraGrid1.SummaryValueChanged, AddressOf ultraGrid1_SummaryValueChanged
         AddHandler UltraGrid1.SummaryValueChanged, AddressOf ultraGrid1_SummaryValueChanged
 
+        RemoveHandler UltraGrid1.AfterRowFilterChanged, AddressOf UltraGrid1_AfterRowFilterChanged
+        RemoveHandler UltraGrid1.BeforeRowFilterChanged, AddressOf UltraGrid1_BeforeRowFilterChanged
+        RemoveHandler UltraGrid1.AfterSortChange, AddressOf UltraGrid1_AfterSortChange
         AddHandler UltraGrid1.AfterRowFilterChanged, AddressOf UltraGrid1_AfterRowFilterChanged
         AddHandler UltraGrid1.BeforeRowFilterChanged, AddressOf UltraGrid1_BeforeRowFilterChanged
         AddHandler UltraGrid1.AfterSortChange, AddressOf UltraGrid1_AfterSortChange
@@ -606,7 +610,9 @@ Public Class ListOHPCtrl
     Private Sub exportToExcelOHP()
         ' The temporary path always ends in "xlt", so the Excel 97-2003 template branch is the one
         ' taken. Any other extension leaves the workbook unassigned.
-        Dim excelFile As String = IO.Path.ChangeExtension(IO.Path.GetTempFileName, "xlt")
+        Dim tempFile As String = IO.Path.GetTempFileName
+        Dim excelFile As String = IO.Path.ChangeExtension(tempFile, "xlt")
+        IO.File.Delete(tempFile)
         Dim wsTotal As Infragistics.Documents.Excel.Workbook
         Dim wsFile As Infragistics.Documents.Excel.Worksheet
         Dim cellRow As Integer = 0
@@ -806,6 +812,43 @@ Public Class ListOHPCtrl
                     cellRow = cellRow + 1
                     pg.Value = pg.Value + 1
                 Next
+
+                If prevObjectID <> 0 Then
+                    cellRow = cellRow + 1
+
+                    With wsFile.MergedCellsRegions.Add(cellRow, iStartTotalByPrice - 5, cellRow, iStartTotalByPrice - 1)
+                        .Value = "Totaal van " & prevPlaatsingScoreOmschrijving
+                        With .CellFormat
+                            .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Left
+                            .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
+                            .FillPatternForegroundColor = Color.LightBlue
+                            .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                            .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                            .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                            .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                        End With
+                    End With
+
+                    i = iStartTotalByPrice
+                    While wsFile.Rows(4).Cells(i).Value <> ""
+                        Dim formula As Infragistics.Documents.Excel.Formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=SUBTOTAL(9;R{0}C{1}:R{2}C{3})", iStartTotalByFilter + 1, i + 1, cellRow, i + 1), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
+                        formula.ApplyTo(wsFile.Rows(cellRow).Cells(i))
+
+                        With wsFile.Rows(cellRow).Cells(i).CellFormat
+                            .FormatString = "_(€* #,##0_);_(€* (#,##0);_(€* ""-""??_);_(@_)"
+                            .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Right
+                            .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
+                            .FillPatternForegroundColor = Color.LightBlue
+                            .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                            .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                            .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                            .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                        End With
+                        i = i + 1
+                    End While
+
+                    cellRow = cellRow + 1
+                End If
 
                 iEndTotal = cellRow
 
@@ -1150,6 +1193,10 @@ Public Class ListOHPCtrl
                 System.Diagnostics.Process.Start(excelFile)
             End If
         Catch ex As System.Exception
+            If Not pg Is Nothing Then
+                pg.Hide()
+                pg = Nothing
+            End If
             MsgBox("Er is een foutmelding opgetreden tijdens de export naar Excel." & vbNewLine & "Foutmelding: " & ex.Message, MsgBoxStyle.Critical)
         End Try
     End Sub
