@@ -170,10 +170,10 @@ Partial Public Class ListObjectsCtrl
         Dim pumpAlias As String
 
         sql = Me._sql
-        ' Lower-cases the keywords so the "order by" search below finds the clause. Upper-case
-        ' and lower-case spellings are covered; other casings are not.
+        ' Lower-cases the keywords. The "order by" search below ignores case and leaves the
+        ' query whole when there is no such clause.
         sql = sql.Replace("SELECT", "select").Replace("FROM", "from").Replace("WHERE", "where").Replace("ORDER BY", "order by").Replace("*", "ID")
-        sql = sql.Left(sql.IndexOf("order by"))
+        If sql.ToLower.IndexOf("order by") >= 0 Then sql = sql.Left(sql.ToLower.IndexOf("order by"))
 
         If filter.Length > 0 Then
             ' Appending with AND assumes the list query already has a where clause.
