@@ -62,7 +62,7 @@ Public Class ListPumpsCtrl
 
         ' Both {0} get the base query as an ID subquery cut before its ORDER BY. _sql must contain
         ' "order by" in any case, or IndexOf gives -1 and Substring throws.
-        sql = String.Format(sql, _sql.Replace("*", "ID").ToLower.Substring(0, _sql.ToLower.IndexOf("order by")))
+        sql = String.Format(sql, _sql.Replace("*", "ID").ToLower.Substring(0, _sql.Replace("*", "ID").ToLower.IndexOf("order by")))
 
         If SW.GetDataDB(dt_fields, sql, "TAB034", errmsg) Then
             sql = "SELECT TBU010.KEYID AS KEYID, ISNULL(TBU010.FLD_OM, TBU008.FLD_OM) AS FLD_OM" & _
