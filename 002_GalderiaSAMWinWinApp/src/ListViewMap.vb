@@ -18,6 +18,7 @@ Public Class ListViewMap
     Private WithEvents Map As GMapControl
     Private markersOvl As GMapOverlay
     Private alarmOvl As GMapOverlay
+    Private markerSizes As New System.Collections.Generic.Dictionary(Of GMapMarker, Size)
 
     Public WriteOnly Property MapType As Integer
         Set(value As Integer)
@@ -75,6 +76,8 @@ Public Class ListViewMap
         Dim cInfo As System.Globalization.CultureInfo = System.Globalization.CultureInfo.CreateSpecificCulture("nl-NL")
 
         Me.Map.Overlays.Clear()
+        Me.lvAssets.Items.Clear()
+        markerSizes.Clear()
         markersOvl = New GMapOverlay(Me.Map, "objects")
         Me.Map.Overlays.Add(markersOvl)
         If Main.GetAdminInfo("DEFAULTMARKER", "0", False) = "1" Then
@@ -151,9 +154,15 @@ Public Class ListViewMap
             Try
                 ' Markers whose key is not among the selected items are skipped, and any exception
                 ' from the lookup is ignored so the loop reaches every marker.
+                Dim baseSize As Size
+                If Not markerSizes.TryGetValue(marker, baseSize) Then
+                    baseSize = marker.Size
+                    markerSizes(marker) = baseSize
+                End If
+                marker.Size = baseSize
                 Dim item As UltraListViewItemBase = e.SelectedItems.Item(marker.Tag.ToString)
                 If Not item Is Nothing Then
-                    marker.Size = New Size(marker.Size.Width * 2, marker.Size.Height * 2)
+                    marker.Size = New Size(baseSize.Width * 2, baseSize.Height * 2)
                 End If
             Catch
             End Try
