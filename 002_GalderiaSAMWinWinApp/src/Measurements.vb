@@ -378,6 +378,9 @@ Public Class Measurements
 
         If measurementsLoaded Then
             ' Clearing first lets the panel be rebuilt on each call without stacking controls.
+            Do While c.Controls.Count > 0
+                c.Controls(0).Dispose()
+            Loop
             c.Controls.Clear()
             i += 1
 
@@ -677,7 +680,10 @@ Public Class Measurements
 
             ' Keeping the new KEYID makes a later save of the same measurement update this record
             ' instead of inserting another.
-            If swr.Save(sMsg) Then m.id = swr.GetField("KEYID")
+            If swr.Save(sMsg) Then
+                m.id = swr.GetField("KEYID")
+                saveMeasurementToDB = True
+            End If
         End If
     End Function
 
