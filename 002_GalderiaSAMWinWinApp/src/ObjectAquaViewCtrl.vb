@@ -102,6 +102,8 @@ Public Class ObjectAquaViewCtrl
             rec.PutField("FLU003", _objectKey)
             If rec.Save(msg) Then
                 LoadData(_objectKey)
+            Else
+                MsgBox(msg)
             End If
         End If
     End Sub
@@ -133,6 +135,8 @@ Public Class ObjectAquaViewCtrl
                 cmbAlarmCodes.Value = DBNull.Value
                 cmbPump.Value = DBNull.Value
                 txtDescription.Value = ""
+            Else
+                MsgBox(msg)
             End If
         End If
     End Sub
