@@ -254,9 +254,16 @@ Partial Public Class ObjectDetailsCivielCtrl
                         If Row("Id") = id Then
                             ' Second image found --> save
                             If DownloadImage(CInt(Row("DocumentId")), UltraPictureBox1.Size, str, oldFilename) Then
-                                UltraPictureBox1.Image = Image.FromStream(str)
+                                If str.Length > 0 Then
+                                    UltraPictureBox1.Image = Image.FromStream(str)
+                                Else
+                                    UltraPictureBox1.Image = Nothing
+                                End If
                                 UltraPictureBox1.Tag = Row("DocumentId")
                                 DownloadSuccessful = True
+                            Else
+                                UltraPictureBox1.Image = Nothing
+                                UltraPictureBox1.Tag = Row("DocumentId")
                             End If
                         Else
                             If DownloadSuccessful = False Then

@@ -343,6 +343,9 @@ Partial Public Class ObjectDetailsCtrl
                             UltraPictureBox1.Tag = row("DocumentId")
 
                             firstLoaded = True
+                        Else
+                            UltraPictureBox1.Image = Nothing
+                            UltraPictureBox1.Tag = row("DocumentId")
                         End If
                     Else
                         ' Each row before the match overwrites the tag, so Previous ends up on the
