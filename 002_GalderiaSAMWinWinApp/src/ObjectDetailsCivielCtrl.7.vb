@@ -176,6 +176,7 @@ Partial Public Class ObjectDetailsCivielCtrl
             cityId = 0
         End If
 
+        frm.Dispose()
         Return result
     End Function
 
@@ -396,6 +397,7 @@ Partial Public Class ObjectDetailsCivielCtrl
             cmb.Value = addRec.NewValue
         End If
 
+        addRec.Dispose()
         addRec = Nothing
     End Sub
 
@@ -492,10 +494,13 @@ Partial Public Class ObjectDetailsCivielCtrl
         AddHandler connForm.LocationSelected, AddressOf ObjectConnected
 
         Dim ci As CultureInfo = CultureInfo.CreateSpecificCulture("nl-NL")
-        ' Both fields must be non-empty; otherwise the admin settings POSLAT/POSLNG are used,
-        ' defaulting to "0". Parsing uses nl-NL, so the text must use a comma decimal.
-        If txtGPSX.Text.Length > 0 And txtGPSY.Text.Length > 0 Then
-            connForm.GotoPosition(Double.Parse(txtGPSX.Text, NumberStyles.Number, ci), Double.Parse(txtGPSY.Text, NumberStyles.Number, ci))
+        Dim gpsLat As Double
+        Dim gpsLng As Double
+        ' Both fields must be non-empty and parse as numbers; otherwise the admin settings
+        ' POSLAT/POSLNG are used, defaulting to "0". Parsing uses nl-NL, so the text must use a
+        ' comma decimal.
+        If txtGPSX.Text.Length > 0 And txtGPSY.Text.Length > 0 AndAlso Double.TryParse(txtGPSX.Text, NumberStyles.Number, ci, gpsLat) AndAlso Double.TryParse(txtGPSY.Text, NumberStyles.Number, ci, gpsLng) Then
+            connForm.GotoPosition(gpsLat, gpsLng)
         Else
             connForm.GotoPosition(Double.Parse(Main.GetAdminInfo("POSLAT", "0", False), NumberStyles.Number, ci), Double.Parse(Main.GetAdminInfo("POSLNG", "0", False), NumberStyles.Number, ci))
         End If
@@ -504,6 +509,7 @@ Partial Public Class ObjectDetailsCivielCtrl
         ' The handler is removed after the dialog closes so the form no longer references this
         ' control.
         RemoveHandler connForm.LocationSelected, AddressOf ObjectConnected
+        connForm.Dispose()
     End Sub
 
     Private Sub MapControl1_MapDoubleClick1() Handles MapControl1.MapDoubleClick

@@ -217,12 +217,14 @@ Partial Public Class ObjectDetailsCtrl
         If checkPostcode.ShowDialog = Windows.Forms.DialogResult.OK Then
             streetId = checkPostcode.StreetId
             cityId = checkPostcode.CityId
+            checkPostcode.Dispose()
             Return True
         Else
             streetId = 0
             cityId = 0
         End If
 
+        checkPostcode.Dispose()
         Return False
     End Function
 
@@ -500,6 +502,7 @@ Partial Public Class ObjectDetailsCtrl
             refreshCombo(uCombo, Table)
             uCombo.Value = showSubRecord.NewValue
         End If
+        showSubRecord.Dispose()
         showSubRecord = Nothing
     End Sub
 

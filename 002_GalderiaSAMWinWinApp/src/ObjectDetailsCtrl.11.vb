@@ -50,10 +50,12 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
         ' machine culture is.
         CultureValue = CultureInfo.CreateSpecificCulture("nl-NL")
 
-        ' The stored coordinates are used only when both fields have text. Otherwise the map opens
-        ' at the admin POSLAT/POSLNG values, which default to "0".
-        If txtGPSX.Text.Length > 0 And txtGPSY.Text.Length > 0 Then
-            form.GotoPosition(Double.Parse(txtGPSX.Text, System.Globalization.NumberStyles.Number, CultureValue), Double.Parse(txtGPSY.Text, System.Globalization.NumberStyles.Number, CultureValue))
+        Dim gpsLat As Double
+        Dim gpsLng As Double
+        ' The stored coordinates are used only when both fields have text that parses as a number.
+        ' Otherwise the map opens at the admin POSLAT/POSLNG values, which default to "0".
+        If txtGPSX.Text.Length > 0 And txtGPSY.Text.Length > 0 AndAlso Double.TryParse(txtGPSX.Text, System.Globalization.NumberStyles.Number, CultureValue, gpsLat) AndAlso Double.TryParse(txtGPSY.Text, System.Globalization.NumberStyles.Number, CultureValue, gpsLng) Then
+            form.GotoPosition(gpsLat, gpsLng)
         Else
             form.GotoPosition(Double.Parse(GetAdminInfo("POSLAT", "0", False), System.Globalization.NumberStyles.Number, CultureValue), Double.Parse(GetAdminInfo("POSLNG", "0", False), System.Globalization.NumberStyles.Number, CultureValue))
         End If
