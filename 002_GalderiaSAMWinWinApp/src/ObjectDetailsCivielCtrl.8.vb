@@ -143,6 +143,8 @@ Partial Public Class ObjectDetailsCivielCtrl
             ' shown components unchanged.
             If rec.Save(msg) Then
                 FillGroup(DirectCast(sender.tag, AddComponentTag).Group)
+            Else
+                MsgBox(msg, MsgBoxStyle.Critical, "Fout bij opslaan")
             End If
         End If
     End Sub
