@@ -64,6 +64,7 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
         ' attached for the dialog's whole life and detached afterwards.
         form.ShowDialog()
         RemoveHandler form.LocationSelected, AddressOf ObjectConnected
+        form.Dispose()
     End Sub
 
     Private Sub MapControl1_MapDoubleClick1() Handles MapControl1.MapDoubleClick
@@ -302,6 +303,7 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
             End If
         End If
 
+        AddRelation.Dispose()
         AddRelation = Nothing
     End Sub
 
@@ -323,9 +325,13 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
 
         If succes Then
             RecordTBU045.PutField("FLU002", txtNotesServiceDesk.Value)
-            RecordTBU045.Save("")
-            If txtNotesServiceDesk.Tag = 0 Then
-                txtNotesServiceDesk.Tag = RecordTBU045.GetField("KEYID")
+            Dim Key As String = ""
+            If RecordTBU045.Save(Key) Then
+                If txtNotesServiceDesk.Tag = 0 Then
+                    txtNotesServiceDesk.Tag = RecordTBU045.GetField("KEYID")
+                End If
+            Else
+                MsgBox(Key, MsgBoxStyle.Critical, "Fout bij opslaan")
             End If
         End If
     End Sub
