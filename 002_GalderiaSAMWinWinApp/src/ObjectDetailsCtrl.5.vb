@@ -14,7 +14,7 @@ Partial Public Class ObjectDetailsCtrl
         Dim relInfo As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo
         ' Buttons fill a grid of six columns, with k as the column and j as the row, both 1-based.
         ' Both being zero means no button has been placed yet. The seventh button wraps to k=1,
-        ' j=2, and the eighth lands at x=150, y=35.
+        ' j=2, and the eighth lands at x=150, y=44.
         If k = 0 And j = 0 Then
             k = 1
             j = 1
@@ -47,7 +47,7 @@ Partial Public Class ObjectDetailsCtrl
         Me.UltraToolTipManager1.SetUltraToolTip(relBtn, relInfo)
 
         relBtn.StyleSetName = "ControlButtonPump"
-        relBtn.Location = New Point((k - 1) * 150, ((j - 1) * 33) + 2)
+        relBtn.Location = New Point((k - 1) * 150, ((j - 1) * 42) + 2)
         relBtn.Size = New Size(145, 40)
 
         Me.UltraExplorerBarContainerControl4.Controls.Add(relBtn)
@@ -63,7 +63,7 @@ Partial Public Class ObjectDetailsCtrl
     Private Sub relationDelete(ByVal sender As Object, ByVal e As System.EventArgs)
         Dim err As String = ""
         ' Nothing is deleted unless the user answers Yes.
-        If MsgBox(String.Format("Weet u zeker dat u deze realtie wilt verwijderen?"), vbQuestion + vbYesNo + vbCritical) = vbYes Then
+        If MsgBox(String.Format("Weet u zeker dat u deze realtie wilt verwijderen?"), vbQuestion + vbYesNo) = vbYes Then
             Dim wc As New BelmeDex.Shared.Library.WaitCursor(Me)
 
             If Not SW.GetRecord("TBU037", "").Delete(sender.tag, err) Then
@@ -127,15 +127,16 @@ Partial Public Class ObjectDetailsCtrl
                   & "LEFT OUTER JOIN TBU012 ON (TBU013.FLU001 = TBU012.KEYID) " _
                   & "WHERE TBU001.FLU006 = '2' AND TAB034.FLD009 = {0} AND (CASE WHEN TBU001.FLU003 = '1' THEN TBU001.FLU003 ELSE ISNULL(TAB034.FLU001, TBU001.FLU003) END) = '{1}'"
             ' Finds the target pump's component with the same TBU001 key in FLU004 as the source
-            ' component.
-            qr034 = "SELECT  TAB034.KEYID FROM TAB034 WHERE TAB034.FLD009 = {0} AND FLU004 = {1}"
+            ' component, within the chosen type.
+            qr034 = "SELECT  TAB034.KEYID FROM TAB034 LEFT OUTER JOIN TBU001 ON (TAB034.FLU004 = TBU001.KEYID) " _
+                  & "WHERE TAB034.FLD009 = {0} AND TAB034.FLU004 = {1} AND (CASE WHEN TBU001.FLU003 = '1' THEN TBU001.FLU003 ELSE ISNULL(TAB034.FLU001, TBU001.FLU003) END) = '{2}'"
 
 
             ' Quotes in the type are doubled because it sits inside a SQL string literal. The ids
             ' are inserted unquoted.
             If SW.GetDataDB(TAB034Right, String.Format(query, pumpIdFrom, pumpCopyFrom.Replace("'", "''"), SAMConfig.CurrentOrganisation.BaseId), "TAB034", "") Then
                 For Each TAB034Row As DataRow In TAB034Right.Rows
-                    If SW.GetDataDB(TAB034Right_row, String.Format(qr034, pumpIdTo, TAB034Row("FLU004")), "TAB034", "") Then
+                    If SW.GetDataDB(TAB034Right_row, String.Format(qr034, pumpIdTo, TAB034Row("FLU004"), pumpCopyFrom.Replace("'", "''")), "TAB034", "") Then
                         Dim qr007 As String = "SELECT * FROM TBU007 WHERE TBU007.FLU001 = {0}"
                         If SW.GetDataDB(TBU007Right, String.Format(qr007, TAB034Row("KEYID")), "TBU007", "") Then
 
