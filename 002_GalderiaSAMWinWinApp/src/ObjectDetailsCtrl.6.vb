@@ -191,6 +191,7 @@ Partial Public Class ObjectDetailsCtrl
         If Not IsEditMode Then Return
 
         With DirectCast(sender, UltraComboEditor)
+            If .Value Is Nothing OrElse IsDBNull(.Value) Then Return
             conditionId = CInt(.Value)
             id = CInt(CType(sender, Control).Tag)
             Dim rec As SWRecord = sw.GetRecord("TAB034", "")
