@@ -101,6 +101,7 @@ Partial Public Class ObjectDetailsCtrl
 
         controlCount += 1
         number += 1
+        index += 1
 
         editingTemplate = New UltraLabel
         editingTemplate.Name = "Label" & number
