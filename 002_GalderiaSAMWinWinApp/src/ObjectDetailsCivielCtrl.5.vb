@@ -276,7 +276,7 @@ Partial Public Class ObjectDetailsCivielCtrl
                                 End If
                             End If
                         End If
-                        If Row Is dt.Rows(dt.Rows.Count - 1) And btnPrevious Is Nothing Then
+                        If Row Is dt.Rows(dt.Rows.Count - 1) AndAlso btnPrevious.Tag Is Nothing Then
                             btnPrevious.Tag = Row("Id")
                             btnPrevious.Visible = True
                         End If

@@ -337,7 +337,7 @@ Partial Public Class ObjectDetailsCtrl
 
                     If row("Id") = id Then
 
-                        If DownloadImage(row("DocumentId"), UltraPictureBox1.Size, image, filename) Then
+                        If DownloadImage(row("DocumentId"), UltraPictureBox1.Size, image, filename) AndAlso image.Length > 0 Then
                             'kick of loading firstPicture (Already fetched to increase loading time
                             UltraPictureBox1.Image = System.Drawing.Bitmap.FromStream(image)
                             UltraPictureBox1.Tag = row("DocumentId")
@@ -364,8 +364,8 @@ Partial Public Class ObjectDetailsCtrl
                         End If
                     End If
 
-                    'If btnPrevious Is Nothing and current is last image in list
-                    If row Is dt.Rows(dt.Rows.Count - 1) And btnPrevious Is Nothing Then
+                    'If btnPrevious.Tag Is Nothing and current is last image in list
+                    If row Is dt.Rows(dt.Rows.Count - 1) AndAlso btnPrevious.Tag Is Nothing Then
                         btnPrevious.Tag = row("Id")
                         btnPrevious.Visible = True
                     End If
@@ -468,7 +468,7 @@ Partial Public Class ObjectDetailsCtrl
 
         timer.Stop()
 
-        Debug.WriteLine("ObjectDetail Init {0}", timer.Elapsed.ToString)
+        Debug.WriteLine(String.Format("ObjectDetail Init {0}", timer.Elapsed.ToString))
 
     End Sub
 #End Region
