@@ -38,6 +38,18 @@ Public Class ObjectDocumentsCtrl
 
         UltraExplorerBar1.Groups.Clear()
 
+        For i As Integer = UltraExplorerBar1.Controls.Count - 1 To 0 Step -1
+            If TypeOf UltraExplorerBar1.Controls(i) Is Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl Then
+                For Each child As Control In UltraExplorerBar1.Controls(i).Controls
+                    If child.ContextMenu IsNot Nothing Then child.ContextMenu.Dispose()
+                Next
+                UltraExplorerBar1.Controls(i).Dispose()
+            End If
+        Next
+
+        ' Uploads attach new links to this key.
+        Me.key = objectKey
+
         ' The first branch lists documents linked to the object or to one of its components. The
         ' second branch lists documents reached through TBU007 and always returns KEYID 0. UNION
         ' drops rows that both branches return.
@@ -83,7 +95,7 @@ Public Class ObjectDocumentsCtrl
                 ' Classified "1" is shown to everyone and "2" only to users with the classify
                 ' right. Any other value hides the document. `And` is not short-circuiting, so the
                 ' "2" comparison runs even when canClassify is False.
-                If (canClassify And (row("Classified") = "2")) Or row("Classified") = "1" Then
+                If (canClassify And (row("Classified").ToString = "2")) Or row("Classified").ToString = "1" Then
 
                     ' Rows with the same Soort must arrive together, which the ORDER BY
                     ' guarantees. The initial "-1" makes the first visible row always open a
@@ -229,7 +241,7 @@ Public Class ObjectDocumentsCtrl
                             End If
 
                             ' Separator between the link actions and "Opslaan als...".
-                            uButton.ContextMenu.MenuItems.Add(New System.Windows.Forms.MenuItem)
+                            uButton.ContextMenu.MenuItems.Add("-")
 
                         End If
 
@@ -245,10 +257,6 @@ Public Class ObjectDocumentsCtrl
                 End If
 
             Next
-
-            ' The key is only updated when the query succeeds. Uploads attach new links to this
-            ' key.
-            Me.key = objectKey
 
         End If
 
