@@ -279,7 +279,7 @@ Public Class ObjectFailureCivielCtrl
         Dim str As String = ""
         Dim oldCursor As Cursor
 
-        If txtDescription.Value Is Nothing Then
+        If txtDescription.Value Is Nothing OrElse IsDBNull(txtDescription.Value) Then
             MsgBox("Omschrijving is een verplicht veld.", MsgBoxStyle.Critical, "Fout bij opslaan")
             Return
         End If

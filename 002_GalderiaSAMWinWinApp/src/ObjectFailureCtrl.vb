@@ -297,7 +297,7 @@ Public Class ObjectFailureCtrl
 
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
 
-        If txtDescription.Value Is Nothing Then
+        If txtDescription.Value Is Nothing OrElse IsDBNull(txtDescription.Value) Then
             MsgBox("Omschrijving is een verplicht veld.", 16, "Fout bij opslaan")
             Exit Sub
         End If
