@@ -331,6 +331,7 @@ Public Class ObjectFailureCtrl
             SWRecord1.Load(_key)
         End If
 
+        Me.Invoke(New MethodInvoker(Sub()
         SWRecord1.PutField(txtDescription.Tag, txtDescription.Value)
         SWRecord1.PutField(txtBy.Tag, txtBy.Value)
         SWRecord1.PutField(txtCosts.Tag, txtCosts.Value)
@@ -342,6 +343,7 @@ Public Class ObjectFailureCtrl
         SWRecord1.PutField(cmbSupplier.Tag, cmbSupplier.Value)
         SWRecord1.PutField(cmbProgressState.Tag, cmbProgressState.Value)
         SWRecord1.PutField(cmbPump.Tag, cmbPump.Value)
+                                    End Sub))
 
         If Not SWRecord1.Save(err) Then
             e.Result = err
@@ -360,8 +362,10 @@ Public Class ObjectFailureCtrl
 
     Private Sub bwSaveTicket_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
 
-        ' DoWork sets Result only when saving fails, so Nothing means success.
-        If e.Result IsNot Nothing Then
+        ' DoWork sets Result only when saving fails, so Nothing without an error means success.
+        If e.Error IsNot Nothing Then
+            MainPG.ShowCloseButton("Actie is niet opgeslagen. Reden: " & e.Error.Message)
+        ElseIf e.Result IsNot Nothing Then
             MainPG.ShowCloseButton("Actie is niet opgeslagen. Reden: " & e.Result)
         Else
             MainPG.Message = "Bezig met laden"
@@ -546,11 +550,13 @@ Public Class ObjectFailureCtrl
         If Main.HasWinAuthorizationFromCache(1, "FRU026") Then
             UltraExplorerBar1.Groups(2).Visible = True
             ' Measurements load at once only with SHOWMEASUREMENTSINJOB set to "1". Otherwise they
-            ' load when the group is expanded.
+            ' load when the group is expanded, or at once if it already is.
             If Main.GetAdminInfo("SHOWMEASUREMENTSINJOB", "0") = "1" Then
 
                 loadMeasurements()
                 UltraExplorerBar1.Groups(2).Expanded = True
+            ElseIf UltraExplorerBar1.Groups(2).Expanded Then
+                loadMeasurements()
             End If
         Else
             UltraExplorerBar1.Groups(2).Visible = False
@@ -606,17 +612,17 @@ Public Class ObjectFailureCtrl
 
                 ' A supplier user sees hours and costs only on records assigned to their own
                 ' supplier.
-                txtHours.Visible = Not (Main.SAMConfig.CurrentSupplier.Id > 0 And cmbSupplier.Value <> Main.SAMConfig.CurrentSupplier.Id)
-                txtInternalCosts.Visible = Not (Main.SAMConfig.CurrentSupplier.Id > 0 And cmbSupplier.Value <> Main.SAMConfig.CurrentSupplier.Id)
-                txtCosts.Visible = Not (Main.SAMConfig.CurrentSupplier.Id > 0 And cmbSupplier.Value <> Main.SAMConfig.CurrentSupplier.Id)
+                txtHours.Visible = Not (Main.SAMConfig.CurrentSupplier.Id > 0 AndAlso (IsDBNull(cmbSupplier.Value) OrElse cmbSupplier.Value <> Main.SAMConfig.CurrentSupplier.Id))
+                txtInternalCosts.Visible = Not (Main.SAMConfig.CurrentSupplier.Id > 0 AndAlso (IsDBNull(cmbSupplier.Value) OrElse cmbSupplier.Value <> Main.SAMConfig.CurrentSupplier.Id))
+                txtCosts.Visible = Not (Main.SAMConfig.CurrentSupplier.Id > 0 AndAlso (IsDBNull(cmbSupplier.Value) OrElse cmbSupplier.Value <> Main.SAMConfig.CurrentSupplier.Id))
 
 
                 LoadDocuments()
 
                 ' Reloads the combo sources after the values are set, passing the current ids so
                 ' the stored person and supplier stay selectable.
-                loadPersonal(txtBy.Value)
-                loadSupplier(cmbSupplier.Value)
+                loadPersonal(If(IsDBNull(txtBy.Value), 0, txtBy.Value))
+                loadSupplier(If(IsDBNull(cmbSupplier.Value), 0, cmbSupplier.Value))
 
                 ' Adding documents requires right 64 on the authorization form.
                 btnAddDocument.Visible = Main.HasWinAuthorizationFromCache(64, authorizationForm)

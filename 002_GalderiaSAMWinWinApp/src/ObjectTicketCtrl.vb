@@ -472,7 +472,7 @@ Public Class ObjectTicketCtrl
         Next
 
         If Not swrTicket.Save(strResults) Then
-            ' A non-Nothing Result marks failure; the completed handler tests only that.
+            ' A non-Nothing Result marks failure.
             e.Result = strResults
         Else
             ' The new KEYID is kept so a later save updates this record instead of adding one.
@@ -485,7 +485,9 @@ Public Class ObjectTicketCtrl
     End Sub
 
     Private Sub bwSaveTicket_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs)
-        If e.Result IsNot Nothing Then
+        If e.Error IsNot Nothing Then
+            MainPG.ShowCloseButton("Melding is niet opgeslagen. Reden: " & e.Error.Message)
+        ElseIf e.Result IsNot Nothing Then
             ' The progress form stays open with the reason, and the grid is not reloaded.
             MainPG.ShowCloseButton("Melding is niet opgeslagen. Reden: " & e.Result)
         Else
