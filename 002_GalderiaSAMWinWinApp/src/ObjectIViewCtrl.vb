@@ -151,10 +151,10 @@ Public Class ObjectIViewCtrl
             txtDescription.Value = dr("FLD_OM")
             txtStoringsTekst.Value = dr("FLU009")
             cmbType.Value = dr("FLU006")
-            ' Type "3" clears and disables unit and start reading, so no stale meter values are
+            ' Type "2" clears and disables unit and start reading, so no stale meter values are
             ' saved with this type.
-            If cmbType.Value = "3" Then
-                'meting
+            If cmbType.Value = "2" Then
+                'storing
                 lblId.Text = "Storingsomschrijving"
                 cmbEenheid.Enabled = False
                 txtBeginStand.Enabled = False
@@ -196,9 +196,13 @@ Public Class ObjectIViewCtrl
             ' service.
             uccHistorySince.Value = Now
             btnLoadHistoryFromIView.Visible = True
-            ' Setting 0 ("Vandaag") raises ValueChanged and lists today's stored history for this
-            ' sensor.
+            ' Setting 0 ("Vandaag") lists today's stored history for this sensor; when the value is
+            ' already 0 no ValueChanged is raised, so the handler is called directly.
+            Dim historyRange As Object = uceShowHistory.Value
             uceShowHistory.Value = 0
+            If historyRange IsNot Nothing AndAlso historyRange.Equals(uceShowHistory.Value) Then
+                uceShowHistory_ValueChanged(uceShowHistory, EventArgs.Empty)
+            End If
         End If
         Me.btnSave.Visible = True
 
@@ -243,9 +247,12 @@ Public Class ObjectIViewCtrl
             sw.PutField("FLU004", _objectKey)
             sw.Save(ms)
         End If
+        oi = Nothing
+        ' The sensors offered for linking came from the previous station, so linking stops.
+        If Me._addMode Then btnAddFromIView_Click(btnAddFromIView, EventArgs.Empty)
         _objectId = cmbIViewStation.Value
         ' Linking sensors needs a station, so the button only shows once one is chosen.
-        If _objectId Is Nothing Then
+        If String.IsNullOrEmpty(_objectId) Then
             btnAddFromIView.Visible = False
         Else
             btnAddFromIView.Visible = True
