@@ -127,14 +127,15 @@ Public Class ObjectInspectionCivielCtrl
             btnCloseInspection.Visible = Not _inspectionIsClosed
             btnAddDocument.Visible = Main.HasWinAuthorizationFromCache(64, "FRU005") And Not _inspectionIsClosed
 
-            strSQL = "SELECT DISTINCT ISNULL(T26_1.FLD_OM, T26_2.FLD_OM) AS Soort, TBU001.FLU007 " & _
+            strSQL = "SELECT ISNULL(T26_1.FLD_OM, T26_2.FLD_OM) AS Soort, MIN(TBU001.FLU007) AS FLU007 " & _
                         "FROM TBU005 LEFT OUTER JOIN TAB034 AS TAB034X " & _
                         "ON TAB034X.KEYID = TBU005.FLU001 " &
                         "LEFT OUTER JOIN TBU001 ON TAB034X.FLU004 = TBU001.KEYID " &
                         "LEFT OUTER JOIN TBU026 As T26_1 ON (TAB034X.FLU008 = T26_1.KEYID) " &
                         "LEFT OUTER JOIN TBU026 As T26_2 ON (TBU001.FLU012 = T26_2.KEYID) " &
                         "WHERE TBU005.FLU004 = {0} " &
-                        "ORDER BY TBU001.FLU007"
+                        "GROUP BY ISNULL(T26_1.FLD_OM, T26_2.FLD_OM) " &
+                        "ORDER BY MIN(TBU001.FLU007)"
 
             'Get Inspection Detail records
             If Main.SW.GetDataDB(inspectionsDataTable, String.Format(strSQL, _inspectionKey), "TBU005", "") Then
@@ -193,10 +194,10 @@ Public Class ObjectInspectionCivielCtrl
 
         Dim container As UltraExplorerBarContainerControl
         For Each dr As DataRow In dtDetails.Rows
-            ' A new group starts whenever Soort differs from the previous row. Rows are ordered by
-            ' TBU001.FLU007, so the same Soort on non-adjacent rows gives two groups.
-            If currentSoort <> dr.Item("Soort") Then
-                currentSoort = dr.Item("Soort")
+            ' A new group starts whenever Soort differs from the previous row. Rows are grouped by
+            ' Soort, so each Soort occurs once.
+            If group Is Nothing OrElse currentSoort <> dr.Item("Soort").ToString Then
+                currentSoort = dr.Item("Soort").ToString
 
                 container = New UltraExplorerBarContainerControl
                 container.Location = New System.Drawing.Point(28, 47)
@@ -218,7 +219,7 @@ Public Class ObjectInspectionCivielCtrl
                 UltraExplorerBar1.Groups.Add(group)
 
             End If
-            group.Text = dr.Item("Soort")
+            group.Text = dr.Item("Soort").ToString
         Next
 
         Return firstGroup
@@ -586,7 +587,7 @@ Public Class ObjectInspectionCivielCtrl
                                                 pictureBox.Visible = True
                                                 pictureBox.Tag = dtDocument.Rows(0)("DocumentId")
                                                 textbox.Visible = True
-                                                deletePicture2WOButton.Visible = True
+                                                deletePicture2WOButton.Visible = Not _inspectionIsClosed
                                                 addButtonVisible = False
                                             Else
                                                 ' An empty slot still gets a delete tag, with
@@ -654,7 +655,7 @@ Public Class ObjectInspectionCivielCtrl
                                                 pictureBox.Tag = dtDocument.Rows(1)("DocumentId")
                                                 pictureBox.Visible = True
                                                 textbox.Visible = True
-                                                deletePicture2WOButton.Visible = True
+                                                deletePicture2WOButton.Visible = Not _inspectionIsClosed
                                                 addButtonVisible = False
                                             Else
                                                 deletePicture2WOButton.Tag = New DeletePicture2WOTag(Nothing, pictureBox, deletePicture2WOButton, addPicture2WOButton, textbox)
@@ -907,7 +908,7 @@ Public Class ObjectInspectionCivielCtrl
                                                 pictureBox.Tag = dtDocument.Rows(2)("DocumentId")
                                                 pictureBox.Visible = True
                                                 textbox.Visible = True
-                                                deletePicture2WOButton.Visible = True
+                                                deletePicture2WOButton.Visible = Not _inspectionIsClosed
                                                 addButtonVisible = False
                                             Else
                                                 deletePicture2WOButton.Tag = New DeletePicture2WOTag(Nothing, pictureBox, deletePicture2WOButton, addPicture2WOButton, textbox)
@@ -971,7 +972,7 @@ Public Class ObjectInspectionCivielCtrl
                                                 pictureBox.Tag = dtDocument.Rows(3)("DocumentId")
                                                 pictureBox.Visible = True
                                                 textbox.Visible = True
-                                                deletePicture2WOButton.Visible = True
+                                                deletePicture2WOButton.Visible = Not _inspectionIsClosed
                                                 addButtonVisible = False
                                             Else
                                                 pictureBox.Visible = False
@@ -1032,11 +1033,11 @@ Public Class ObjectInspectionCivielCtrl
                                 End If
 
                                 oldTAB034Id = drInspectionDetail.Item("TBU005_KEYID")
+                                height += totalExisitingDocumentHeight + 5
 
                             End If
 
-                            height += totalExisitingDocumentHeight + 5
-                            ' Height is extended by the last panel height plus 5 after each row,
+                            ' Height is extended by the last panel height plus 5 after each detail,
                             ' and the container is resized to it so the expanded group has room
                             ' for all panels.
                             container.Size = New System.Drawing.Size(container.Size.Width, height)
@@ -1336,7 +1337,8 @@ Public Class ObjectInspectionCivielCtrl
 
                 ' The menu item's Tag carries the TBU013 KEYID that documentDelete passes to
                 ' DeleteFromDocuments. btnReport.Tag holds FLU001, which is used for the download.
-                If dtDocument.Item("KEYID") > 0 Then
+                .ContextMenu = Nothing
+                If dtDocument.Item("KEYID") > 0 AndAlso Not _inspectionIsClosed Then
                     .ContextMenu = New ContextMenu
                     .ContextMenu.MenuItems.Add("Verwijderen", AddressOf documentDelete).Tag = dtDocument.Item("KEYID")
                 End If
@@ -1695,6 +1697,7 @@ Public Class ObjectInspectionCivielCtrl
         Dim rec As SWRecord
 
         Dim combobox As Infragistics.Win.UltraWinEditors.UltraComboEditor = CType(sender, Infragistics.Win.UltraWinEditors.UltraComboEditor)
+        If Not IsDBNull(combobox.Value) AndAlso Not combobox.Value Is Nothing AndAlso Not IsNumeric(combobox.Value) Then Exit Sub
         If Not IsDBNull(combobox.Value) Then value = combobox.Value
         componentId = combobox.Tag
         combobox = Nothing
