@@ -54,7 +54,8 @@ Partial Public Class ObjectInspectionV2Ctrl
 
         Dim selectedPump As InspectionPump
         Dim tabIndexPumpControls As Integer = 0
-        For Each vli As Infragistics.Win.ValueListItem In Me.cmbStatus.ValueList.ValueListItems
+        For i As Integer = Me.cmbStatus.ValueList.ValueListItems.Count - 1 To 0 Step -1
+            Dim vli As Infragistics.Win.ValueListItem = Me.cmbStatus.ValueList.ValueListItems(i)
             If vli.DataValue = "4" Then
                 Me.cmbStatus.ValueList.ValueListItems.Remove(vli)
             End If
