@@ -190,8 +190,8 @@ Public Class InspectionComponentValue
                 If record.Add Then
                     record.PutField("FLU001", _inspectionDetailId)
                     record.PutField("FLU002", _valueType)
-                    ' A value is either free text or an integer. Writing one column always sets
-                    ' the other to DBNull.
+                    ' A value is either free text or an integer. Writing one column sets the
+                    ' other to DBNull; only clearing the free text of a stored row keeps its integer.
                     If dbField = "FLU004" Then
                         record.PutField("FLU003", DBNull.Value)
                         record.PutField("FLU004", value)
@@ -214,7 +214,7 @@ Public Class InspectionComponentValue
             Else
                 If record.Load(ValueID) Then
                     If dbField = "FLU004" Then
-                        record.PutField("FLU003", DBNull.Value)
+                        If Not IsDBNull(value) Then record.PutField("FLU003", DBNull.Value)
                         record.PutField("FLU004", value)
                     Else
                         record.PutField("FLU004", DBNull.Value)

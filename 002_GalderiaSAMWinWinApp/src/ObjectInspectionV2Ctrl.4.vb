@@ -110,6 +110,7 @@ Partial Public Class ObjectInspectionV2Ctrl
             label = New Infragistics.Win.Misc.UltraLabel() ' Create label again for each component in this group
             label.Name = "Label" & textControlNr
             label.Text = ibComponent.LabelText
+            infoOHP = Nothing
             If Not ibComponent.ToolTipText Is Nothing AndAlso ibComponent.ToolTipText.Length > 0 Then
                 infoOHP = New UltraToolTipInfo
                 infoOHP.ToolTipText = ibComponent.ToolTipText
@@ -120,7 +121,6 @@ Partial Public Class ObjectInspectionV2Ctrl
             label.Size = New Size(250, 18)
             container.Controls.Add(label)
             label.Visible = True
-            infoOHP = Nothing
 
             '---------------------------------------------------------
             ' OHP
@@ -133,6 +133,7 @@ Partial Public Class ObjectInspectionV2Ctrl
                     .Appearance.FontData.Bold = DefaultableBoolean.True
                     .StyleSetName = "ControlLabelInspectionOHP"
                 End With
+                comboControlNr += 1
 
                 comboBox = New Infragistics.Win.UltraWinEditors.UltraComboEditor()
                 comboBox.DropDownStyle = Infragistics.Win.DropDownStyle.DropDownList
@@ -534,15 +535,15 @@ Partial Public Class ObjectInspectionV2Ctrl
             Dim c As UltraComboEditor = CType(sender, UltraComboEditor)
 
             ' Text typed outside the list becomes FreeValue. Choosing a list item, including the
-            ' blank DBNull one, exits because Value is not Nothing, so FreeValue keeps its old
-            ' content.
+            ' blank DBNull one, clears FreeValue so the list Id is shown on reload.
             If Not c.IsItemInList Then
                 newText = CType(c.Value, String)
             Else
                 If Not c.Value Is Nothing Then
-                    Exit Sub
+                    newText = ""
+                Else
+                    newText = CType(c.Value, String)
                 End If
-                newText = CType(c.Value, String)
             End If
 
             With CType(c.Tag, InspectionComponentValue)
@@ -580,7 +581,7 @@ Partial Public Class ObjectInspectionV2Ctrl
 
             ' IIf evaluates both branches. A Nothing or empty value gives CInt(Nothing), so
             ' condition 0 is stored.
-            CType(CType(CType(c, System.Windows.Forms.Control).Tag, comboBoxTag).Component, InspectionBRLComponent).Condition = CInt(IIf(c.Value = "", Nothing, c.Value))
+            CType(CType(CType(c, System.Windows.Forms.Control).Tag, comboBoxTag).Component, InspectionBRLComponent).Condition = CInt(IIf(Convert.ToString(c.Value) = "", Nothing, c.Value))
 
             c = Nothing
 
@@ -620,7 +621,7 @@ Partial Public Class ObjectInspectionV2Ctrl
 
         If Not _inspectionIsClosed Then
             Dim c As UltraComboEditor = CType(sender, UltraComboEditor)
-            CType(CType(CType(c, System.Windows.Forms.Control).Tag, comboBoxTag).Component, InspectionOHPComponent).Condition = CInt(IIf(c.Value = "", Nothing, c.Value))
+            CType(CType(CType(c, System.Windows.Forms.Control).Tag, comboBoxTag).Component, InspectionOHPComponent).Condition = CInt(IIf(Convert.ToString(c.Value) = "", Nothing, c.Value))
             c = Nothing
         End If
 
