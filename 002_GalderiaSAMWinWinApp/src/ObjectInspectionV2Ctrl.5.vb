@@ -306,6 +306,10 @@ Partial Public Class ObjectInspectionV2Ctrl
         For j = _documentButtons.Count To 1 Step -1
             _container.Controls.Remove(_documentButtons.Item(j))
             RemoveHandler DirectCast(_documentButtons.Item(j), UltraButton).Click, AddressOf documentDownload
+            If DirectCast(_documentButtons.Item(j), UltraButton).ContextMenu IsNot Nothing Then
+                DirectCast(_documentButtons.Item(j), UltraButton).ContextMenu.Dispose()
+            End If
+            DirectCast(_documentButtons.Item(j), UltraButton).Dispose()
         Next
 
         _documentButtons.Clear()
@@ -668,8 +672,13 @@ Partial Public Class ObjectInspectionV2Ctrl
     Private Function SaveInspection() As Boolean
 
         _inspection.StopCacheMode()
-        _inspection.SaveXMLToDB()
-        _inspection.StartCacheMode()
+        Try
+            _inspection.SaveXMLToDB()
+        Catch ex As Exception
+            Return False
+        Finally
+            _inspection.StartCacheMode()
+        End Try
 
         Return True
 
