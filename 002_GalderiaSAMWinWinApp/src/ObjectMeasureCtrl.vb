@@ -42,6 +42,7 @@ Public Class ObjectMeasureCtrl
         If _objectKey <> key Then
             _objectKey = key
             oi = Nothing
+            _key = 0
         End If
 
         _addMode = False
@@ -145,11 +146,14 @@ Public Class ObjectMeasureCtrl
             txtBeginStand.Value = dr("FLU001")
             uccDatumBeginStand.Value = dr("FLU002")
 
+            cmbPump.Value = dr("FLD002")
+            cmbSensorSoort.Value = dr("FLD008")
+            If IsDBNull(dr("FLD008")) Then
+                setMeasurementType(0)
+            Else
+                setMeasurementType(dr("FLD008"))
+            End If
         End If
-
-        cmbPump.Value = dr("FLD002")
-        cmbSensorSoort.Value = dr("FLD008")
-        setMeasurementType(dr("FLD008"))
 
         refreshMeasurements(cmbChartType.Value, nmeChartQuantity.Value, dtpChartDate.Value)
 
@@ -284,7 +288,7 @@ Public Class ObjectMeasureCtrl
             Case 3 'Kwartaal
                 dateToShow = dateToShow.AddMonths(3 * add)
                 _startDate = dateToShow.QuarterStart
-                _endDate = dateToShow.QuarterEnd.AddMonths(3 * (number - 1))
+                _endDate = _startDate.AddMonths(3 * number).AddSeconds(-1)
                 sqlBase = sqlDaily
             Case 4 'Jaar
                 dateToShow = dateToShow.AddYears(add)
@@ -505,14 +509,14 @@ Public Class ObjectMeasureCtrl
                 vcStartDatum = String.Format(sqlBase, _key, _startDate.AddDays(-7), _endDate.AddDays(-7), ", DATEADD(d, 7,  FLD002) as dtVirtual")
                 vsLegendaStart = String.Format("Week {1} {0:yyyy}", _startDate.AddDays(-7), _startDate.AddDays(-7).WeekNumber)
             Case 2
-                vsDate = String.Format(sqlBase, _key, _startDate.AddMonths(1), _endDate.AddMonths(1), ", DATEADD(month, -1 , dbo.DateOnly(FLD002)) As dtVirtual")
+                vsDate = String.Format(sqlBase, _key, _startDate.AddMonths(1), _endDate.AddSeconds(1).AddMonths(1).AddSeconds(-1), ", DATEADD(month, -1 , dbo.DateOnly(FLD002)) As dtVirtual")
                 vsLegenda = String.Format("{0:MMM yyyy}", _startDate.AddMonths(1))
-                vcStartDatum = String.Format(sqlBase, _key, _startDate.AddMonths(-1), _endDate.AddMonths(-1), ", DATEADD(month, 1,  dbo.DateOnly(FLD002)) as dtVirtual")
+                vcStartDatum = String.Format(sqlBase, _key, _startDate.AddMonths(-1), _endDate.AddSeconds(1).AddMonths(-1).AddSeconds(-1), ", DATEADD(month, 1,  dbo.DateOnly(FLD002)) as dtVirtual")
                 vsLegendaStart = String.Format("{0:MMM yyyy}", _startDate.AddMonths(-1))
             Case 3
-                vsDate = String.Format(sqlBase, _key, _startDate.AddMonths(3), _endDate.AddMonths(3), ", DATEADD(q, -1 , dbo.DateOnly(FLD002)) As dtVirtual")
+                vsDate = String.Format(sqlBase, _key, _startDate.AddMonths(3), _endDate.AddSeconds(1).AddMonths(3).AddSeconds(-1), ", DATEADD(q, -1 , dbo.DateOnly(FLD002)) As dtVirtual")
                 vsLegenda = _startDate.AddMonths(3).FormatQuaterName("qte kwar\taal yyyy")
-                vcStartDatum = String.Format(sqlBase, _key, _startDate.AddMonths(-3), _endDate.AddMonths(-3), ", DATEADD(q, 1,  dbo.DateOnly(FLD002)) as dtVirtual")
+                vcStartDatum = String.Format(sqlBase, _key, _startDate.AddMonths(-3), _endDate.AddSeconds(1).AddMonths(-3).AddSeconds(-1), ", DATEADD(q, 1,  dbo.DateOnly(FLD002)) as dtVirtual")
                 vsLegendaStart = _startDate.AddMonths(-3).FormatQuaterName("qte kwar\taal yyyy")
             Case 4
                 vsDate = String.Format(sqlBase, _key, _startDate.AddYears(1), _endDate.AddYears(1), ", DATEADD(year, -1 , dbo.DateOnly(FLD002)) As dtVirtual")
@@ -615,8 +619,8 @@ Public Class ObjectMeasureCtrl
     End Sub
 
     ''' <summary>
-    ''' The quantity editor is limited to 1 to 1000, so "number - 1" in the week and quarter end
-    ''' dates is never negative.
+    ''' The quantity editor is limited to 1 to 1000, so "number - 1" in the week end date is
+    ''' never negative.
     ''' </summary>
     Private Sub nmeChartQuantity_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles nmeChartQuantity.ValueChanged
         If cmbChartType.Value.ToString.IsNumeric Then
