@@ -102,6 +102,7 @@ Public Class ObjectOHPCtrl
             Next
             ' The handler is attached before the grid loads, so the summaries computed during that
             ' load already fill the new table.
+            RemoveHandler ListObjectOHPCtrl1.UltraGrid1.SummaryValueChanged, AddressOf UltraGrid1_SummaryValueChanged
             AddHandler ListObjectOHPCtrl1.UltraGrid1.SummaryValueChanged, AddressOf UltraGrid1_SummaryValueChanged
 
             ListObjectOHPCtrl1.LoadObjectData(_objectKey, years)
