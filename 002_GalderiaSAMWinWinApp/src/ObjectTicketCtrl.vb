@@ -291,8 +291,8 @@ Public Class ObjectTicketCtrl
 
             End If
             LoadDocuments()
-            loadPersonel(cmbPersonel.Value)
-            loadSupplier(cmbSupplier.Value)
+            loadPersonel(If(IsDBNull(cmbPersonel.Value), 0, cmbPersonel.Value))
+            loadSupplier(If(IsDBNull(cmbSupplier.Value), 0, cmbSupplier.Value))
             ' Documents can be attached only to a saved ticket.
             btnAddDocument.Visible = HasWinAuthorizationFromCache(64, "FRU044") 'Document toevoegen/verwijderen/importeren
             dbtnOutput.Visible = True
@@ -347,7 +347,7 @@ Public Class ObjectTicketCtrl
             lblPump.Visible = True
             cmbPump.Visible = True
             ' A non-numeric component type falls back to "1" so the causes query gets a value.
-            If Not CStr(cmbComponentType.Value).IsNumeric Then cmbComponentType.Value = "1"
+            If IsDBNull(cmbComponentType.Value) OrElse Not CStr(cmbComponentType.Value).IsNumeric Then cmbComponentType.Value = "1"
             If cmbComponentType.Value = 2 Or cmbComponentType.Value = 3 Then
                 cmbPump.Enabled = True
             Else
@@ -412,7 +412,7 @@ Public Class ObjectTicketCtrl
 
         ' The financial group is hidden when work orders carry costs or hours, or when a logged-in
         ' supplier is not the ticket's supplier.
-        If txtCostsWO.Value > 0 Or txtHoursWO.Value > 0 Or (SAMConfig.CurrentSupplier.Id > 0 And cmbSupplier.Value <> SAMConfig.CurrentSupplier.Id) Then
+        If (Not IsDBNull(txtCostsWO.Value) AndAlso txtCostsWO.Value > 0) OrElse (Not IsDBNull(txtHoursWO.Value) AndAlso txtHoursWO.Value > 0) OrElse (SAMConfig.CurrentSupplier.Id > 0 AndAlso (IsDBNull(cmbSupplier.Value) OrElse cmbSupplier.Value <> SAMConfig.CurrentSupplier.Id)) Then
             UltraExplorerBar1.Groups(3).Visible = False
         Else
             UltraExplorerBar1.Groups(3).Visible = True
@@ -440,7 +440,7 @@ Public Class ObjectTicketCtrl
         Dim worker As System.ComponentModel.BackgroundWorker
 
         ' Description is the only field required before saving.
-        If txtDescription.Value Is Nothing Then
+        If txtDescription.Value Is Nothing OrElse IsDBNull(txtDescription.Value) Then
             MsgBox("Omschrijving is een verplicht veld.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Fout bij opslaan")
         Else
             worker = New System.ComponentModel.BackgroundWorker
@@ -448,7 +448,11 @@ Public Class ObjectTicketCtrl
             AddHandler worker.RunWorkerCompleted, AddressOf bwSaveTicket_RunWorkerCompleted
             Main.MainPG = New ProgressForm
             Main.MainPG.ShowContinuousProgress("Bezig met opslaan")
-            worker.RunWorkerAsync()
+            Dim values(_controls.Count - 1) As Object
+            For I As Integer = 1 To _controls.Count
+                values(I - 1) = _controls.Item(I).Value
+            Next
+            worker.RunWorkerAsync(values)
         End If
     End Sub
 
@@ -468,7 +472,7 @@ Public Class ObjectTicketCtrl
         For I As Integer = 1 To _controls.Count
             ' The same Tags are the column names written back, so adding a control to _controls
             ' makes it load and save without further code.
-            swrTicket.PutField(_controls.Item(I).Tag, _controls.Item(I).Value)
+            swrTicket.PutField(_controls.Item(I).Tag, CType(e.Argument, Object())(I - 1))
         Next
 
         If Not swrTicket.Save(strResults) Then
@@ -592,6 +596,8 @@ Public Class ObjectTicketCtrl
         For b As Integer = _buttons.Count To 1 Step -1
             expContainer.Controls.Remove(_buttons.Item((b)))
             RemoveHandler CType(_buttons.Item(b), Infragistics.Win.Misc.UltraButton).Click, AddressOf ButtonDocument_Click
+            If CType(_buttons.Item(b), Control).ContextMenu IsNot Nothing Then CType(_buttons.Item(b), Control).ContextMenu.Dispose()
+            CType(_buttons.Item(b), Control).Dispose()
         Next
         _buttons.Clear()
 
@@ -722,9 +728,8 @@ Public Class ObjectTicketCtrl
     Private Sub fillSolutions(cause As Object, Optional initialLoading As Boolean = True)
         Dim dtbData As DataTable = Nothing
 
-        If initialLoading And Not IsNothing(cmbSolution.Value) Then
-            GetDataDBFromCache(dtbData, String.Format("SELECT TAB041.KEYID, TAB041.FLD_OM FROM TAB041 WHERE KEYID = {0}", cmbSolution.Value), "TAB041")
-            If Not IsDBNull(dtbData.Rows.Count) Then
+        If initialLoading And Not IsNothing(cmbSolution.Value) AndAlso Not IsDBNull(cmbSolution.Value) Then
+            If GetDataDBFromCache(dtbData, String.Format("SELECT TAB041.KEYID, TAB041.FLD_OM FROM TAB041 WHERE KEYID = {0}", cmbSolution.Value), "TAB041") AndAlso dtbData.Rows.Count > 0 Then
                 cmbSolution.ValueMember = "KEYID"
                 cmbSolution.DisplayMember = "FLD_OM"
                 cmbSolution.DataSource = dtbData
@@ -792,9 +797,8 @@ Public Class ObjectTicketCtrl
     Private Sub fillCauses(component As Object, Optional initialLoaded As Boolean = True)
         Dim dtbData As DataTable = Nothing
 
-        If initialLoaded And Not IsNothing(cmbCause.Value) Then
-            GetDataDBFromCache(dtbData, String.Format("SELECT KEYID, FLD_OM FROM TAB029 WHERE NOT FLD_OM IS NULL AND KEYID = {0} ORDER BY FLU002", cmbCause.Value), "TAB029")
-            If Not IsNothing(dtbData.Rows.Count) Then
+        If initialLoaded And Not IsNothing(cmbCause.Value) AndAlso Not IsDBNull(cmbCause.Value) Then
+            If GetDataDBFromCache(dtbData, String.Format("SELECT KEYID, FLD_OM FROM TAB029 WHERE NOT FLD_OM IS NULL AND KEYID = {0} ORDER BY FLU002", cmbCause.Value), "TAB029") AndAlso dtbData.Rows.Count > 0 Then
                 cmbCause.ValueMember = "KEYID"
                 cmbCause.DisplayMember = "FLD_OM"
                 cmbCause.DataSource = dtbData
