@@ -368,9 +368,9 @@ Partial Public Class ObjectDetailsCtrl
                             controlEditor = cmbText
                         End With
                 End Select
-                ' The container height is reset after every field to the bottom of the latest
-                ' editor plus 4 px. After the loop it fits the last control placed.
-                ultraExplorerBarContainer.Size = New Size(ultraExplorerBarContainer.Size.Width, controlEditor.location.Y + controlEditor.size.Height + 4)
+                ' Once an editor exists, the container height is reset after every field to the
+                ' bottom of the latest editor plus 4 px. After the loop it fits the last control placed.
+                If controlEditor IsNot Nothing Then ultraExplorerBarContainer.Size = New Size(ultraExplorerBarContainer.Size.Width, controlEditor.location.Y + controlEditor.size.Height + 4)
             Next
 
             'used for reading
