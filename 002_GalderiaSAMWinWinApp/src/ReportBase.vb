@@ -221,7 +221,7 @@ Public MustInherit Class ReportBase
             ' Batch mode saves the file without opening it.
             If Not batchMode Then
                 Try
-                    Main.MainForm.OpenBrowser("F" + Date.Now.ToString("yyyyMMddhhmmss"), fileName.GetLastToken("\"c), fileName, False)
+                    Main.MainForm.OpenBrowser("F" + Date.Now.ToString("yyyyMMddHHmmss"), fileName.GetLastToken("\"c), fileName, False)
                 Catch ex As Exception
                     ' If the in-app viewer fails, the file is opened with the program Windows
                     ' associates with PDF.
