@@ -210,6 +210,7 @@ Public Class ReportInspection
                 OptieCount = dtDetails.Select(String.Format("FLD019 = {0}", drControlUnit("ObjectKey"))).Count
 
                 For Each drPompType As DataRow In dtDetails.Select(String.Format("FLD019 = {0}", drControlUnit("ObjectKey")))
+                    subGroup = ""
 
                     ' Soort is '1' for every row whose TBU001.FLU003 is '1'. Otherwise it is
                     ' TAB034X.FLU001, with TBU001.FLU003 as the fallback. This CASE must stay
@@ -224,10 +225,10 @@ Public Class ReportInspection
                             PomptypeName = ""
                             Select Case drDetail("Soort")
                                 Case "1"
-                                    ' subGroup is reset only here and is declared outside both
-                                    ' loops. A "2" row therefore reuses the name left by the most
-                                    ' recent "1" row, which may belong to an earlier pump type
-                                    ' when this one has no "1" row. Ordering by Soort puts "1"
+                                    ' subGroup is reset here and at the start of each pump type.
+                                    ' A "2" row therefore reuses the name left by the most recent
+                                    ' "1" row of the same pump type, or none when this one has no
+                                    ' "1" row. Ordering by Soort puts "1"
                                     ' before "2" within one pump type.
                                     subGroup = ""
                                     If Not IsDBNull(drDetail("PumpName")) Then
@@ -249,6 +250,7 @@ Public Class ReportInspection
                                     PassportModule = "bouw"
                                 Case Else
                                     PomptypeName = drDetail("Soort").ToString
+                                    PassportModule = ""
                             End Select
                             ' An empty name skips the header, the passport rows and FillGroup for
                             ' this Soort, so those components appear nowhere in the report.
@@ -506,7 +508,7 @@ Public Class ReportInspection
                 cell.Alignment.Vertical = Infragistics.Documents.Reports.Report.Alignment.Far
                 text = cell.AddText
                 text.Style = normalStyle
-                sql = "SELECT TOP 1 TBU007.FLU004 FROM TAB034 RIGHT JOIN (TBU009 RIGHT JOIN (TBU008 RIGHT JOIN TBU007 ON TBU008.KEYID = TBU007.FLU002) ON TBU009.KEYID = TBU007.FLU003) ON TAB034.KEYID = TBU007.FLU001 WHERE TAB034.FLU004 in (16,68,74) and TBU007.FLU002 = 20 AND TAB034.FLD001 = {0} AND NOT TBU009.FLD_OM IS NULL ORDER BY TBU007.KEYID DESC"
+                sql = "SELECT TOP 1 TBU007.FLU004 FROM TAB034 RIGHT JOIN (TBU009 RIGHT JOIN (TBU008 RIGHT JOIN TBU007 ON TBU008.KEYID = TBU007.FLU002) ON TBU009.KEYID = TBU007.FLU003) ON TAB034.KEYID = TBU007.FLU001 WHERE TAB034.FLU004 in (16,68,74) and TBU007.FLU002 = 20 AND TAB034.FLD001 = {0} AND NOT TBU007.FLU004 IS NULL ORDER BY TBU007.KEYID DESC"
                 sql = String.Format(sql, objectId)
                 If SW.GetDataDB(drPump, sql, "TBU007") Then
                     text.AddContent(drPump("FLU004").ToString)
@@ -623,7 +625,7 @@ Public Class ReportInspection
 
                 ' OHP rows show OHPText with the condition and the condition remark. Their value
                 ' column stays empty and Advise is not shown.
-                If dr("OHP") = "1" Then
+                If Not IsDBNull(dr("OHP")) AndAlso dr("OHP") = "1" Then
                     text = cell1.AddText()
                     text.Style = boldStyle
                     text.AddContent(dr("OHPText").ToString)
