@@ -154,7 +154,7 @@ Partial Public Class ReportPassPortSAM2
             Dim dtDetails As DataTable = Nothing
 
             ' DISTINCT over Soort and FLU007 can return one Soort on several rows. The loop below
-            ' opens a group only when Soort differs from the previous row, so consecutive repeats
+            ' opens a group only for a Soort not seen on an earlier row, so all repeats
             ' share one header.
             query = "SELECT DISTINCT ISNULL(T26_1.FLD_OM, T26_2.FLD_OM) AS Soort, TBU001.FLU007 " & _
                     "FROM TAB034 INNER JOIN TBU010 ON TAB034.FLU004 = TBU010.FLU001 " & _
@@ -171,12 +171,14 @@ Partial Public Class ReportPassPortSAM2
 
             If (Main.SW.GetDataDB(dtDetails, String.Format(query, key), "TAB034")) Then
                 Dim soort As String = ""
+                Dim seenSoorten As New System.Collections.Generic.List(Of String)
 
                 For Each objectRow As DataRow In dtDetails.Rows
                     ' soort starts empty, so the first row with a non-empty Soort always opens a
                     ' group.
-                    If (soort <> objectRow("Soort")) Then
-                        soort = objectRow("Soort")
+                    If (soort <> objectRow("Soort").ToString() AndAlso Not seenSoorten.Contains(objectRow("Soort").ToString())) Then
+                        soort = objectRow("Soort").ToString()
+                        seenSoorten.Add(soort)
                         row = table.AddRow
                         cell = AddCell(row)
                         cell.Background = New Infragistics.Documents.Reports.Report.Background(backColorSubHeader)
