@@ -144,6 +144,7 @@ Public Class ReportPassPort
                 ' All TAB017 rows are loaded, then filtered in memory to the virtuals whose
                 ' FLD019 is this facility.
                 For Each drVirtual As DataRow In dtVirtual.Select(String.Format("FLD019 = {0}", key))
+                    pumpname = ""
 
 
                     strSQLVirtual = "SELECT DISTINCT CASE WHEN TBU001.FLU003 = '1' THEN TBU001.FLU003 ELSE ISNULL(TAB034.FLU001, TBU001.FLU003) END AS Soort, TAB034.FLU001 AS PumpName FROM TAB034 INNER JOIN TBU010 ON (TAB034.FLU004 = TBU010.FLU001 AND (TBU010.FLD_AD = TAB034.FLD_AD OR TBU010.FLD_AD = {1})) LEFT OUTER JOIN TBU007 ON (TBU007.FLU001 = TAB034.KEYID AND TBU010.FLU002 = TBU007.FLU002) LEFT OUTER JOIN TBU001 ON (TAB034.FLU004 = TBU001.KEYID) LEFT OUTER JOIN TBU008 ON (TBU010.FLU002 = TBU008.KEYID) LEFT OUTER JOIN TBU013 ON (TBU013.FLU004 = TAB034.KEYID AND TBU013.FLU002 = '2') LEFT OUTER JOIN TBU012 ON (TBU013.FLU001 = TBU012.KEYID) WHERE TBU001.FLU006 = '2' AND TAB034.FLD009 = {0} ORDER BY CASE WHEN TBU001.FLU003 = '1' THEN TBU001.FLU003 ELSE ISNULL(TAB034.FLU001, TBU001.FLU003) END, TAB034.FLU001 ASC"
@@ -156,7 +157,8 @@ Public Class ReportPassPort
 
                             ' Rows are ordered by Soort, so the "1" (pump) rows come before
                             ' "2". The mechanical header then reuses the pumpname left by the
-                            ' last pump row, and pumpname is reset only in Case "1".
+                            ' last pump row of this virtual, and pumpname is reset per virtual
+                            ' and in Case "1".
                             Select Case drDetail("Soort")
                                 Case "1"
                                     pumpname = ""
