@@ -297,7 +297,7 @@ Public MustInherit Class baseModel
 
     ''' <summary>
     ''' Reads this instance's own offline and cache flags, not the root's. True is also returned
-    ''' when the save is skipped or the record does not load.
+    ''' when the save is skipped; False when the record does not load.
     ''' </summary>
     Protected Overridable Function saveFieldToDB(ByVal fieldName As String, ByVal value As Object) As Boolean
 
@@ -321,6 +321,11 @@ Public MustInherit Class baseModel
                         ' loads find the same record.
                         If _id = 0 Then _id = .GetField("KEYID")
                     End If
+
+                Else
+
+                    _lastError = "Record could not be loaded."
+                    Return False
 
                 End If
 
