@@ -124,6 +124,7 @@ Public Class COM
             End If
 
         Catch ex As Exception
+            re = False
             [error] = "Open Exception: " & ex.Message
         End Try
         Return re
@@ -429,7 +430,7 @@ Public Class COM
                 [error] = _SWApp.GetErrDesc
             End If
         Catch ex As Exception
-
+            [error] = ex.Message
         Finally
         End Try
     End Function
@@ -541,30 +542,33 @@ Public Class COM
             ' schema for the new row.
             sql = String.Format(sqlPFilterIdNull, tableName)
         End If
-        If GetDataDB(dataTable, sql, tableName) Then
+        Try
+            If GetDataDB(dataTable, sql, tableName, [error]) Then
 
-            If recordId Then
-                ' Requires the record to exist. An empty result throws here.
-                dataRow = dataTable.Rows(0)
-                keyObj.edit(recordId)
-            Else
-                dataRow = dataTable.NewRow()
-                dataTable.Rows.Add(dataRow)
-                keyObj.AddNew()
-            End If
-            ' Values come from the server's table object rather than the SELECT, so a new row
-            ' carries whatever AddNew set. A Nothing from the server is stored as DBNull.
-            For Each col As DataColumn In dataTable.Columns
-                If keyObj.GetField(col.ColumnName()) Is Nothing Then
-                    dataRow(col.ColumnName()) = DBNull.Value
+                If recordId Then
+                    ' Requires the record to exist. An empty result throws here.
+                    dataRow = dataTable.Rows(0)
+                    keyObj.edit(recordId)
                 Else
-                    dataRow(col.ColumnName()) = keyObj.GetField(col.ColumnName())
+                    dataRow = dataTable.NewRow()
+                    dataTable.Rows.Add(dataRow)
+                    keyObj.AddNew()
                 End If
-            Next
-            res = True
-        End If
-        keyObj.CloseTable()
-        keyObj = Nothing
+                ' Values come from the server's table object rather than the SELECT, so a new row
+                ' carries whatever AddNew set. A Nothing from the server is stored as DBNull.
+                For Each col As DataColumn In dataTable.Columns
+                    If keyObj.GetField(col.ColumnName()) Is Nothing Then
+                        dataRow(col.ColumnName()) = DBNull.Value
+                    Else
+                        dataRow(col.ColumnName()) = keyObj.GetField(col.ColumnName())
+                    End If
+                Next
+                res = True
+            End If
+        Finally
+            keyObj.CloseTable()
+            keyObj = Nothing
+        End Try
         Return res
     End Function
 
@@ -588,6 +592,8 @@ Public Class COM
                     End If
                 Case DataRowState.Added
                     keyObj.addNew()
+                Case Else
+                    Continue For
             End Select
             For Each col As DataColumn In dataTable.Columns
                 ' KEYID is never written back to the server.
