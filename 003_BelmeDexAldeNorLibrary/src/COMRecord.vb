@@ -129,10 +129,12 @@ Public Class COMRecord : Implements IDisposable
     End Function
 
     Public Function SetLastEditedField(ByVal fieldName As String) As Boolean
-        ' Engine errors are ignored here.
+        ' Engine errors give False instead of an exception.
         Try
             comRecord.SetLastEditedField(fieldName)
+            Return True
         Catch ex As Exception
+            Return False
         End Try
     End Function
 
