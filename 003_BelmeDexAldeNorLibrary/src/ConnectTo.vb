@@ -1018,7 +1018,7 @@ Public Class ConnectTo
 			' fieldName needs at least as many entries as formName. results(k) receives the rights
 			' for formName(k), and results is grown when it is too short.
 			For i As Int32 = 1 To formName.Count
-				If results.Count() < i Then
+				If results Is Nothing OrElse results.Count() < i Then
 					ReDim Preserve results(i)
 				End If
 				results(i - 1) = _com.GetAuthorization(app, formName(i - 1), fieldName(i - 1))
@@ -1214,16 +1214,17 @@ Public Class ConnectTo
 							Else
 								Dim fi As New System.IO.FileInfo(dir)
 								Dim fs As New System.IO.FileStream(dir, IO.FileMode.Open, IO.FileAccess.Read)
+								Try
+									Dim br As New System.IO.BinaryReader(fs)
 
-								Dim br As New System.IO.BinaryReader(fs)
-
-								' CInt on the length throws for files above Int32.MaxValue bytes.
-								' The outer Catch turns that into False.
-								f = br.ReadBytes(CInt(fs.Length))
-								br.Close()
-
-								fs.Close()
-								fs.Dispose()
+									' CInt on the length throws for files above Int32.MaxValue bytes.
+									' The outer Catch turns that into False.
+									f = br.ReadBytes(CInt(fs.Length))
+									br.Close()
+								Finally
+									fs.Close()
+									fs.Dispose()
+								End Try
 
 								Return True
 							End If
@@ -1276,13 +1277,15 @@ Public Class ConnectTo
 				Dim fileMBytes As Double = fi.Length / 1000000
 
 				Dim fs As New System.IO.FileStream(fileName, IO.FileMode.Open, IO.FileAccess.Read)
-				Dim br As New System.IO.BinaryReader(fs)
+				Try
+					Dim br As New System.IO.BinaryReader(fs)
 
-				f = br.ReadBytes(CInt(fileLenth))
-				br.Close()
-
-				fs.Close()
-				fs.Dispose()
+					f = br.ReadBytes(CInt(fileLenth))
+					br.Close()
+				Finally
+					fs.Close()
+					fs.Dispose()
+				End Try
 
 				Return True
 			End If
@@ -1308,7 +1311,7 @@ Public Class ConnectTo
 			savedAs = map.EndWithSlash + rnd.Next(1, 999999999).ToString("D10") + "." + fileName.GetLastToken("."c)
 			Try
 				fs = New IO.FileStream(savedAs, IO.FileMode.CreateNew)
-			Catch
+			Catch When IO.File.Exists(savedAs)
 				Continue Do
 			End Try
 			Exit Do
@@ -1378,7 +1381,7 @@ Public Class ConnectTo
 					Dim map As String = dataPath.EndWithSlash + "Documents\" + _com.GetAdmin.ToString
 					Return saveFile(f, map, fileName, savedAs, [error])
 				End If
-				Return True
+				Return False
 			End If
 		Catch ex As System.Exception
 			[error] = ex.Message.ToString
@@ -1431,7 +1434,7 @@ Public Class ConnectTo
 					op = dataPath.EndWithSlash + "Documents\" + _com.GetAdmin.ToString + "\" + rnd.Next(1, 999999999).ToString("D10") + "." + fileName.GetLastToken("."c)
 					Try
 						fs = New IO.FileStream(op, IO.FileMode.CreateNew)
-					Catch
+					Catch When IO.File.Exists(op)
 						Continue Do
 					End Try
 					Exit Do
