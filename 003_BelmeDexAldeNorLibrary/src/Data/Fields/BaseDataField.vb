@@ -79,9 +79,9 @@ Namespace Data.Fields
 
                 Try
                     oldValue = _value
-                    ' The string-to-id conversion only runs when the field already holds a value.
-                    ' The first assignment to an empty list field is stored as given.
-                    If Me.DataType = FieldTypeEnum.List And Me.ListItems.Count > 0 And _value IsNot Nothing Then
+                    ' The string-to-id conversion runs whenever a value is given.
+                    ' An assignment to an empty list field is converted as well.
+                    If Me.DataType = FieldTypeEnum.List And Me.ListItems.Count > 0 And Value IsNot Nothing Then
                         If TypeOf (Value) Is String Then
                             _value = BelmeDex.AldeNor.Library.Definitions.Base.BaseListItem.ConvertId(Value)
                         Else
@@ -100,14 +100,14 @@ Namespace Data.Fields
 
                         If Not eBefore.Cancel Then
                             'verify if the original value exists
-                            If _oriValue IsNot Nothing AndAlso _oriValue.GetType Is eBefore.NewValue.GetType Then
+                            If _oriValue IsNot Nothing AndAlso eBefore.NewValue IsNot Nothing AndAlso _oriValue.GetType Is eBefore.NewValue.GetType Then
                                 If _oriValue.Equals(eBefore.NewValue) Then
                                     _isChanged = False
                                 Else
                                     _isChanged = True
                                 End If
                                 'our object type are not defined i.e real date or real integer but it suits most cases, so under some circonstancies the objet type are not the same and so we transform them to String
-                            ElseIf _oriValue IsNot Nothing AndAlso _oriValue.ToString = eBefore.NewValue.ToString Then
+                            ElseIf _oriValue IsNot Nothing AndAlso eBefore.NewValue IsNot Nothing AndAlso _oriValue.ToString = eBefore.NewValue.ToString Then
                                 _isChanged = False
                             Else
                                 _isChanged = True
@@ -117,6 +117,8 @@ Namespace Data.Fields
                             If Not eBefore.DoNotFireAfterFieldChangeEvent Then
                                 RaiseEvent AfterFieldChange(Me, New EventArgs())
                             End If
+                        Else
+                            _value = oldValue
                         End If
                     End If
 
