@@ -167,7 +167,7 @@ Namespace Data
                 Select Case paramDefinition.DataType
                     Case Library.Definitions.Base.FieldTypeEnum.Date
                         If paramDefinition.Type = Library.Definitions.Base.ParameterTypeEnum.FromTill Then
-                            If paramDefinition.DefaultValue1.ToString.Length > 0 And paramDefinition.DefaultValue2.ToString > 0 Then
+                            If paramDefinition.DefaultValue1.ToString.Length > 0 And paramDefinition.DefaultValue2.ToString.Length > 0 Then
                                 Dim filterMode As String = paramDefinition.DefaultValue1.ToString & ";" & paramDefinition.DefaultValue2.ToString
                                 Dim dateparamFrom As Date = CDate(param.value)
                                 Dim dateparamTill As Date = CDate(param.valuetill)
@@ -185,7 +185,7 @@ Namespace Data
                         End If
                     Case Library.Definitions.Base.FieldTypeEnum.DateTime
                         If paramDefinition.Type = Library.Definitions.Base.ParameterTypeEnum.FromTill Then
-                            If paramDefinition.DefaultValue1.ToString.Length > 0 And paramDefinition.DefaultValue2.ToString > 0 Then
+                            If paramDefinition.DefaultValue1.ToString.Length > 0 And paramDefinition.DefaultValue2.ToString.Length > 0 Then
                                 Dim filterMode As String = paramDefinition.DefaultValue1.ToString & ";" & paramDefinition.DefaultValue2.ToString
                                 Dim dateparamFrom As Date = CDate(param.value)
                                 Dim dateparamTill As Date = CDate(param.valuetill)
