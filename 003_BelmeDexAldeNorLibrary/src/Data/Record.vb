@@ -39,7 +39,7 @@ Namespace Data
         Protected Overridable Sub Dispose(ByVal disposing As Boolean)
             If Not Me.disposedValue Then
                 If disposing Then
-                    _comRecord.Dispose()
+                    If _comRecord IsNot Nothing Then _comRecord.Dispose()
 
 
                 End If
