@@ -166,11 +166,15 @@ Public Class Table
         Return record.COMRecord.GetReferenceFilter(filter, fieldname, queryname)
     End Function
     Public Function Save(ByRef record As Record, Optional ByRef [error] As String = "") As Boolean
-        syncToComRecord(record)
-        If record.COMRecord.Save([error]) Then
-            SyncFromComRecord(record, True)
-            Return True
-        End If
+        Try
+            syncToComRecord(record)
+            If record.COMRecord.Save([error]) Then
+                SyncFromComRecord(record, True)
+                Return True
+            End If
+        Catch ex As Exception
+            [error] = ex.Message
+        End Try
         Return False
     End Function
     Public Function Add(ByRef record As Record, Optional ByRef [error] As String = "") As Boolean
@@ -218,7 +222,7 @@ Public Class Table
         Try
 
             syncToComRecord(record)
-            If record.COMRecord.Prevalidate("") Then
+            If record.COMRecord.Prevalidate([error]) Then
                 SyncFromComRecord(record)
                 Return True
             End If
@@ -333,7 +337,7 @@ Public Class Table
             record.COMRecord.SetLastEditedField(record.LastFieldChanged)
 
         Catch ex As Exception
-
+            Throw
         End Try
     End Sub
 
