@@ -47,6 +47,9 @@ Public Class TableField
                         Return ret
                     End If
                 Case FieldTypeEnum.Numeric, FieldTypeEnum.Valuta
+                    If Me._value Is DBNull.Value Then
+                        Return Nothing
+                    End If
                     Dim ret As Decimal = CDec(Me._value)
                     Return ret
                 Case FieldTypeEnum.List
