@@ -94,12 +94,11 @@ Namespace Definitions.Query
                     Case "DESCRIPTION" : Description = Helpers.Translations.GetTranslatedAttribute(queryElement, attr.Name, language)
                 End Select
             Next attr
-            ' Every child node must be an element. A comment or other non-element node fails the
-            ' cast to XmlElement.
-            For Each element In queryElement.ChildNodes
+            ' Only child elements are read. Comments and other non-element nodes are skipped.
+            For Each element In queryElement.SelectNodes("*")
                 Select Case element.Name
                     Case "FIELDS"
-                        For Each nodeElement In element.ChildNodes
+                        For Each nodeElement In element.SelectNodes("*")
                             ' Dots become underscores, so "ORDERS.AMOUNT" is stored under
                             ' "ORDERS_AMOUNT". AddField does not do this replacement.
                             fieldName = nodeElement.GetAttribute("FIELDNAME").Replace(".", "_")
@@ -114,7 +113,7 @@ Namespace Definitions.Query
                             fieldDefinition.LoadFromDef(nodeElement, language)
                         Next nodeElement
                     Case "PARAMETERS"
-                        For Each nodeElement In element.ChildNodes
+                        For Each nodeElement In element.SelectNodes("*")
                             parameterName = nodeElement.GetAttribute("NAME")
                             If _parameters.ContainsKey(parameterName) Then
                                 parameterDefinition = _parameters.Item(parameterName)
@@ -166,6 +165,7 @@ Namespace Definitions.Query
         Friend Overloads Sub LoadFromDef(ByVal fieldDef As Xml.XmlElement, ByVal language As String)
             Dim attr As Xml.XmlAttribute
             Dim listValue As String
+            Dim listRead As Boolean = False
             ' Attributes can arrive in any order. The List check after this loop therefore sees
             ' the final MASK, LENGTH and FIELDTYPE values.
             For Each attr In fieldDef.Attributes
@@ -191,6 +191,7 @@ Namespace Definitions.Query
                     Case "LIST"
                         ' Laad de lijst definitie in
                         Me._listItems.Clear()
+                        listRead = True
                         listValue = Helpers.Translations.GetTranslatedAttribute(fieldDef, attr.Name, language)
                         If listValue.Length > 0 Then
                             For tlus As Integer = 1 To listValue.CountTokens
@@ -205,10 +206,11 @@ Namespace Definitions.Query
             If Mask.CountTokens > 1 And
                Length = 1 And
                DataType = FieldTypeEnum.Text Then DataType = FieldTypeEnum.List
-            ' Mask tokens are added after any LIST items without clearing, and their numbering
-            ' starts again at 1. A field typed List directly by FIELDTYPE also gets them. A
-            ' one-character mask adds none.
+            ' Mask tokens are added after any LIST items read in this load; without a LIST
+            ' attribute the list is cleared first. Their numbering starts again at 1. A field
+            ' typed List directly by FIELDTYPE also gets them. A one-character mask adds none.
             If DataType = FieldTypeEnum.List AndAlso Mask.Length > 1 Then
+                If Not listRead Then Me._listItems.Clear()
                 For tlus As Integer = 1 To Mask.CountTokens
                     Me._listItems.Add(New BaseListItem(tlus, Mask.GetToken(tlus)))
                 Next tlus
