@@ -217,7 +217,6 @@ Public Class FormDefinition
                         cell.ControlType = controlTypes.NumericBox
                 End Select
 
-                cell.ControlType = controlTypes.NumericBox
             Case "2" 'Valuta
                 cell.Field.DataType = Definitions.Base.FieldTypeEnum.Valuta
                 ' A missing LENGTH counts as 10 here, as it does for hyperlink, text query, memo
@@ -253,7 +252,7 @@ Public Class FormDefinition
                 Select Case getAttribute(subelement, "DISPLAYTYPE")
                     Case "12" 'afbeelding
                         cell.ControlType = controlTypes.HyperlinkPictureBox
-                        cell.Rowspan = getAttribute(subelement, "HEIGHTINROWS", "1").ToInteger
+                        cell.Rowspan = getAttribute(subelement, "HEIGHTINROWS", getAttribute(subelement, "HEIGTINROWS", "1")).ToInteger
                     Case Else
                         cell.ControlType = controlTypes.HyperlinkBox
                 End Select
