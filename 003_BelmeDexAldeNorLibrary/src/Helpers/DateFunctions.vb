@@ -10,7 +10,7 @@ Public Class Translations
         If Not translation Is Nothing Then
             If Len(translation.Value) > 0 Then
                 result = translation.Value
-            ElseIf translation.FirstChild.Value.Length > 0 Then
+            ElseIf Not translation.FirstChild Is Nothing AndAlso Len(translation.FirstChild.Value) > 0 Then
                 result = translation.FirstChild.Value
             End If
         End If
