@@ -63,7 +63,8 @@ Public Class Mobile
                 Dim gridDef As XmlElement = Misc.GetFirstChildElementByTagName(docElement, "GRID")
                 xml = gridDef.OuterXml
                 Return True
-            Catch
+            Catch ex As Exception
+                [error] = ex.Message
             End Try
         End If
     End Function
