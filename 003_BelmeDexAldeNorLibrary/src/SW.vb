@@ -43,22 +43,25 @@ Public Class SW
                     Dim ConfDB = c2.Configs("DATABASE")
                     ' A per-user entry in the Database section also wins over the list.
                     ' Section lookups ignore case here.
-                    DBPath = c2.Configs("Database").GetString(Environment.UserName, "")
+                    If ConfDB IsNot Nothing Then DBPath = ConfDB.GetString(Environment.UserName, "")
                     If DBPath.Length = 0 Then
                         Dim section As String = "DatABASE"
                         ' For example, MultiDB 1 reads "DATABASE" and MultiDB 3 reads
                         ' "DATABASE_3".
                         If multiDB > 1 Then section = section + "_" + multiDB.ToString
-                        Dim DBPaths = c2.Configs(section).GetValues("Path")
-                        Dim x As XmlElement
-                        For Each sPath In DBPaths
-                            x = xml.CreateElement("database")
-                            ' Each Path value carries the path as token 1 and the description
-                            ' as token 2.
-                            x.SetAttribute("path", sPath.GetToken(1))
-                            x.SetAttribute("description", sPath.GetToken(2))
-                            databases.AppendChild(x)
-                        Next
+                        Dim SectionConf = c2.Configs(section)
+                        If SectionConf IsNot Nothing Then
+                            Dim DBPaths = SectionConf.GetValues("Path")
+                            Dim x As XmlElement
+                            For Each sPath In DBPaths
+                                x = xml.CreateElement("database")
+                                ' Each Path value carries the path as token 1 and the description
+                                ' as token 2.
+                                x.SetAttribute("path", sPath.GetToken(1))
+                                x.SetAttribute("description", sPath.GetToken(2))
+                                databases.AppendChild(x)
+                            Next
+                        End If
                     End If
                 End If
             End If
@@ -68,6 +71,7 @@ Public Class SW
             x.SetAttribute("path", DBPath)
             databases.AppendChild(x)
         End If
+        Return databases.HasChildNodes
     End Function
 
 
