@@ -23,7 +23,11 @@ Public Class Settings
             registryPath = registryBasePath & registryPath
         End If
         Try
-            result = Functions.ReadLMString(registryPath, parameter, [default]) ' Try to read entry from HKEY_LOCAL_MACHINE
+            Try
+                result = Functions.ReadLMString(registryPath, parameter, [default]) ' Try to read entry from HKEY_LOCAL_MACHINE
+            Catch
+                result = [default]
+            End Try
             ' The machine value, or the default, is the fallback for this read, so a user value
             ' wins.
             result = Functions.ReadCUString(registryPath, parameter, result) ' Try to read entry from HKEY_CURRENT_USER
