@@ -194,7 +194,7 @@ Public Class SQLBuilder
 
             Return sql2.ToString
         Catch ex As Exception
-            Return ex.Message & " SQL:" & sql2.ToString
+            Throw New InvalidOperationException(ex.Message & " SQL:" & sql2.ToString, ex)
         End Try
     End Function
 
@@ -477,7 +477,7 @@ Public Class SQLBuilder
     Public Sub AddJoin(joinTable As String, joinTableField As String, baseTableField As String, Optional joinType As JoinTypes = JoinTypes.jtLeft)
         Select Case joinType
             Case JoinTypes.jtRight
-                _sqlFrom = String.Format("{0} RIGHT JOIN ({3}) ON {1} = {2}", joinTable, baseTableField, joinTableField, _sqlFrom)
+                _sqlFrom = String.Format("{3} RIGHT JOIN {0} ON {1} = {2}", joinTable, baseTableField, joinTableField, _sqlFrom)
             Case JoinTypes.jtLeft
                 _sqlFrom = String.Format("{3} LEFT JOIN {0} ON {1} = {2}", joinTable, baseTableField, joinTableField, _sqlFrom)
             Case JoinTypes.jtInner
@@ -489,7 +489,7 @@ Public Class SQLBuilder
     Public Sub AddJoin(joinTable As String, onJoinClause As String, Optional joinType As JoinTypes = JoinTypes.jtLeft)
         Select Case joinType
             Case JoinTypes.jtRight
-                _sqlFrom = String.Format("{0} RIGHT JOIN ({2}) ON {1}", joinTable, onJoinClause, _sqlFrom)
+                _sqlFrom = String.Format("{2} RIGHT JOIN {0} ON {1}", joinTable, onJoinClause, _sqlFrom)
             Case JoinTypes.jtLeft
                 _sqlFrom = String.Format("{2} LEFT JOIN {0} ON {1}", joinTable, onJoinClause, _sqlFrom)
             Case JoinTypes.jtInner
@@ -520,9 +520,9 @@ Public Class SQLBuilder
 
         Dim NewValue As String
         If value.Hour = 0 And value.Minute = 0 And value.Second = 0 Then
-            NewValue = String.Format("'{0:dd/MM/yyyy}'", value)
+            NewValue = String.Format(System.Globalization.CultureInfo.InvariantCulture, "'{0:yyyyMMdd}'", value)
         Else
-            NewValue = String.Format("'{0:dd/MM/yyyy HH:mm:ss}'", value)
+            NewValue = String.Format(System.Globalization.CultureInfo.InvariantCulture, "'{0:yyyy-MM-dd'T'HH:mm:ss}'", value)
         End If
         _AddField(fieldName, "", NewValue)
 
@@ -588,7 +588,7 @@ Public Class SQLBuilder
                 Case TypeOf value Is Boolean
                     AddFieldValue(fieldName, DirectCast(value, Boolean))
                 Case Else
-                    _AddField(fieldName, "", value.ToString)
+                    _AddField(fieldName, "", Convert.ToString(value, System.Globalization.CultureInfo.InvariantCulture))
             End Select
         End If
     End Sub
