@@ -125,7 +125,7 @@ Public Class SQLDataBase
     End Function
 
     Public Sub CreateDB(ByVal db As String, ByVal filePath As String)
-        CreateDB(_server, filePath, db, _username, _password)
+        CreateDB(_server, filePath, db, If(_username, ""), _password)
     End Sub
     ''' <summary>
     ''' userName must not be Nothing; pass an empty string for a trusted connection. No Initial
@@ -165,7 +165,7 @@ Public Class SQLDataBase
 
         cmd = conn.CreateCommand
         cmd.CommandText = sql
-        cmd.BeginExecuteNonQuery()
+        cmd.ExecuteNonQuery()
 
         conn.Close()
     End Sub
@@ -526,8 +526,7 @@ Public Class SQLDataBase
     ' Retrieve records from database
     Public Function GetDataDB(ByVal sql As String, ByRef dr As SQLDataReader, Optional ByRef [error] As String = "") As Boolean
         Try
-            ' The result of OpenConnection is not checked here.
-            Me.OpenConnection()
+            If Not CBool(Me.OpenConnection([error])) Then Return False
             Using cmd As SqlCommand = _connection.CreateCommand
                 cmd.CommandType = CommandType.Text
                 cmd.CommandText = sql
@@ -572,7 +571,7 @@ Public Class SQLDataBase
     Public Function GetDataSP_DB(ByVal storedProcedure As String, ByRef sqlParameters As SQLParameterCollection, _
                                  ByVal tableName As String, ByRef ds As DataSet, Optional ByRef [error] As String = "") As Boolean
         Try
-            Me.OpenConnection()
+            If Not CBool(Me.OpenConnection([error])) Then Return False
 
             Dim sqlCmd As SqlCommand = New SqlCommand(storedProcedure, _connection)
             sqlCmd.CommandType = CommandType.StoredProcedure
@@ -609,7 +608,7 @@ Public Class SQLDataBase
     ' Execute a stored procedure
     Public Function ExecuteSP_DB(ByVal storedProcedure As String, ByRef sqlParameters As SQLParameterCollection, Optional ByRef [error] As String = "") As Boolean
         Try
-            Me.OpenConnection()
+            If Not CBool(Me.OpenConnection([error])) Then Return False
             Dim sqlCmd As SqlCommand = New SqlCommand(storedProcedure, _connection)
             sqlCmd.CommandType = CommandType.StoredProcedure
 
@@ -666,7 +665,7 @@ Public Class SQLDataBase
     ' Execute sql statement in database
     Public Function ExecuteDB(ByVal sql As String, ByRef sqlParameters As SQLParameterCollection, Optional ByRef [error] As String = "") As Boolean
         Try
-            Me.OpenConnection()
+            If Not CBool(Me.OpenConnection([error])) Then Return False
             Dim sqlCmd As SqlCommand = New SqlCommand(sql, _connection)
 
             ' Link to all aspects of a parameter as a SQL object
@@ -700,7 +699,7 @@ Public Class SQLDataBase
     ' Execute sql statement in database: insert record
     Public Function ExecuteDB(ByVal sql As String, ByRef guid As Guid, Optional ByRef [error] As String = "") As Boolean
         Try
-            Me.OpenConnection()
+            If Not CBool(Me.OpenConnection([error])) Then Return False
             Dim sqlCmd As SqlCommand = New SqlCommand(sql, _connection)
 
             ' ExecuteScalar returns the first column of the first row. No rows gives Guid.Empty;
@@ -717,7 +716,7 @@ Public Class SQLDataBase
     ' Execute sql statement in database: insert record
     Public Function ExecuteDB(ByVal sql As String, ByRef id As Long, Optional ByRef [error] As String = "") As Boolean
         Try
-            Me.OpenConnection()
+            If Not CBool(Me.OpenConnection([error])) Then Return False
             Dim sqlCmd As SqlCommand = New SqlCommand(sql, _connection)
 
             ' A decimal from SELECT SCOPE_IDENTITY() converts to Long here. No rows gives 0;
