@@ -51,6 +51,8 @@ Public Class XMLSettings
             m_lc = File.GetLastWriteTime(m_XMLFilename)
             m_initialized = True
         Catch
+            ' An existing file that cannot be loaded is kept beside it as .bak.
+            If File.Exists(XMLFilename) Then File.Copy(XMLFilename, XMLFilename & ".bak", True)
             ' A missing or unreadable file is replaced by an empty settings root, which is written
             ' back to the same path.
             m_XmlDoc.LoadXml("<?xml version=""1.0"" encoding=""UTF-8""?><settings></settings>")
