@@ -91,6 +91,11 @@ Public Class SAMLibraryTests
             Assert.Equal("Gemaal Centrum", New AssetModel(1, server).Description.Value)
             Assert.True(New AssetModel(assetXml, server).Save(err))
             Assert.Equal("Gemaal Noord", New AssetModel(1, server).Description.Value)
+            ' A new empty record loads, and an asset loaded by id saves without a change.
+            Dim created As AssetModel = Nothing
+            Assert.True(AssetModel.CreateAsset(server, created, err))
+            Assert.Equal("", created.Key)
+            Assert.False(New AssetModel(1, server).Save(err))
         End Using
     End Sub
 
@@ -138,6 +143,8 @@ Public Class SAMLibraryTests
             Assert.Equal("m", level.Unit)
             Assert.Equal("1.25", level.CurrentValue)
             level.LoadValuesSince(yesterday)
+            Assert.Equal({"1.20", "1.22"}, level.ValuesCollection.Values.Select(Function(v) v.Value).ToArray)
+            level.LoadValuesSince(yesterday.AddHours(12))
             Assert.Equal({"1.20", "1.22"}, level.ValuesCollection.Values.Select(Function(v) v.Value).ToArray)
 
             Dim flood = DirectCast(station.AlarmSensors("1"), AlarmSensorInfo)
