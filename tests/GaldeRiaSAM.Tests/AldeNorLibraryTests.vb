@@ -95,6 +95,14 @@ Public Class AldeNorLibraryTests
     End Sub
 
     <Fact>
+    Public Sub QueryDefinitionSkipsComments()
+        Dim query As New Definitions.Query.QueryDefinition
+        query.LoadFromDef("<QUERY QUERYNAME=""Storingen""><!-- velden --><FIELDS><!-- status -->" &
+            "<FIELD FIELDNAME=""FLD002"" FIELDTYPE=""0"" MASK=""""/></FIELDS></QUERY>", "nl")
+        Assert.True(query.Fields.ContainsKey("FLD002"))
+    End Sub
+
+    <Fact>
     Public Sub TableDefinitionReadsFieldsAndRelations()
         Dim table As New Definitions.Table.TableDefinition
         table.LoadFromDef("<TABLE TABLENAME=""TAB050"" NAME=""Storingen""><FIELDS>" &
