@@ -369,6 +369,7 @@ Public Class ConfigTests
         ChooseRow(screen, "ListData", secondKey)
         Assert.Equal(second, _program.OnUi(screen, Function() ProgramFixture.Find(Of UltraTextEditor)(screen, "txtDescription").Text))
         Assert.Contains(deleteQuestion, ClickForMessage(screen, "btnDelete"))
+        Assert.False(_program.OnUi(screen, Function() ProgramFixture.Find(Of UltraButton)(screen, "btnDelete").Enabled))
         Assert.Equal({first & " (gewijzigd)"}, _program.Rows(String.Format("SELECT FLD_OM FROM {0} WHERE KEYID IN ({1}, {2})", table, firstKey, secondKey)).Rows.Cast(Of DataRow).Select(Function(r) r(0).ToString))
         Assert.DoesNotContain(secondKey, ListKeys(screen, "ListData"))
         CloseGroup(group)
