@@ -111,6 +111,21 @@ Public Class DocumentMapTests
     End Sub
 
     <Fact>
+    Public Sub GeneralDocumentsOpenWithALinkWhoseDocumentIsGone()
+        Dim kept = AddDocument("Notulen.txt", "notulen", "1", "2")
+        Assert.True(_program.Data.ExecuteDB("INSERT INTO TBU013 (FLD_AD, FLU001, FLU002, FLU009) VALUES (1, 999999, '1', '2')", False))
+        Dim gone = Count("SELECT MAX(KEYID) FROM TBU013")
+        Dim main = _program.MainWindow()
+        Try
+            Dim docs = OpenDocuments(main)
+            Assert.Contains(kept.document, _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Where(Function(b) b.Tag IsNot Nothing).Select(Function(b) CInt(b.Tag)).ToList))
+        Finally
+            _program.Data.ExecuteDB("DELETE FROM TBU013 WHERE KEYID = " & gone, False)
+            If _program.OnUi(main, Function() main.windowContainer.WindowExists("Docs")) Then CloseWindow(main, "Docs")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UploadsFromTheMainWindowWithoutLinkingAndRefusesLargeFiles()
         ' The button stands in the group "Settings", which the main window shows in version 2 only.
         _program.Data.ExecuteDB("INSERT INTO UserRole ([User], [Role]) VALUES (2, 9302)", False)
