@@ -166,6 +166,8 @@ Public Class DocumentMapTests
     <Fact>
     Public Sub ObjectDocumentsTabOpensRenamesDeletesAndAdds()
         Dim photo = AddDocument("Foto.txt", "foto", "1", Nothing, 9103)
+        ' A document without a classification is left out; the tab still opens.
+        Assert.True(_program.Data.ExecuteDB("UPDATE TBU012 SET FLU006 = NULL WHERE KEYID = " & AddDocument("Los.txt", "los", "1", Nothing, 9103).document, False))
         Dim main = _program.MainWindow()
         _program.OnUi(main, Sub() main.OpenObject("9103"))
         Dim page = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("O9103"), ObjectForm))
