@@ -372,6 +372,8 @@ Public Class OfflineIViewTests
                                  ' Back to the linked sensors: the history since yesterday comes from i-View.
                                  OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
                                  SelectRow(page.ListCtrl1, "Niveau")
+                                 ' A stored value sensor (type 3) keeps its meter fields open.
+                                 Assert.True(_program.OnUi(main, Function() page.txtBeginStand.Enabled))
                                  OnUiFree(main, Sub() page.uccHistorySince.Value = Date.Today.AddDays(-1))
                                  Assert.Equal(2, _program.OnUi(main, Function() page.lvHistory.Items.Count))
                                  ' The import continues from the last one (a day ago) and stores "2:30" as 150 minutes.
