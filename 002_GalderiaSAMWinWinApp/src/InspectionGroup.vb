@@ -97,6 +97,7 @@ Public Class InspectionGroup
     Public ReadOnly Property Components() As List(Of InspectionBaseComponent)
         Get
             If Not _componentsLoaded Then loadComponents()
+            If _components Is Nothing Then Return New List(Of InspectionBaseComponent)
             Return _components
         End Get
     End Property
@@ -121,7 +122,7 @@ Public Class InspectionGroup
                 "TAB034 AS TAB034X ON TAB034X.KEYID = TBU005.FLU001 LEFT OUTER JOIN TBU011 ON (TBU011.FLU001 = TBU005.KEYID AND TBU010.FLU002 = TBU011.FLU002) LEFT OUTER JOIN " & _
                 "TBU001 ON TAB034X.FLU004 = TBU001.KEYID LEFT OUTER JOIN TBU008 ON TBU010.FLU002 = TBU008.KEYID " & _
                 "WHERE TBU005.FLU004 = {0} AND ISNULL(TAB034X.FLD009,0) = {2} AND {3} = '{1}' " & _
-                "ORDER BY TBU001.FLU003, {3}, ISNULL(TBU001.FLU001, 0) DESC, TBU001.FLU004 DESC, TBU001.FLU007"
+                "ORDER BY TBU001.FLU003, {3}, ISNULL(TBU001.FLU001, 0) DESC, TBU001.FLU004 DESC, TBU001.FLU007, TBU005.KEYID"
 
         If TypeOf Me.Parent Is InspectionPump Then
             sqlStr = String.Format(sqlStr, Inspection().Id, Replace(CStr(_id), "'", "''"), CType(Me.Parent, InspectionPump).Id, "CASE WHEN TBU001.FLU003 = '1' THEN TBU001.FLU003 ELSE ISNULL(TAB034X.FLU001, TBU001.FLU003) END")

@@ -50,10 +50,12 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
         ' machine culture is.
         CultureValue = CultureInfo.CreateSpecificCulture("nl-NL")
 
-        ' The stored coordinates are used only when both fields have text. Otherwise the map opens
-        ' at the admin POSLAT/POSLNG values, which default to "0".
-        If txtGPSX.Text.Length > 0 And txtGPSY.Text.Length > 0 Then
-            form.GotoPosition(Double.Parse(txtGPSX.Text, System.Globalization.NumberStyles.Number, CultureValue), Double.Parse(txtGPSY.Text, System.Globalization.NumberStyles.Number, CultureValue))
+        Dim gpsLat As Double
+        Dim gpsLng As Double
+        ' The stored coordinates are used only when both fields have text that parses as a number.
+        ' Otherwise the map opens at the admin POSLAT/POSLNG values, which default to "0".
+        If txtGPSX.Text.Length > 0 And txtGPSY.Text.Length > 0 AndAlso Double.TryParse(txtGPSX.Text, System.Globalization.NumberStyles.Number, CultureValue, gpsLat) AndAlso Double.TryParse(txtGPSY.Text, System.Globalization.NumberStyles.Number, CultureValue, gpsLng) Then
+            form.GotoPosition(gpsLat, gpsLng)
         Else
             form.GotoPosition(Double.Parse(GetAdminInfo("POSLAT", "0", False), System.Globalization.NumberStyles.Number, CultureValue), Double.Parse(GetAdminInfo("POSLNG", "0", False), System.Globalization.NumberStyles.Number, CultureValue))
         End If
@@ -62,6 +64,7 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
         ' attached for the dialog's whole life and detached afterwards.
         form.ShowDialog()
         RemoveHandler form.LocationSelected, AddressOf ObjectConnected
+        form.Dispose()
     End Sub
 
     Private Sub MapControl1_MapDoubleClick1() Handles MapControl1.MapDoubleClick
@@ -300,6 +303,7 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
             End If
         End If
 
+        AddRelation.Dispose()
         AddRelation = Nothing
     End Sub
 
@@ -321,9 +325,13 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
 
         If succes Then
             RecordTBU045.PutField("FLU002", txtNotesServiceDesk.Value)
-            RecordTBU045.Save("")
-            If txtNotesServiceDesk.Tag = 0 Then
-                txtNotesServiceDesk.Tag = RecordTBU045.GetField("KEYID")
+            Dim Key As String = ""
+            If RecordTBU045.Save(Key) Then
+                If txtNotesServiceDesk.Tag = 0 Then
+                    txtNotesServiceDesk.Tag = RecordTBU045.GetField("KEYID")
+                End If
+            Else
+                MsgBox(Key, MsgBoxStyle.Critical, "Fout bij opslaan")
             End If
         End If
     End Sub

@@ -111,6 +111,21 @@ Public Class DocumentMapTests
     End Sub
 
     <Fact>
+    Public Sub GeneralDocumentsOpenWithALinkWhoseDocumentIsGone()
+        Dim kept = AddDocument("Notulen.txt", "notulen", "1", "2")
+        Assert.True(_program.Data.ExecuteDB("INSERT INTO TBU013 (FLD_AD, FLU001, FLU002, FLU009) VALUES (1, 999999, '1', '2')", False))
+        Dim gone = Count("SELECT MAX(KEYID) FROM TBU013")
+        Dim main = _program.MainWindow()
+        Try
+            Dim docs = OpenDocuments(main)
+            Assert.Contains(kept.document, _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Where(Function(b) b.Tag IsNot Nothing).Select(Function(b) CInt(b.Tag)).ToList))
+        Finally
+            _program.Data.ExecuteDB("DELETE FROM TBU013 WHERE KEYID = " & gone, False)
+            If _program.OnUi(main, Function() main.windowContainer.WindowExists("Docs")) Then CloseWindow(main, "Docs")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UploadsFromTheMainWindowWithoutLinkingAndRefusesLargeFiles()
         ' The button stands in the group "Settings", which the main window shows in version 2 only.
         _program.Data.ExecuteDB("INSERT INTO UserRole ([User], [Role]) VALUES (2, 9302)", False)
@@ -151,6 +166,8 @@ Public Class DocumentMapTests
     <Fact>
     Public Sub ObjectDocumentsTabOpensRenamesDeletesAndAdds()
         Dim photo = AddDocument("Foto.txt", "foto", "1", Nothing, 9103)
+        ' A document without a classification is left out; the tab still opens.
+        Assert.True(_program.Data.ExecuteDB("UPDATE TBU012 SET FLU006 = NULL WHERE KEYID = " & AddDocument("Los.txt", "los", "1", Nothing, 9103).document, False))
         Dim main = _program.MainWindow()
         _program.OnUi(main, Sub() main.OpenObject("9103"))
         Dim page = _program.OnUi(main, Function() CType(main.windowContainer.GetWindowObject("O9103"), ObjectForm))
