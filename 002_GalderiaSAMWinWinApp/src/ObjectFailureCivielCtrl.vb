@@ -35,7 +35,7 @@ Public Class ObjectFailureCivielCtrl
     End Property
 
     Private Sub LoadGrid(Optional ByVal currentKey As Integer = 0)
-        Dim sqlAhHtAp As String
+        Dim sql As String
         Dim row As DataRow = Nothing
         Dim instruction As String
 
@@ -54,21 +54,21 @@ Public Class ObjectFailureCivielCtrl
         instruction = String.Format("SELECT TOP 1 * FROM TBU015 WHERE (FLD_AD = {2} OR FLD_AD = {1}) AND FLU001 = '{0}' ORDER BY FLD_AD DESC", IIf(_bronCode = "3", "6", "8"), SAMConfig.CurrentOrganisation.Id, SAMConfig.CurrentOrganisation.BaseId)
         If SW.GetDataDB(row, instruction, "") Then
             If Not IsDBNull(row("FLU003")) Then
-                sqlAhHtAp = CStr(row("FLU003"))
+                sql = CStr(row("FLU003"))
             Else
                 ' The filter text is passed in as an argument, so its {0} and {2} are not filled
-                ' in here. They stay in sqlAhHtAp and are replaced at the LoadList call.
-                sqlAhHtAp = String.Format("SELECT * FROM {0} WHERE {1}", row("FLU002"), "TAB050.FLD006 = {0} AND TAB050.FLD050 = '{2}'")
+                ' in here. They stay in sql and are replaced at the LoadList call.
+                sql = String.Format("SELECT * FROM {0} WHERE {1}", row("FLU002"), "TAB050.FLD006 = {0} AND TAB050.FLD050 = '{2}'")
             End If
         Else
             ' Default list query. {0} is the object key and {2} the source code. The per-unit cost
             ' column is FLD042 divided by FLD051, e.g. 300 / 4 = 75. When FLD051 is 0 it shows
             ' FLD042 undivided.
-            sqlAhHtAp = "SELECT TAB050.KEYID AS KEYID, TAB050.FLD_ID AS [Schade], TAB050.FLD_OM AS [Omschrijving], TAB049.FLD_OM AS [Maatregel], TAB050.FLD051 AS [Aantal], TAB015.FLD_OM AS [Eenheid], CASE WHEN TAB050.FLD051 = 0 THEN TAB050.FLD042 ELSE TAB050.FLD042/TAB050.FLD051 END AS [€Kosten/Ehd], TAB050.FLD042 AS [€Kostenraming], TAB050.FLD002 AS [Status], TAB050.FLD029 AS [Uitgevoerd d.d.], TAB050.FLD036 AS [€Kosten uitvoering] FROM TAB015 RIGHT JOIN (TAB049 RIGHT JOIN TAB050 ON TAB050.FLD024 = TAB049.KEYID) ON TAB050.FLD052 = TAB015.KEYID WHERE TAB050.FLD006 = {0} AND TAB050.FLD050 = '{2}' ORDER BY TAB050.FLD_ID DESC"
+            sql = "SELECT TAB050.KEYID AS KEYID, TAB050.FLD_ID AS [Schade], TAB050.FLD_OM AS [Omschrijving], TAB049.FLD_OM AS [Maatregel], TAB050.FLD051 AS [Aantal], TAB015.FLD_OM AS [Eenheid], CASE WHEN TAB050.FLD051 = 0 THEN TAB050.FLD042 ELSE TAB050.FLD042/TAB050.FLD051 END AS [€Kosten/Ehd], TAB050.FLD042 AS [€Kostenraming], TAB050.FLD002 AS [Status], TAB050.FLD029 AS [Uitgevoerd d.d.], TAB050.FLD036 AS [€Kosten uitvoering] FROM TAB015 RIGHT JOIN (TAB049 RIGHT JOIN TAB050 ON TAB050.FLD024 = TAB049.KEYID) ON TAB050.FLD052 = TAB015.KEYID WHERE TAB050.FLD006 = {0} AND TAB050.FLD050 = '{2}' ORDER BY TAB050.FLD_ID DESC"
 
         End If
         ' Placeholder 1 gets an empty string, so a stored query that uses {1} sees nothing there.
-        ListCtrl1.LoadList(String.Format(sqlAhHtAp, _objectKey, "", _bronCode), "XTAB050")
+        ListCtrl1.LoadList(String.Format(sql, _objectKey, "", _bronCode), "XTAB050")
         With ListCtrl1.UltraGrid1.DisplayLayout.Bands(0)
             ' The column names used here exist in the default query. A stored query without them
             ' skips the summaries silently.
@@ -153,7 +153,7 @@ Public Class ObjectFailureCivielCtrl
     ''' </summary>
     Private Sub LoadDocuments()
         Dim instruction As String
-        Dim UT As DataTable = Nothing
+        Dim dt As DataTable = Nothing
         Dim group As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup
         Dim container As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl = Nothing
 
@@ -178,10 +178,10 @@ Public Class ObjectFailureCivielCtrl
 
         Dim aantal As Integer = 1
         instruction = "SELECT  TBU013.KEYID, TBU012.KEYID AS DocumentId, TBU012.FLU001 As DocType, TBU013.FLD_OM AS Omschrijving, TBU012.FLU002 AS FileName  FROM TBU012 RIGHT JOIN TBU013 ON TBU012.KEYID = TBU013.FLU001 WHERE TBU013.FLU007 = {0}"
-        If SW.GetDataDB(UT, String.Format(instruction, _key), "TBU013") Then
-            If UT.Rows.Count > 0 Then
+        If SW.GetDataDB(dt, String.Format(instruction, _key), "TBU013") Then
+            If dt.Rows.Count > 0 Then
                 Dim i As Integer
-                For Each Zoekresult As Object In UT.Rows
+                For Each row As Object In dt.Rows
                     i = i + 1
                     If i = 6 Then
                         i = 1
@@ -189,7 +189,7 @@ Public Class ObjectFailureCivielCtrl
                     End If
                     Dim img As New Infragistics.Win.Misc.UltraButton
                     With img
-                        Select Case Zoekresult.Item("DocType")
+                        Select Case row.Item("DocType")
                             Case "1"
                                 .Appearance.Image = My.Resources.Image
                             Case "2"
@@ -205,12 +205,12 @@ Public Class ObjectFailureCivielCtrl
 
 
                         Dim t As New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo
-                        t.ToolTipText = CStr(IIf(Not IsDBNull(Zoekresult.Item("Omschrijving")), Zoekresult.Item("Omschrijving"), (Zoekresult.Item("FileName").ToString.GetLastToken("\")).GetFirstToken("."c)))
+                        t.ToolTipText = CStr(IIf(Not IsDBNull(row.Item("Omschrijving")), row.Item("Omschrijving"), (row.Item("FileName").ToString.GetLastToken("\")).GetFirstToken("."c)))
 
                         UltraToolTipManager1.SetUltraToolTip(img, t)
-                        .Text = CStr(IIf(Not IsDBNull(Zoekresult.Item("Omschrijving")), Zoekresult.Item("Omschrijving"), (Zoekresult.Item("FileName").ToString.GetLastToken("\")).GetFirstToken("."c)))
+                        .Text = CStr(IIf(Not IsDBNull(row.Item("Omschrijving")), row.Item("Omschrijving"), (row.Item("FileName").ToString.GetLastToken("\")).GetFirstToken("."c)))
                         ' The button Tag holds the document id that ButtonDocument_Click opens.
-                        .Tag = Zoekresult.Item("DocumentId").ToString
+                        .Tag = row.Item("DocumentId").ToString
                         .Location = New System.Drawing.Point(0 + ((i - 1) * 160), (((aantal - 1) * 33) + 2))
                         .Anchor = AnchorStyles.Top Or AnchorStyles.Left
                         .Size = New System.Drawing.Size(150, 25)
@@ -221,9 +221,9 @@ Public Class ObjectFailureCivielCtrl
                         .Visible = True
                         ' The menu item Tag holds the link row key, not the document id.
                         ' documentDelete relies on this.
-                        If Zoekresult.Item("KEYID") > 0 Then
+                        If row.Item("KEYID") > 0 Then
                             img.ContextMenu = New ContextMenu
-                            img.ContextMenu.MenuItems.Add("Verwijderen", AddressOf Me.documentDelete).Tag = Zoekresult.Item("KEYID")
+                            img.ContextMenu.MenuItems.Add("Verwijderen", AddressOf Me.documentDelete).Tag = row.Item("KEYID")
                         End If
                     End With
 
@@ -329,7 +329,7 @@ Public Class ObjectFailureCivielCtrl
     ''' record.
     ''' </summary>
     Public Sub LoadData(ByVal objectKey As String, Optional ByVal failureId As Integer = 0)
-        Dim UT As DataTable = Nothing
+        Dim dt As DataTable = Nothing
         ' CLng throws when objectKey is not numeric.
         _objectKey = CLng(objectKey)
 
@@ -356,37 +356,37 @@ Public Class ObjectFailureCivielCtrl
 
         ClearDocuments()
 
-        If SW.GetDataDB(UT, "SELECT FLD_OM FROM TAB031 WHERE NOT FLD_OM IS NULL", "TAB031") Then
-            txtBy.DataSource = UT
+        If SW.GetDataDB(dt, "SELECT FLD_OM FROM TAB031 WHERE NOT FLD_OM IS NULL", "TAB031") Then
+            txtBy.DataSource = dt
             txtBy.ValueMember = "FLD_OM"
             txtBy.DisplayMember = "FLD_OM"
 
         End If
-        UT = Nothing
-        If SW.GetDataDB(UT, String.Format("SELECT KEYID, FLD_OM FROM TAB049"), "TAB049") Then
-            cmbWerksoort.DataSource = UT
+        dt = Nothing
+        If SW.GetDataDB(dt, String.Format("SELECT KEYID, FLD_OM FROM TAB049"), "TAB049") Then
+            cmbWerksoort.DataSource = dt
             cmbWerksoort.ValueMember = "KEYID"
             cmbWerksoort.DisplayMember = "FLD_OM"
 
         End If
 
-        UT = Nothing
-        If SW.GetDataDB(UT, String.Format("SELECT KEYID, FLD_OM FROM TAB015 ORDER BY FLD_ID DESC"), "TAB015") Then
-            cmbEenheid.DataSource = UT
+        dt = Nothing
+        If SW.GetDataDB(dt, String.Format("SELECT KEYID, FLD_OM FROM TAB015 ORDER BY FLD_ID DESC"), "TAB015") Then
+            cmbEenheid.DataSource = dt
             cmbEenheid.ValueMember = "KEYID"
             cmbEenheid.DisplayMember = "FLD_OM"
 
         End If
 
-        UT = Nothing
+        dt = Nothing
         LoadGrid(failureId)
 
         ' The description category is "1" for source code "3" and "3" otherwise. AddDescription
         ' uses the same mapping.
-        If SW.GetDataDB(UT, String.Format("SELECT FLD_OM FROM TBU017 WHERE FLU001 = '{0}' AND NOT FLD_OM IS NULL", IIf(_bronCode = "3", "1", "3")), "TBU017") Then
+        If SW.GetDataDB(dt, String.Format("SELECT FLD_OM FROM TBU017 WHERE FLU001 = '{0}' AND NOT FLD_OM IS NULL", IIf(_bronCode = "3", "1", "3")), "TBU017") Then
             txtDescription.ValueMember = "FLD_OM"
             txtDescription.DisplayMember = "FLD_OM"
-            txtDescription.DataSource = UT
+            txtDescription.DataSource = dt
         End If
 
         btnNew.Visible = Main.HasWinAuthorizationFromCache(4, "FRA050")
@@ -522,15 +522,15 @@ Public Class ObjectFailureCivielCtrl
     End Sub
 
     Private Sub AddSubRecord(sender As Object, e As EventArgs) Handles cmdAddPersonel.Click
-        Dim UT As DataTable = Nothing
+        Dim dt As DataTable = Nothing
 
         Dim frm As New ShowSubRecord
         frm.Caption = "Monteur toevoegen"
         frm.TableName = "TAB031"
         If frm.ShowDialog = System.Windows.Forms.DialogResult.OK Then
 
-            If SW.GetDataDB(UT, "SELECT FLD_OM FROM TAB031 WHERE NOT FLD_OM IS NULL", "TAB031") Then
-                txtBy.DataSource = UT
+            If SW.GetDataDB(dt, "SELECT FLD_OM FROM TAB031 WHERE NOT FLD_OM IS NULL", "TAB031") Then
+                txtBy.DataSource = dt
                 txtBy.ValueMember = "FLD_OM"
                 txtBy.DisplayMember = "FLD_OM"
 
@@ -541,7 +541,7 @@ Public Class ObjectFailureCivielCtrl
     Private Sub AddDescription(sender As Object, e As EventArgs) Handles cmdAddDesc.Click
         Dim str As String = ""
         Dim row As DataRow = Nothing
-        Dim UT As DataTable = Nothing
+        Dim dt As DataTable = Nothing
         Dim record As SWRecord
         ' Quotes are doubled before the duplicate check. An existing description with the same
         ' category stops the add.
@@ -560,8 +560,8 @@ Public Class ObjectFailureCivielCtrl
                 record.PutField("FLU001", IIf(_bronCode = "3", "1", "3"))
                 record.PutField("FLD_OM", txtDescription.Value)
                 If record.Save(str) Then
-                    If SW.GetDataDB(UT, String.Format("SELECT FLD_OM FROM TBU017 WHERE FLU001 = '{0}' AND NOT FLD_OM IS NULL", IIf(_bronCode = "3", "1", "3")), "TBU017") Then
-                        txtDescription.DataSource = UT
+                    If SW.GetDataDB(dt, String.Format("SELECT FLD_OM FROM TBU017 WHERE FLU001 = '{0}' AND NOT FLD_OM IS NULL", IIf(_bronCode = "3", "1", "3")), "TBU017") Then
+                        txtDescription.DataSource = dt
                     End If
                 Else
                     MsgBox(str, MsgBoxStyle.Critical, "Fout bij opslaan")
