@@ -57,27 +57,27 @@ Public Class ObjectFailureCtrl
 
     Private Sub LoadGrid(Optional ByVal currentKey As Integer = 0)
         Dim sql As String
-        Dim dSet As DataRow = Nothing
+        Dim row As DataRow = Nothing
 
         ' Reading the record's FLD050 through the Broncode property also switches captions and
         ' pump visibility to match the record.
         If currentKey > 0 Then
-            If Main.SW.GetDataDB(dSet, String.Format("SELECT FLD050 FROM TAB050 WHERE KEYID = {0}", currentKey), "TAB050") Then
-                Broncode = dSet("FLD050").ToString
+            If Main.SW.GetDataDB(row, String.Format("SELECT FLD050 FROM TAB050 WHERE KEYID = {0}", currentKey), "TAB050") Then
+                Broncode = row("FLD050").ToString
             End If
         End If
 
         ' Picks the list definition in TBU015 for this organisation or its base organisation.
         ' ORDER BY FLD_AD DESC makes the higher FLD_AD win when both exist. Format arguments: {0}
         ' is "6" when Broncode is "3", else "8"; {1} is the organisation Id; {2} is its BaseId.
-        If Main.SW.GetDataDB(dSet, String.Format("SELECT TOP 1 * FROM TBU015 WHERE (FLD_AD = {2} OR FLD_AD = {1}) AND FLU007 in ('1', '3') AND FLU001 = '{0}' ORDER BY FLD_AD DESC", IIf(_bronCode = "3", "6", "8"), Main.SAMConfig.CurrentOrganisation.Id, Main.SAMConfig.CurrentOrganisation.BaseId)) Then
-            If Not IsDBNull(dSet("FLU003")) Then
-                sql = dSet("FLU003")
+        If Main.SW.GetDataDB(row, String.Format("SELECT TOP 1 * FROM TBU015 WHERE (FLD_AD = {2} OR FLD_AD = {1}) AND FLU007 in ('1', '3') AND FLU001 = '{0}' ORDER BY FLD_AD DESC", IIf(_bronCode = "3", "6", "8"), Main.SAMConfig.CurrentOrganisation.Id, Main.SAMConfig.CurrentOrganisation.BaseId)) Then
+            If Not IsDBNull(row("FLU003")) Then
+                sql = row("FLU003")
             Else
                 ' The where clause goes in as an argument, so its {0}, {1} and {2} stay literal
                 ' here and are filled in at LoadList. A custom query in FLU003 must use the same
                 ' three placeholders and no other braces, or the later String.Format throws.
-                sql = String.Format("SELECT * FROM {0} WHERE {1}", dSet("FLU002"), "TAB050.FLD006 = {0} AND TAB050.FLD050 = '{2}' {1}")
+                sql = String.Format("SELECT * FROM {0} WHERE {1}", row("FLU002"), "TAB050.FLD006 = {0} AND TAB050.FLD050 = '{2}' {1}")
             End If
         Else
             sql = "SELECT TAB050.KEYID AS KEYID, TAB050.FLD_ID as Storing, TAB050.FLD_OM as Omschrijving, TAB050.FLD029 AS Datum, TAB017.FLD_OM AS Pomp, TAB050.FLD003 AS Monteur, TBU043.FLD_OM AS Status " &
@@ -178,15 +178,15 @@ Public Class ObjectFailureCtrl
 
     Private Sub LoadDocuments()
         Dim sql As String
-        Dim dSet As DataTable = Nothing
-        Dim exec As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup
-        Dim cree As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl = Nothing
+        Dim dt As DataTable = Nothing
+        Dim group As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup
+        Dim container As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl = Nothing
         Dim button As Infragistics.Win.Misc.UltraButton
         Dim tooltip As Infragistics.Win.UltraWinToolTip.UltraToolTipInfo
-        exec = UltraExplorerBar1.Groups(3)
-        With exec
-            cree = .Container
-            cree.Size = New Size(699, 82)
+        group = UltraExplorerBar1.Groups(3)
+        With group
+            container = .Container
+            container.Size = New Size(699, 82)
             .Settings.ContainerHeight = 82
             .Text = "Documenten"
             .Visible = False
@@ -198,7 +198,7 @@ Public Class ObjectFailureCtrl
 
         ' Collection indices start at 1. Removing from the end keeps the remaining indices valid.
         For i = _buttons.Count To 1 Step -1
-            cree.Controls.Remove(_buttons(i))
+            container.Controls.Remove(_buttons(i))
             RemoveHandler DirectCast(_buttons(i), Infragistics.Win.Misc.UltraButton).Click, AddressOf ButtonDocument_Click
         Next
         _buttons.Clear()
@@ -206,8 +206,8 @@ Public Class ObjectFailureCtrl
         sql = "SELECT  TBU013.KEYID, TBU012.KEYID AS DocumentId, TBU012.FLU001 As DocType, ISNULL(TBU013.FLD_OM, TBU012.FLD_OM) AS Omschrijving, TBU012.FLU002 AS FileName " &
                 " FROM TBU012 RIGHT JOIN TBU013 ON TBU012.KEYID = TBU013.FLU001 WHERE TBU013.FLU007 = {0}"
 
-        If Main.SW.GetDataDB(dSet, String.Format(sql, _key), "TBU013") AndAlso dSet.Rows.Count > 0 Then
-            For Each row As DataRow In dSet.Rows
+        If Main.SW.GetDataDB(dt, String.Format(sql, _key), "TBU013") AndAlso dt.Rows.Count > 0 Then
+            For Each row As DataRow In dt.Rows
                 ' Five buttons per row. The sixth document wraps to column 1 of row 2.
                 iCol += 1
                 If iCol = 6 Then
@@ -240,7 +240,7 @@ Public Class ObjectFailureCtrl
                     .Location = p
                     .Anchor = AnchorStyles.Left Or AnchorStyles.Top
                     .Size = New Size(150, 25)
-                    cree.Controls.Add(button)
+                    container.Controls.Add(button)
                     AddHandler button.Click, AddressOf ButtonDocument_Click
                     .Visible = True
                     ' Only rows with a TBU013 link get a delete menu. The menu item Tag carries
@@ -253,8 +253,8 @@ Public Class ObjectFailureCtrl
                     End If
                 End With
                 ' Grows the container to fit the last row. Two rows give (2 - 1) * 33 + 28 = 61.
-                cree.Size = New Size(cree.Size.Width, ((iRow - 1) * 33) + 28)
-                exec.Visible = True
+                container.Size = New Size(container.Size.Width, ((iRow - 1) * 33) + 28)
+                group.Visible = True
                 _buttons.Add(button)
             Next
         End If
@@ -263,10 +263,10 @@ Public Class ObjectFailureCtrl
 
     Private Sub ClearDocuments()
 
-        Dim cree As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
+        Dim container As Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl
         With UltraExplorerBar1.Groups(3)
-            cree = .Container
-            cree.Size = New Size(699, 82)
+            container = .Container
+            container.Size = New Size(699, 82)
             .Settings.ContainerHeight = 82
             .Text = "Documenten"
             .Visible = False
@@ -274,7 +274,7 @@ Public Class ObjectFailureCtrl
 
 
         For i As Integer = _buttons.Count To 1 Step -1
-            cree.Controls.Remove(_buttons(i))
+            container.Controls.Remove(_buttons(i))
             RemoveHandler DirectCast(_buttons(i), Infragistics.Win.Misc.UltraButton).Click, AddressOf ButtonDocument_Click
         Next
         _buttons.Clear()
