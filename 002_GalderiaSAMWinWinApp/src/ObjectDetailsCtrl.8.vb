@@ -389,7 +389,7 @@ Partial Public Class ObjectDetailsCtrl
         'Only load data if connection has been created
         If Main.IsPreloading Then Exit Sub
 
-        Dim dtocht As DataTable = Nothing
+        Dim dt As DataTable = Nothing
         Dim dsDetailPanel As DataSet = Nothing
         Dim l1 As New ArrayList
         Dim l2 As New ArrayList
@@ -417,51 +417,51 @@ Partial Public Class ObjectDetailsCtrl
 
         If SW.GetDataDB(dsDetailPanel, l1.ToArray(GetType(String)), l2.ToArray(GetType(String))) Then
 
-            dtocht = dsDetailPanel.Tables("TAB035")
-            dtocht.TableName = "TAB035"
+            dt = dsDetailPanel.Tables("TAB035")
+            dt.TableName = "TAB035"
             ' Each table is taken out of the dataset before it is bound, so it no longer belongs
             ' to dsDetailPanel.
             dsDetailPanel.Tables.Remove("TAB035")
-            cmbObjectType.DataSource = dtocht
+            cmbObjectType.DataSource = dt
             cmbObjectType.ValueMember = "KEYID"
             cmbObjectType.DisplayMember = "FLD_OM"
-            dtocht = Nothing
+            dt = Nothing
 
-            dtocht = dsDetailPanel.Tables("TAB002")
-            dtocht.TableName = "TAB002"
+            dt = dsDetailPanel.Tables("TAB002")
+            dt.TableName = "TAB002"
             dsDetailPanel.Tables.Remove("TAB002")
-            cmbObjectSoort.DataSource = dtocht
+            cmbObjectSoort.DataSource = dt
             cmbObjectSoort.ValueMember = "KEYID"
             cmbObjectSoort.DisplayMember = "FLD_OM"
-            dtocht = Nothing
+            dt = Nothing
 
-            dtocht = dsDetailPanel.Tables("TAB023")
-            dtocht.TableName = "TAB023"
+            dt = dsDetailPanel.Tables("TAB023")
+            dt.TableName = "TAB023"
             dsDetailPanel.Tables.Remove("TAB023")
             ' The add button carries the table name of its list.
             btnAddGemeente.Tag = "TAB023"
-            cmbGemeente.DataSource = dtocht
+            cmbGemeente.DataSource = dt
             cmbGemeente.ValueMember = "KEYID"
             cmbGemeente.DisplayMember = "FLD_OM"
-            dtocht = Nothing
+            dt = Nothing
 
-            dtocht = dsDetailPanel.Tables("TAB009")
-            dtocht.TableName = "TAB009"
+            dt = dsDetailPanel.Tables("TAB009")
+            dt.TableName = "TAB009"
             dsDetailPanel.Tables.Remove("TAB009")
-            cmbWijk.DataSource = dtocht
+            cmbWijk.DataSource = dt
             cmbWijk.ValueMember = "KEYID"
             cmbWijk.DisplayMember = "FLD_OM"
             btnAddWijk.Tag = "TAB009"
-            dtocht = Nothing
+            dt = Nothing
 
-            dtocht = dsDetailPanel.Tables("TAB008")
-            dtocht.TableName = "TAB008"
+            dt = dsDetailPanel.Tables("TAB008")
+            dt.TableName = "TAB008"
             dsDetailPanel.Tables.Remove("TAB008")
-            cmbStraat.DataSource = dtocht
+            cmbStraat.DataSource = dt
             cmbStraat.ValueMember = "KEYID"
             cmbStraat.DisplayMember = "FLD_OM"
             btnAddStraat.Tag = "TAB008"
-            dtocht = Nothing
+            dt = Nothing
 
 
         End If
