@@ -1079,10 +1079,10 @@ Public Class ListOHPCtrl
                         ' The indexation percentage defaults to 5 and is replaced by the first
                         ' non-null TBU016 'INDEXATIE' value. A value that does not convert to
                         ' Integer throws, and the Catch below ends the export with a message.
-                        Dim culture As Integer = 5
-                        Dim dbtl As System.Data.DataRow
-                        If SW.GetDataDB(dbtl, "SELECT TOP 1 FLD_OM FROM TBU016 WHERE NOT FLD_OM IS NULL AND FLD_ID = 'INDEXATIE'", "TBU016", "") Then
-                            culture = CType(dbtl(0), Integer)
+                        Dim indexation As Integer = 5
+                        Dim row As System.Data.DataRow
+                        If SW.GetDataDB(row, "SELECT TOP 1 FLD_OM FROM TBU016 WHERE NOT FLD_OM IS NULL AND FLD_ID = 'INDEXATIE'", "TBU016", "") Then
+                            indexation = CType(row(0), Integer)
                         End If
 
                         While wsFile.Rows(4).Cells(i).Value <> ""
@@ -1097,7 +1097,7 @@ Public Class ListOHPCtrl
                                 ' the same row by (100 + indexation) / 100, because 1-based C{i}
                                 ' is 0-based column i - 1. With Kosten 1000 and the default 5, the
                                 ' years become 1000, 1050, 1102.5 and so on.
-                                formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=R{0}C{1} * {2}/ 100", cellRow + 1, i, 100 + culture), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
+                                formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=R{0}C{1} * {2}/ 100", cellRow + 1, i, 100 + indexation), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
                             End If
                             formula.ApplyTo(wsFile.Rows(cellRow).Cells(i))
 
