@@ -223,14 +223,14 @@ Public Module StringExtensions
         ' Mid is 1-based. Only characters in the a-to-z range mark the text as not upper. Digits,
         ' punctuation and an empty string leave the result True.
         Dim i As Integer
-        Dim valore As Boolean
+        Dim hasLower As Boolean
         For i = 1 To Len(Value)
             Select Case Mid(Value, i, 1)
                 Case "a" To "z"
-                    valore = True
+                    hasLower = True
             End Select
         Next i
-        Return Not (valore)
+        Return Not (hasLower)
     End Function
 
     ''' <summary>
