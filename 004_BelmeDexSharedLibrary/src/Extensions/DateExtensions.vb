@@ -72,10 +72,10 @@ Namespace Extensions
     ''' <param name="dtPassed">A <see cref="DateTime" /> returned with a time component of 23:59:59 of the last day of the quarter</param>
     <Extension()>
     Public Function QuarterEnd(ByVal dtPassed As DateTime) As DateTime
-      Dim wkStart As DateTime = QuarterStart(dtPassed)
+      Dim startOfQuarter As DateTime = QuarterStart(dtPassed)
       ' Three months on from the 1st is always the next quarter's 1st, so month length never
       ' matters. Q4 of year 9999 throws.
-      Return wkStart.AddMonths(3).AddSeconds(-1)
+      Return startOfQuarter.AddMonths(3).AddSeconds(-1)
     End Function
 
     <Extension()>
