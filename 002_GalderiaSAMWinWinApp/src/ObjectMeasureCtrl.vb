@@ -589,7 +589,7 @@ Public Class ObjectMeasureCtrl
         UltraChart1.DataBind()
     End Sub
 
-    Private Sub cmbChart5ype_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbChartType.ValueChanged
+    Private Sub cmbChartType_ValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmbChartType.ValueChanged
         ' The chart is refreshed only when a period is chosen and a meter has been loaded.
         If cmbChartType.Value.ToString.IsNumeric And _key > 0 Then
             refreshMeasurements(cmbChartType.Value, nmeChartQuantity.Value, dtpChartDate.Value)
