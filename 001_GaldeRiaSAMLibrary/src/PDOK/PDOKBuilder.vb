@@ -519,7 +519,7 @@ Namespace PDOK
                 dL = (yRDD - Y0) * (10 ^ -5)
 
                 Dim dF_tot, dL_tot As Double
-                Dim dBig, dElk As Double
+                Dim phi, lambda As Double
 
                 'Bereken lengte- en breedtegraad in decimale graden
                 dF_tot = (K01 * dL) + (K20 * (dF ^ 2)) + (K02 * (dL ^ 2)) + (K21 * (dF ^ 2) * dL) + (K03 * (dL ^ 3))
@@ -527,20 +527,20 @@ Namespace PDOK
                 dF_tot = dF_tot + (K23 * (dF ^ 2) * (dL ^ 3)) + (K42 * (dF ^ 4) * (dL ^ 2)) + (K24 * (dF ^ 2) * (dL ^ 4))
                 ' The series yields arcseconds. For 10 km north, dL = 0.1 and dF_tot is about
                 ' 323.6, which is about 0.0899 degrees.
-                dBig = f0 + (dF_tot / 3600)
+                phi = f0 + (dF_tot / 3600)
 
                 dL_tot = (L10 * dF) + (L11 * dF * dL) + (L30 * (dF ^ 3)) + (L12 * dF * (dL ^ 2)) + (L31 * (dF ^ 3) * dL)
                 dL_tot = dL_tot + (L13 * dF * (dL ^ 3)) + (L50 * (dF ^ 5)) + (L32 * (dF ^ 3) * (dL ^ 2)) + (L14 * dF * (dL ^ 4))
                 dL_tot = dL_tot + (L51 * (dF ^ 5) * dL) + (L33 * (dF ^ 3) * (dL ^ 3)) + (L15 * dF * (dL ^ 5))
                 ' The next two lines add offsets of the order of 1e-5 degrees to the Bessel
                 ' latitude and longitude. At the origin these are about -0.00099 and -0.00044.
-                dElk = l0 + (dL_tot / 3600)
+                lambda = l0 + (dL_tot / 3600)
 
                 'Gebruik Bessel
                 'Bepaal fWgs
-                fWgs = dBig + (((-96.862 - ((dBig - 52) * 11.714) - ((dElk - 5) * 0.125)) * (10 ^ -5)))
+                fWgs = phi + (((-96.862 - ((phi - 52) * 11.714) - ((lambda - 5) * 0.125)) * (10 ^ -5)))
                 'Bepaal LWgs
-                lWgs = dElk + ((((dBig - 52) * 0.329) + (-37.902) - ((dElk - 5) * 14.667)) * (10 ^ -5))
+                lWgs = lambda + ((((phi - 52) * 0.329) + (-37.902) - ((lambda - 5) * 14.667)) * (10 ^ -5))
 
                 Return True
             End If
