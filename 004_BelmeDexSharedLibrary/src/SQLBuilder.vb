@@ -306,7 +306,7 @@ Public Class SQLBuilder
         End If
     End Function
 
-    Private Function ConverRW(ByVal statement As String) As String 'Set fields that have reserved words in quotes ([])
+    Private Function QuoteReservedWord(ByVal statement As String) As String 'Set fields that have reserved words in quotes ([])
     Select Case statement.ToUpper
             Case "TABLE", _
             "MODULE", _
@@ -329,9 +329,9 @@ Public Class SQLBuilder
             "SELECT", _
             "KEY", _
             "VALUES"
-                ConverRW = "[" & statement & "]"
+                QuoteReservedWord = "[" & statement & "]"
             Case Else
-                ConverRW = statement
+                QuoteReservedWord = statement
         End Select
     End Function
 
@@ -346,7 +346,7 @@ Public Class SQLBuilder
         End Get
         Set(ByVal value As String)
 
-            value = ConverRW(value)
+            value = QuoteReservedWord(value)
 
             _idIsGUID = False
             Select Case _type
@@ -450,7 +450,7 @@ Public Class SQLBuilder
 
             Else
 
-                fieldName = ConverRW(fieldName)
+                fieldName = QuoteReservedWord(fieldName)
 
                 oField = fieldName & " " & order
 
@@ -597,7 +597,7 @@ Public Class SQLBuilder
 
         Dim p As Integer
 
-        fieldName = ConverRW(fieldName)
+        fieldName = QuoteReservedWord(fieldName)
         If Not ScanFields(fieldName) Then
 
             Select Case _type
@@ -683,7 +683,7 @@ Public Class SQLBuilder
         Dim fld As String, t As Tokens
         Dim pi As Long
 
-        fieldName = ConverRW(fieldName).ToUpper
+        fieldName = QuoteReservedWord(fieldName).ToUpper
         If fieldName.Length = 0 Then
             Return False
         End If
