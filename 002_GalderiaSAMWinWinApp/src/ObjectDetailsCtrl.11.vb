@@ -244,7 +244,7 @@ Partial Public Class ObjectDetailsCtrl 'Partial deel voor het maken maps/streetv
         Dim Key As String = ""
 
         If MsgBox(String.Format("Weet u zeker dat u deze voorziening wilt verwijderen?"), vbCritical Or vbQuestion Or vbYesNo, Nothing) = vbYes Then
-            Dim werker As New WaitCursor(Me)
+            Dim waiter As New WaitCursor(Me)
             Dim RecordTAB033 As SWRecord = SW.GetRecord("TAB033")
             If RecordTAB033.Load(_key) Then
                 ' Delete is a status change: FLU060 is set to "2" and the row is saved, not
