@@ -434,10 +434,10 @@ Partial Public Class ObjectDetailsCtrl
                                 btnComponent.Text = CType(pump.Item("FLD_OM"), String)
                                 btnComponent.Tag = pump.Item("KEYID")
 
-                                Dim ti7 As New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo
-                                ti7.ToolTipText = String.Format("BRL Benaming: {0}", pump.Item("FLD016"))
+                                Dim toolTipInfo As New Infragistics.Win.UltraWinToolTip.UltraToolTipInfo
+                                toolTipInfo.ToolTipText = String.Format("BRL Benaming: {0}", pump.Item("FLD016"))
 
-                                Me.UltraToolTipManager1.SetUltraToolTip(btnComponent, ti7)
+                                Me.UltraToolTipManager1.SetUltraToolTip(btnComponent, toolTipInfo)
 
                                 ' Rows are ordered by FLD_OM, so the first pump in that order
                                 ' becomes the default starting point. A KEYID of 0 would count as
