@@ -335,7 +335,7 @@ Public Class FormMain
                     ' captioned with the header. In city mode the popup stays empty. The ToolClick
                     ' handler reads the Tag as the FLD006 key for the map.
                     UltraToolbarsManager1.Tools.Add(New Infragistics.Win.UltraWinToolbars.ButtonTool("OOM_" & dr("KEYID").ToString))
-                    With UltraToolbarsManager1.Tools(CStr("OOM_" & dr("KEYID").ToString))
+                    With UltraToolbarsManager1.Tools("OOM_" & dr("KEYID").ToString)
                         .SharedProps.Caption = String.Format("{0}", dr("HEADER").ToString)
                         .Tag = dr("KEYID")
                     End With

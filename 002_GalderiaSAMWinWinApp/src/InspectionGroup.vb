@@ -164,7 +164,7 @@ Public Class InspectionGroup
                                 ' Set component data
                                 opComp.ObjectDetailId = CType(row("TAB034_KEYID"), Integer)
                                 opComp.ComponentId = CType(row("TBU001_KEYID"), Integer)
-                                opComp.LabelText = CType(row("OHPText").ToString, String) & CType(IIf(row("ComponentExt").ToString.Length > 0, " " & row("ComponentExt").ToString, ""), String)
+                                opComp.LabelText = row("OHPText").ToString & CType(IIf(row("ComponentExt").ToString.Length > 0, " " & row("ComponentExt").ToString, ""), String)
                                 opComp.ToolTipText = CType(row("Tooltip"), String)
 
                                 ' Create options list and fill with options
@@ -187,7 +187,7 @@ Public Class InspectionGroup
 
                                 ' Set Component Data
                                 component.ComponentId = CType(row("TBU001_KEYID"), Integer)
-                                component.LabelText = CType(row("InspectionText").ToString, String) & CType(IIf(row("ComponentExt").ToString.Length > 0, " " & row("ComponentExt").ToString, ""), String)
+                                component.LabelText = row("InspectionText").ToString & CType(IIf(row("ComponentExt").ToString.Length > 0, " " & row("ComponentExt").ToString, ""), String)
                                 component.ToolTipText = CType(row("Tooltip"), String)
 
                                 ' Create options list and fill with options

@@ -491,13 +491,13 @@ Partial Public Class ObjectDetailsCtrl
 
             ' Component titles switch between two controls: the editor is shown only in edit mode,
             ' and the label only in read mode.
-            If TypeOf (CType(c, Control).tag) Is ComponentTitleFieldTag Then
+            If TypeOf (c.tag) Is ComponentTitleFieldTag Then
                 CType(c, Object).readonly = Not editMode
                 CType(c, Object).visible = editMode
-                CType(CType(c, Control).Tag, ComponentTitleFieldTag).TitleLabel.visible = Not editMode
-            ElseIf TypeOf (CType(c, Control).tag) Is OHPEditorTag Then
+                CType(c.Tag, ComponentTitleFieldTag).TitleLabel.visible = Not editMode
+            ElseIf TypeOf (c.tag) Is OHPEditorTag Then
                 ' An editor whose OHPEditorTag is marked ReadOnly stays read-only in both modes.
-                If Not CType(CType(c, Control).Tag, OHPEditorTag).ReadOnly Then
+                If Not CType(c.Tag, OHPEditorTag).ReadOnly Then
                     'Not really readonly
                     CType(c, Object).readonly = Not editMode
                 End If
@@ -505,7 +505,7 @@ Partial Public Class ObjectDetailsCtrl
                 CType(c, Object).readonly = Not editMode
             End If
 
-            If TypeOf (CType(c, Control)) Is UltraCombo Then
+            If TypeOf c Is UltraCombo Then
                 Try
                     CType(c, UltraCombo).DropDownButtonDisplayStyle = _
                         If(editMode, _
@@ -515,7 +515,7 @@ Partial Public Class ObjectDetailsCtrl
 
                 End Try
             End If
-            If TypeOf (CType(c, Control)) Is Infragistics.Win.UltraWinEditors.UltraComboEditor Then
+            If TypeOf c Is Infragistics.Win.UltraWinEditors.UltraComboEditor Then
                 Try
                     CType(c, Infragistics.Win.UltraWinEditors.UltraComboEditor).DropDownButtonDisplayStyle = _
                         If(editMode, _

@@ -162,7 +162,7 @@ Public Class ObjectFailureCivielCtrl
             .Size = New System.Drawing.Size(699, 82)
             group.Settings.ContainerHeight = 82
             group.Text = "Documenten"
-            container = CType(group.Container, Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarContainerControl)
+            container = group.Container
         End With
         ' The group stays hidden unless at least one document row is found.
         group.Visible = False
