@@ -14,7 +14,6 @@ Public Class MyLabelRenderer
     Public Function ToString(ByVal context As System.Collections.Hashtable) As String Implements Infragistics.UltraChart.Resources.IRenderLabel.ToString
         ' Shows the point's offset from the baseline to three decimals, e.g. 12.3456 with
         ' baseline 10 gives "2.346".
-        Dim value As String = String.Format("{0:0.000}", context("DATA_VALUE") - baseLineValue)
-        Return value
+        Return String.Format("{0:0.000}", context("DATA_VALUE") - baseLineValue)
     End Function
 End Class

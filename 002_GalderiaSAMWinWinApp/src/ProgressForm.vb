@@ -22,8 +22,7 @@ Public Class ProgressForm
 
     Public Property Value() As Integer
         Get
-            Dim currentValue As Integer = formProgress.Value
-            Return currentValue
+            Return formProgress.Value
         End Get
 
         Set(ByVal value As Integer)

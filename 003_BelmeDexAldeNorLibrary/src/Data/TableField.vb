@@ -43,15 +43,13 @@ Public Class TableField
                     If Me._value Is DBNull.Value Or Me._value Is Nothing Then
                         Return Nothing
                     Else
-                        Dim ret As Integer = CInt(Me._value)
-                        Return ret
+                        Return CInt(Me._value)
                     End If
                 Case FieldTypeEnum.Numeric, FieldTypeEnum.Valuta
                     If Me._value Is DBNull.Value Then
                         Return Nothing
                     End If
-                    Dim ret As Decimal = CDec(Me._value)
-                    Return ret
+                    Return CDec(Me._value)
                 Case FieldTypeEnum.List
                     If TypeOf Me._value Is Integer Or TypeOf Me._value Is Long Then
                         Return BaseListItem.ConvertId(CInt(Me._value))

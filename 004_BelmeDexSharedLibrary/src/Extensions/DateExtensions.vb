@@ -15,8 +15,7 @@ Namespace Extensions
       Dim cltr As CultureInfo = CultureInfo.CurrentCulture
       ' Only the calendar comes from the current culture. Weeks here start on Monday, but
       ' WeekStart uses Sunday, so a Sunday falls in different weeks for the two.
-      Dim weekNbr As Integer = cltr.Calendar.GetWeekOfYear(dtPassed, CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
-      Return weekNbr
+      Return cltr.Calendar.GetWeekOfYear(dtPassed, CalendarWeekRule.FirstFourDayWeek, DayOfWeek.Monday)
     End Function
 
     ''' <summary>
@@ -39,8 +38,7 @@ Namespace Extensions
     <Extension()>
     Public Function WeekEnd(ByVal dtPassed As DateTime) As DateTime
       ' The week ends on Saturday at 23:59:59; the final week of year 9999 throws.
-      Dim dt As DateTime = WeekStart(dtPassed).AddDays(7).AddSeconds(-1)
-      Return dt
+      Return WeekStart(dtPassed).AddDays(7).AddSeconds(-1)
     End Function
 
     ''' <summary>
@@ -52,8 +50,7 @@ Namespace Extensions
     Public Function QuarterNumber(ByVal dtPassed As DateTime) As Integer
       ' VB "/" divides as Double, so the rounding up works; May gives 5 / 3 = 1.67, which rounds
       ' up to 2.
-      Dim wk As Integer = CInt(Math.Ceiling(dtPassed.Month / 3))
-      Return wk
+      Return CInt(Math.Ceiling(dtPassed.Month / 3))
     End Function
 
     ''' <summary>

@@ -104,8 +104,7 @@ Public Module StringExtensions
     Public Function ToInteger(ByVal s As String) As Integer
         ' Parse throws on Nothing, non-numeric or out-of-range text rather than returning a
         ' default. Check with IsInteger first where that matters.
-        Dim i As Integer = Integer.Parse(s)
-        Return i
+        Return Integer.Parse(s)
     End Function
 
     ''' <summary>
@@ -118,8 +117,7 @@ Public Module StringExtensions
     Public Function ToDouble(ByVal s As String) As Double
         ' Parsed with the current culture. Where the comma is the decimal separator, "1,5" is 1.5,
         ' while "1.5" reads the dot as a group separator and gives 15.
-        Dim d As Double = Double.Parse(s)
-        Return d
+        Return Double.Parse(s)
     End Function
 
     ''' <summary>
@@ -131,8 +129,7 @@ Public Module StringExtensions
     <Extension()> _
     Public Function ToLong(ByVal s As String) As Long
         ' Throws on Nothing, non-numeric or out-of-range text, like ToInteger.
-        Dim l As Long = Long.Parse(s)
-        Return l
+        Return Long.Parse(s)
     End Function
 
     ''' <summary>
@@ -954,9 +951,7 @@ Public Module StringExtensions
     Public Function ToDate(ByVal [date] As String, ByVal format As String) As Date
         ' An empty string returns the Date default, equal to Date.MinValue, instead of throwing.
         If [date].Length = 0 Then
-            Dim emptyDate As Date
-            emptyDate = New Date()
-            Return emptyDate
+            Return New Date()
         Else
             ' A Nothing provider means the current culture's names and separators apply.
             ' AssumeLocal marks a value without zone information as local time.
