@@ -43,7 +43,7 @@ Public Class FormConnect2Map
 		End If
 		Me.currentMarker = Mapcontrol1.AddMarker(lat, lng, "FF0000", "home")
 		Me.markersOvl.Markers.Add(currentMarker)
-		Mapcontrol1.ZoomAndCenterPoint(currentMarker.Position, -2)
+		Mapcontrol1.ZoomAndCenterPoint(currentMarker.Position, ZoomCorrection.Subtract)
 	End Sub
 
 	Private Sub Map_MouseClick(sender As Object, e As MouseEventArgs) Handles Map.MouseClick

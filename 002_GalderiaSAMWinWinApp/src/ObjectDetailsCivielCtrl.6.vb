@@ -370,7 +370,7 @@ Partial Public Class ObjectDetailsCivielCtrl
                     ' The position stored is the one the marker actually got.
                     gpsx = temp.Position.Lat
                     gpsy = temp.Position.Lng
-                    MapControl1.ZoomAndCenterPoint(temp.Position, -2)
+                    MapControl1.ZoomAndCenterPoint(temp.Position, ZoomCorrection.Subtract)
                     MapControl1.Visible = True
                 End If
             End If

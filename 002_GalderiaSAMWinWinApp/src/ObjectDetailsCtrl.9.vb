@@ -427,7 +427,7 @@ Partial Public Class ObjectDetailsCtrl
                     gpsx = marker.Position.Lat
                     gpsy = marker.Position.Lng
 
-                    MapControl1.ZoomAndCenterPoint(marker.Position, -2)
+                    MapControl1.ZoomAndCenterPoint(marker.Position, ZoomCorrection.Subtract)
                     MapControl1.Visible = True
                 End If
             End If

@@ -102,7 +102,7 @@ Public Class ObjectsOnMap
             'If no data can be loaded position in de center of country
             cX = Double.Parse(Main.GetAdminInfo("POSLAT", "0", False), System.Globalization.NumberStyles.Number, nlNL)
             cY = Double.Parse(Main.GetAdminInfo("POSLNG", "0", False), System.Globalization.NumberStyles.Number, nlNL)
-            MapControl1.ZoomAndCenterPoint(cX, cY, (-2))
+            MapControl1.ZoomAndCenterPoint(cX, cY, ZoomCorrection.Subtract)
             Return
         End If
 
@@ -153,7 +153,7 @@ Public Class ObjectsOnMap
             ZoomAndCenterMarkers()
         Else
             With selectedMarker
-                MapControl1.ZoomAndCenterPoint(.Position, -2)
+                MapControl1.ZoomAndCenterPoint(.Position, ZoomCorrection.Subtract)
             End With
 
 
