@@ -17,17 +17,17 @@ Public Class ListTicketsCtrl
         Dim Zichtbaarheid = ""
         Zichtbaarheid = String.Format("TBU038.FLU003 in ({0})", Main.GetObjectFilter())
 
-        If Main.SAMConfig.CurrentSupplier.ShowTickets = 1 Then
+        If Main.SAMConfig.CurrentSupplier.ShowTickets = VisibleBy.SHOW_JOBSBYSUPPLIER_AND_ASSIGNED Then
             If Zichtbaarheid.Length > 0 Then
                 FilterInFilter = String.Format("((" & Zichtbaarheid & ") or TBU038.FLU025 = {0})", Main.SAMConfig.CurrentSupplier.Id)
             End If
-        ElseIf Main.SAMConfig.CurrentSupplier.ShowTickets = 2 Then
+        ElseIf Main.SAMConfig.CurrentSupplier.ShowTickets = VisibleBy.SHOW_ONLY_JOBS_NOT_ASSIGNED_OR_BY_SUPPLIER Then
             If Zichtbaarheid.Length > 0 Then
                 FilterInFilter = String.Format("((TBU038.FLU025 IS NULL AND " & Zichtbaarheid & ")  or TBU038.FLU025 = {0})", Main.SAMConfig.CurrentSupplier.Id)
             Else
                 FilterInFilter = String.Format("(TBU038.FLU025 IS NULL or TBU038.FLU025 = {0})", Main.SAMConfig.CurrentSupplier.Id)
             End If
-        ElseIf Main.SAMConfig.CurrentSupplier.ShowTickets = 3 Then
+        ElseIf Main.SAMConfig.CurrentSupplier.ShowTickets = VisibleBy.SHOW_ONLY_JOBS_ASSIGNED_BY_SUPPLIER Then
             FilterInFilter = String.Format("TBU038.FLU025 = {0}", Main.SAMConfig.CurrentSupplier.Id)
         End If
 

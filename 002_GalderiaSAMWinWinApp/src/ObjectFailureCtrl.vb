@@ -88,10 +88,10 @@ Public Class ObjectFailureCtrl
         Dim q As String = ""
         ' ShowJobs 2 shows records with no supplier or the current supplier. ShowJobs 3 shows only
         ' the current supplier's records. Any other value adds no filter.
-        If Main.SAMConfig.CurrentSupplier.ShowJobs = 2 Then
+        If Main.SAMConfig.CurrentSupplier.ShowJobs = VisibleBy.SHOW_ONLY_JOBS_NOT_ASSIGNED_OR_BY_SUPPLIER Then
 
             q = String.Format(" AND (TAB050.FLD016 IS NULL or TAB050.FLD016 = {0})", Main.SAMConfig.CurrentSupplier.Id)
-        ElseIf Main.SAMConfig.CurrentSupplier.ShowJobs = 3 Then
+        ElseIf Main.SAMConfig.CurrentSupplier.ShowJobs = VisibleBy.SHOW_ONLY_JOBS_ASSIGNED_BY_SUPPLIER Then
             q = String.Format(" AND TAB050.FLD016 = {0}", Main.SAMConfig.CurrentSupplier.Id)
 
         End If

@@ -187,9 +187,9 @@ Partial Public Class ObjectInspectionV2Ctrl
         ' ShowInspections 2 shows the current supplier's inspections plus those without a
         ' supplier. Value 3 shows only the current supplier's inspections. Any other value applies
         ' no supplier filter.
-        If (Main.SAMConfig.CurrentSupplier.ShowInspections = 2) Then
+        If (Main.SAMConfig.CurrentSupplier.ShowInspections = VisibleBy.SHOW_ONLY_JOBS_NOT_ASSIGNED_OR_BY_SUPPLIER) Then
             extraCondition = String.Format(" AND (TBU004.FLU007 IS NULL or TBU004.FLU007 = {0})", Main.SAMConfig.CurrentSupplier.Id)
-        ElseIf (Main.SAMConfig.CurrentSupplier.ShowInspections = 3) Then
+        ElseIf (Main.SAMConfig.CurrentSupplier.ShowInspections = VisibleBy.SHOW_ONLY_JOBS_ASSIGNED_BY_SUPPLIER) Then
             extraCondition = String.Format(" AND TBU004.FLU007 = {0}", Main.SAMConfig.CurrentSupplier.Id)
         End If
 

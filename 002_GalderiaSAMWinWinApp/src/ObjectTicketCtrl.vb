@@ -40,9 +40,9 @@ Public Class ObjectTicketCtrl
         ' ShowTickets 2 adds tickets without a supplier to the supplier's own; 3 shows only its
         ' own; other values add no filter. Example: supplier 7 with value 2 gives " AND
         ' (TBU038.FLU025 IS NULL or TBU038.FLU025 = 7)".
-        If SAMConfig.CurrentSupplier.ShowTickets = 2 Then
+        If SAMConfig.CurrentSupplier.ShowTickets = VisibleBy.SHOW_ONLY_JOBS_NOT_ASSIGNED_OR_BY_SUPPLIER Then
             strRestriction = String.Format(" AND (TBU038.FLU025 IS NULL or TBU038.FLU025 = {0})", SAMConfig.CurrentSupplier.Id)
-        ElseIf SAMConfig.CurrentSupplier.ShowTickets = 3 Then
+        ElseIf SAMConfig.CurrentSupplier.ShowTickets = VisibleBy.SHOW_ONLY_JOBS_ASSIGNED_BY_SUPPLIER Then
             strRestriction = String.Format(" AND TBU038.FLU025 = {0}", SAMConfig.CurrentSupplier.Id)
         End If
         ListTickets.LoadList(String.Format(strSQl, _objectKey, strRestriction), "XTBU038")
