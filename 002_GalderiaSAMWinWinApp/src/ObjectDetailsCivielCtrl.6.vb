@@ -398,14 +398,14 @@ Partial Public Class ObjectDetailsCivielCtrl
         cmbGemeente.DropDownButtonDisplayStyle = If(editMode = True, Infragistics.Win.ButtonDisplayStyle.WhenFocused, Infragistics.Win.ButtonDisplayStyle.Never)
 
         ' Add buttons need both edit mode and the matching authorization.
-        btnAddGemeente.Visible = (HasWinAuthorizationFromCache(4, "FRA023") And editMode)
+        btnAddGemeente.Visible = (HasWinAuthorizationFromCache(RECHTEN.TOEVOEGEN, "FRA023") And editMode)
         cmbWijk.ReadOnly = Not editMode
         cmbWijk.DropDownButtonDisplayStyle = If(editMode = True, Infragistics.Win.ButtonDisplayStyle.WhenFocused, Infragistics.Win.ButtonDisplayStyle.Never)
-        btnAddWijk.Visible = (HasWinAuthorizationFromCache(4, "FRA009") And editMode)
+        btnAddWijk.Visible = (HasWinAuthorizationFromCache(RECHTEN.TOEVOEGEN, "FRA009") And editMode)
 
         cmbStraat.ReadOnly = Not editMode
         cmbStraat.DropDownButtonDisplayStyle = If(editMode = True, Infragistics.Win.ButtonDisplayStyle.WhenFocused, Infragistics.Win.ButtonDisplayStyle.Never)
-        btnAddStraat.Visible = (HasWinAuthorizationFromCache(4, "FRA008") And editMode)
+        btnAddStraat.Visible = (HasWinAuthorizationFromCache(RECHTEN.TOEVOEGEN, "FRA008") And editMode)
 
         cmbObjectSoort.ReadOnly = Not editMode
         cmbObjectSoort.DropDownButtonDisplayStyle = If(editMode = True, Infragistics.Win.ButtonDisplayStyle.WhenFocused, Infragistics.Win.ButtonDisplayStyle.Never)

@@ -98,7 +98,7 @@ Partial Public Class ObjectInspectionV2Ctrl
         UltraExplorerBarContainerControl1.Size = New Size(UltraExplorerBarContainerControl1.Size.Width, txtRemarks.Location.Y + txtRemarks.Size.Height + 4)
 
         ' In this path the New button depends on the cached authorization, not on offline mode.
-        btnNew.Visible = Main.HasWinAuthorizationFromCache(4, "FRU005")
+        btnNew.Visible = Main.HasWinAuthorizationFromCache(AutorisatieGrondslag.AccesControle.Aanmaken, "FRU005")
 
         sw.Stop()
     End Sub
