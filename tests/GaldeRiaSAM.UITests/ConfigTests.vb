@@ -2,7 +2,7 @@ Imports Galderia.SAM.Win.WinApp
 Imports Infragistics.Win.Misc
 Imports Infragistics.Win.UltraWinEditors
 
-''' <summary>Jobs 4 and 83-97: the connection settings and the configuration groups of the management bar and the lists on their tabs, as Bea Beheer
+''' <summary>The connection settings and the configuration groups of the management bar and the lists on their tabs, as Bea Beheer
 ''' (member of "Configuration") works them.</summary>
 <Collection("Programma")>
 Public Class ConfigTests
@@ -156,7 +156,7 @@ Public Class ConfigTests
         Execute("DELETE FROM TBU016 WHERE FLD_ID IN ('NAMESUPPLIER', 'PASSPORTCOMPACT', 'INDEXATIE')")
     End Sub
 
-    ''' <summary>Job 84: the first save of an organisation without settings, the indexation left untouched, is read back.</summary>
+    ''' <summary>The first save of an organisation without settings, the indexation left untouched, is read back.</summary>
     <Fact>
     Public Sub GeneralSettingsAreSavedOnANewOrganisation()
         _program.MainWindow()
@@ -214,7 +214,7 @@ Public Class ConfigTests
         CloseGroup(1)
     End Sub
 
-    ''' <summary>Job 98 in Medewerkers, on the display: after the tab is left and shown again, one click into the Functie filter
+    ''' <summary>In Medewerkers, on the display: after the tab is left and shown again, one click into the Functie filter
     ''' cell, and what is typed stands in it and filters that column.</summary>
     <Fact>
     Public Sub OneClickIntoAFilterCellOfATabShownAgainFiltersItsColumn()
@@ -347,7 +347,7 @@ Public Class ConfigTests
         Execute("DELETE FROM UserRole WHERE [User] = 610")
     End Sub
 
-    ''' <summary>The plain lists of jobs 89-92, 95 and 96: two entries added (once the required field is forgotten),
+    ''' <summary>The plain lists: two entries added (once the required field is forgotten),
     ''' one changed, the other deleted.</summary>
     Private Sub WorkList(Of T As Control)(ByVal group As Integer, ByVal tab As String, ByVal table As String, ByVal required As String, ByVal deleteQuestion As String, ByVal first As String, ByVal second As String)
         _program.MainWindow()
@@ -450,8 +450,8 @@ Public Class ConfigTests
         CloseGroup(4)
     End Sub
 
-    ''' <summary>Job 97: the shortcut to upload documents, for members of SAMBEH. (The other shortcut, to the
-    ''' connection settings, is tried with job 4.)</summary>
+    ''' <summary>The shortcut to upload documents, for members of SAMBEH. (The other shortcut, to the
+    ''' connection settings, is tried in ConnectionSettingsTestTheServersAndKeepTheProxy.)</summary>
     <Fact>
     Public Sub DocumentsAreUploadedFromTheConfiguration()
         _program.MainWindow()
@@ -497,7 +497,7 @@ Public Class ConfigTests
         Return form
     End Function
 
-    ''' <summary>Job 4, from the management group and from job 97's shortcut: the connection settings test the data
+    ''' <summary>From the management group and from the shortcut on the Settings tab: the connection settings test the data
     ''' service (the check on organisation Base as the System user), the update server and the licence server (neither
     ''' is to be had here, so FOUT with the reason behind its button), and keep the proxy settings in the registry.</summary>
     <Fact>

@@ -5,7 +5,7 @@ Imports Galderia.SAM.Win.WinApp
 Imports GMap.NET.WindowsForms
 
 ''' <summary>
-''' Jobs 74-82: the general documents window, uploading from the main window, the documents of an
+''' The general documents window, uploading from the main window, the documents of an
 ''' object, the maps (all objects, one kind, a list, a marker that opens its object, PDOK) and the
 ''' dashboard at start in a beta build.
 ''' </summary>

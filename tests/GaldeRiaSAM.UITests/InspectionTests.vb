@@ -1,6 +1,6 @@
 Imports Galderia.SAM.Win.WinApp
 
-''' <summary>Jobs 39-55: inspections of an object (V1 and V2), the batch forms, lists and reports.</summary>
+''' <summary>Inspections of an object (V1 and V2), the batch forms, lists and reports.</summary>
 <Collection("Programma")>
 Public Class InspectionTests
     Implements IClassFixture(Of ProgramFixture)
@@ -103,7 +103,7 @@ Public Class InspectionTests
         Return parent.Controls.Cast(Of Control).SelectMany(Function(c) {c}.Concat(AllControls(c)))
     End Function
 
-    ''' <summary>Job 39: the inspections of an object, and one opened from the list with its groups and fields.</summary>
+    ''' <summary>The inspections of an object, and one opened from the list with its groups and fields.</summary>
     <Fact>
     Public Sub ShowsTheObjectsInspectionsAndOpensOne()
         Dim main = _program.MainWindow()
@@ -118,7 +118,7 @@ Public Class InspectionTests
         Assert.Contains("Bouwkundig ", groups)
     End Sub
 
-    ''' <summary>Job 40: a new inspection of the object, with a line for each component, shown at once.</summary>
+    ''' <summary>A new inspection of the object, with a line for each component, shown at once.</summary>
     <Fact>
     Public Sub CreatesANewInspection()
         Dim main = _program.MainWindow()
@@ -133,7 +133,7 @@ Public Class InspectionTests
         Assert.Equal(before + 1, _program.OnUi(main, Function() control.ListInspections.UltraGrid1.Rows.Count))
     End Sub
 
-    ''' <summary>Job 41: a value, a BRL condition and advice, an OHP condition and remark and the header's remarks, saved.</summary>
+    ''' <summary>A value, a BRL condition and advice, an OHP condition and remark and the header's remarks, saved.</summary>
     <Fact>
     Public Sub EntersResultsAndSavesThem()
         Dim main = _program.MainWindow()
@@ -180,7 +180,7 @@ Public Class InspectionTests
                             fields.OfType(Of Infragistics.Win.UltraWinEditors.UltraTextEditor).First(Function(t) TypeOf t.Tag Is InspectionOHPComponent))
     End Function
 
-    ''' <summary>Jobs 41 and 46: a component's condition and remark set in an inspection show in the screen after a reload
+    ''' <summary>A component's condition and remark set in an inspection show in the screen after a reload
     ''' and in the inspection's report.</summary>
     <Fact>
     Public Sub KeepsAComponentsConditionForItsInspection()
@@ -215,7 +215,7 @@ Public Class InspectionTests
         Return Process.Start(New ProcessStartInfo("pdftotext", """" & file & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}).StandardOutput.ReadToEnd
     End Function
 
-    ''' <summary>Jobs 41, 46 and 54: a component in two inspections, then one field edited in each: each inspection's history row,
+    ''' <summary>A component in two inspections, then one field edited in each: each inspection's history row,
     ''' screen and report keep that inspection's own condition and remark.</summary>
     <Fact>
     Public Sub KeepsEachInspectionsConditionWhenOneFieldIsEdited()
@@ -256,7 +256,7 @@ Public Class InspectionTests
         Next
     End Sub
 
-    ''' <summary>Job 42: closing asks for the inspection date first (a harmless mistake), then closes and locks the inspection.</summary>
+    ''' <summary>Closing asks for the inspection date first (a harmless mistake), then closes and locks the inspection.</summary>
     <Fact>
     Public Sub ClosesAnInspectionOnceItHasADate()
         Dim main = _program.MainWindow()
@@ -275,7 +275,7 @@ Public Class InspectionTests
         Assert.True(_program.OnUi(main, Function() control.txtRemarks.ReadOnly))
     End Sub
 
-    ''' <summary>Jobs 39 and 42 in version 1: an open inspection opened after a closed one shows its own, empty description,
+    ''' <summary>In version 1: an open inspection opened after a closed one shows its own, empty description,
     ''' which is left so and saved as nothing; its empty date is left without harm, and today's date, which the empty box
     ''' still holds, is taken when it is picked from the calendar on the display, then saved.</summary>
     <Fact>
@@ -310,7 +310,7 @@ Public Class InspectionTests
         Assert.Equal("", Value("SELECT IFNULL(FLD_OM, '') FROM TBU004 WHERE KEYID = 14901"))
     End Sub
 
-    ''' <summary>Job 43: a copy of a saved inspection: a new open inspection without date, shown as itself.</summary>
+    ''' <summary>A copy of a saved inspection: a new open inspection without date, shown as itself.</summary>
     <Fact>
     Public Sub CopiesAnInspection()
         Dim main = _program.MainWindow()
@@ -329,7 +329,7 @@ Public Class InspectionTests
         Assert.Equal(Value("SELECT FLD_ID FROM TBU004 WHERE KEYID = " & copy), _program.OnUi(main, Function() control.txtInspection.Text))
     End Sub
 
-    ''' <summary>Job 47: the component history, one row per component with a column per inspection year, and back to the list.</summary>
+    ''' <summary>The component history, one row per component with a column per inspection year, and back to the list.</summary>
     <Fact>
     Public Sub ShowsTheComponentHistory()
         Dim main = _program.MainWindow()
@@ -344,7 +344,7 @@ Public Class InspectionTests
         Assert.True(_program.OnUi(main, Function() grid.Rows.Count > 0 AndAlso grid.DisplayLayout.Bands(0).Columns.Exists("Inspectie")))
     End Sub
 
-    ''' <summary>Job 55: the meter readings of an open inspection, saved with it.</summary>
+    ''' <summary>The meter readings of an open inspection, saved with it.</summary>
     <Fact>
     Public Sub SavesTheMeterReadingsOfAnInspection()
         Dim main = _program.MainWindow()
@@ -389,7 +389,7 @@ Public Class InspectionTests
         _program.Press(screen, Sub() handlers.DynamicInvoke(manager, New Infragistics.Win.UltraWinToolbars.ToolClickEventArgs(manager.Tools(key), Nothing)))
     End Sub
 
-    ''' <summary>Job 44: a document added to an inspection, opened in the program and deleted.</summary>
+    ''' <summary>A document added to an inspection, opened in the program and deleted.</summary>
     <Fact>
     Public Sub AddsOpensAndDeletesAnInspectionDocument()
         Dim main = _program.MainWindow()
@@ -417,7 +417,7 @@ Public Class InspectionTests
         Assert.False(_program.OnUi(main, Function() button.Visible))
     End Sub
 
-    ''' <summary>Job 45: the inspection's report document (the active document) opens from its button.</summary>
+    ''' <summary>The inspection's report document (the active document) opens from its button.</summary>
     <Fact>
     Public Sub OpensTheStoredInspectionReport()
         Dim documentId As Integer, savedAs As String = "", err As String = ""
@@ -432,7 +432,7 @@ Public Class InspectionTests
         Assert.Equal("Rapport 14002", IO.File.ReadAllText(IO.Path.Combine(IO.Path.GetTempPath, documentId & "_rapport14.pdf")))
     End Sub
 
-    ''' <summary>Job 46: the inspection report saved as PDF, with the inspection's data in it.</summary>
+    ''' <summary>The inspection report saved as PDF, with the inspection's data in it.</summary>
     <Fact>
     Public Sub SavesTheInspectionReportAsPdf()
         Dim main = _program.MainWindow()
@@ -486,7 +486,7 @@ Public Class InspectionTests
                             End Sub)
     End Sub
 
-    ''' <summary>Job 50: inspections generated for two objects at once; a description is asked for first.</summary>
+    ''' <summary>Inspections generated for two objects at once; a description is asked for first.</summary>
     <Fact>
     Public Sub GeneratesInspectionsForSeveralObjects()
         Dim main = _program.MainWindow()
@@ -502,7 +502,7 @@ Public Class InspectionTests
         Assert.Equal("14001:1|14002:1", Value("SELECT GROUP_CONCAT(FLU001 || ':' || FLU003, '|') FROM (SELECT FLU001, FLU003 FROM TBU004 WHERE FLD_OM = 'Najaarsronde 14' ORDER BY FLU001)"))
     End Sub
 
-    ''' <summary>Job 51: two open inspections closed at once from the batch tab.</summary>
+    ''' <summary>Two open inspections closed at once from the batch tab.</summary>
     <Fact>
     Public Sub ClosesSeveralInspectionsAtOnce()
         Dim main = _program.MainWindow()
@@ -523,7 +523,7 @@ Public Class InspectionTests
                                    End Function)
     End Function
 
-    ''' <summary>Job 52: the inspections list; a double-click opens the object on that inspection.</summary>
+    ''' <summary>The inspections list; a double-click opens the object on that inspection.</summary>
     <Fact>
     Public Sub OpensTheObjectOfAnInspectionFromTheList()
         Dim main = _program.MainWindow()
@@ -538,7 +538,7 @@ Public Class InspectionTests
         Assert.Equal("014001", _program.OnUi(main, Function() control.txtInspection.Text))
     End Sub
 
-    ''' <summary>Job 53: the inspection reports of the list's rows, one PDF file each, in a chosen folder.</summary>
+    ''' <summary>The inspection reports of the list's rows, one PDF file each, in a chosen folder.</summary>
     <Fact>
     Public Sub ExportsTheReportsOfTheListToPdf()
         Dim main = _program.MainWindow()
@@ -554,7 +554,7 @@ Public Class InspectionTests
         Assert.StartsWith("%PDF", IO.File.ReadAllText(IO.Path.Combine(folder, "Inspectie 014001.PDF")))
     End Sub
 
-    ''' <summary>Job 54: the inspection analysis: empty at first, filtered on the object kind and refreshed; a double-click opens the object.</summary>
+    ''' <summary>The inspection analysis: empty at first, filtered on the object kind and refreshed; a double-click opens the object.</summary>
     <Fact>
     Public Sub AnalysesInspectionsByObjectKind()
         Dim main = _program.MainWindow()
@@ -578,7 +578,7 @@ Public Class InspectionTests
         Assert.True(_program.OnUi(main, Function() main.windowContainer.WindowExists("O14001")))
     End Sub
 
-    ''' <summary>Job 54: the inspection analysis filtered on the component kind, with the last two assessments of the component's
+    ''' <summary>The inspection analysis filtered on the component kind, with the last two assessments of the component's
     ''' inspection lines (Conditie) and the last two conditions of its history (beoordeling), each on the list's own scale.</summary>
     <Fact>
     Public Sub AnalysesInspectionsByComponentKind()
@@ -608,7 +608,7 @@ Public Class InspectionTests
                             End Sub)
     End Sub
 
-    ''' <summary>Job 48: inspections in version 2: a header field and a condition saved at once, new, switch, copy and close.</summary>
+    ''' <summary>Inspections in version 2: a header field and a condition saved at once, new, switch, copy and close.</summary>
     <Fact>
     Public Sub WorksOnInspectionsInVersion2()
         Dim main = _program.MainWindow()
@@ -659,7 +659,7 @@ Public Class InspectionTests
         End Try
     End Sub
 
-    ''' <summary>Job 49: a work order from a finding of a version 2 inspection, its description, and a photo with it.</summary>
+    ''' <summary>A work order from a finding of a version 2 inspection, its description, and a photo with it.</summary>
     <Fact>
     Public Sub AddsAWorkOrderWithAPhotoToAFinding()
         OnVersion2Inspection(
@@ -700,7 +700,7 @@ Public Class InspectionTests
             End Sub)
     End Sub
 
-    ''' <summary>Job 48 (continued): in version 2 the inspection's description added to the standard descriptions.</summary>
+    ''' <summary>In version 2 the inspection's description added to the standard descriptions.</summary>
     <Fact>
     Public Sub AddsAStandardDescriptionInVersion2()
         OnVersion2Inspection(
@@ -714,7 +714,7 @@ Public Class InspectionTests
             End Sub)
     End Sub
 
-    ''' <summary>Job 48 (continued): in version 2 a new person added from the inspection, stored and chosen as inspector.</summary>
+    ''' <summary>In version 2 a new person added from the inspection, stored and chosen as inspector.</summary>
     <Fact>
     Public Sub AddsPersonnelInVersion2()
         OnVersion2Inspection(
@@ -735,7 +735,7 @@ Public Class InspectionTests
             End Sub)
     End Sub
 
-    ''' <summary>Job 48 (continued): in version 2 a document added to the inspection becomes its report, opens from its button and is deleted.</summary>
+    ''' <summary>In version 2 a document added to the inspection becomes its report, opens from its button and is deleted.</summary>
     <Fact>
     Public Sub AddsOpensAndDeletesAVersion2InspectionDocument()
         OnVersion2Inspection(
@@ -760,7 +760,7 @@ Public Class InspectionTests
             End Sub)
     End Sub
 
-    ''' <summary>Job 48 (continued): the version 2 inspection report saved as PDF, with the inspection and its object in it.
+    ''' <summary>The version 2 inspection report saved as PDF, with the inspection and its object in it.
     ''' Version 2 keeps its PDF button hidden, so the button is clicked as it clicks itself.</summary>
     <Fact>
     Public Sub SavesTheVersion2InspectionReportAsPdf()

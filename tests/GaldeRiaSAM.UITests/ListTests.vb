@@ -4,7 +4,7 @@ Imports Galderia.SAM.Win.WinApp
 Imports Infragistics.Win.UltraWinGrid
 
 ''' <summary>
-''' Jobs 98-104: the lists of the "Overzichten" tree (TBU015), their tools, chart, Excel, print and PDF
+''' The lists of the "Overzichten" tree (TBU015), their tools, chart, Excel, print and PDF
 ''' exports, and the report engine.
 ''' </summary>
 <Collection("Programma")>
@@ -166,7 +166,7 @@ Public Class ListTests
         _program.OnUi(list, Sub() Main.MainForm.windowContainer.CloseWindow("L" & definition("KEYID").ToString))
     End Sub
 
-    ''' <summary>Job 98: refresh, grouping, filter row, field chooser, and the column width kept for the user.</summary>
+    ''' <summary>Refresh, grouping, filter row, field chooser, and the column width kept for the user.</summary>
     <Fact>
     Public Sub ListToolsWorkAndTheColumnWidthIsKept()
         Dim list = OpenList("LST Algemeen")
@@ -195,7 +195,7 @@ Public Class ListTests
         CloseList(list, "LST Algemeen")
     End Sub
 
-    ''' <summary>Job 98 on the display: one click into a column's filter cell, and what is typed filters that column.</summary>
+    ''' <summary>On the display: one click into a column's filter cell, and what is typed filters that column.</summary>
     <Fact>
     Public Sub OneClickIntoAFilterCellFiltersItsColumn()
         Dim list = OpenList("LST Objecten")
@@ -210,7 +210,7 @@ Public Class ListTests
         CloseList(list, "LST Objecten")
     End Sub
 
-    ''' <summary>Job 98: select all and the action button of a list with selection boxes (the offline inspections).</summary>
+    ''' <summary>Select all and the action button of a list with selection boxes (the offline inspections).</summary>
     <Fact>
     Public Sub SelectAllCountsTheRowsAndTheActionButtonGivesTheTickedKeys()
         ' No offline file is waiting, so taking the inspections offline asks nothing.
@@ -245,7 +245,7 @@ Public Class ListTests
         _program.OnUi(main, Sub() main.windowContainer.CloseWindow("L-OFFLINEINSPECTIONS"))
     End Sub
 
-    ''' <summary>Job 99: the field tree adds the chosen TBU007 values (free and TBU009 list values) as columns, and the type filter.</summary>
+    ''' <summary>The field tree adds the chosen TBU007 values (free and TBU009 list values) as columns, and the type filter.</summary>
     <Fact>
     Public Sub CustomisingAddsTheChosenFieldsAsColumns()
         Dim list = OpenList("LST Objecten")
@@ -264,7 +264,7 @@ Public Class ListTests
         CloseList(list, "LST Objecten")
     End Sub
 
-    ''' <summary>Job 100: the OHP list as a chart of its yearly totals, per group.</summary>
+    ''' <summary>The OHP list as a chart of its yearly totals, per group.</summary>
     <Fact>
     Public Sub TheChartShowsTheYearlyTotalsOfEachGroup()
         Dim list = OpenList("LST OHP")
@@ -281,7 +281,7 @@ Public Class ListTests
         CloseList(list, "LST OHP")
     End Sub
 
-    ''' <summary>Job 101: the list as a real workbook; the OHP export refuses a grouped list.</summary>
+    ''' <summary>The list as a real workbook; the OHP export refuses a grouped list.</summary>
     <Fact>
     Public Sub ExportToExcelWritesTheRowsInAWorkbook()
         Dim list = OpenList("LST Pompen")
@@ -307,7 +307,7 @@ Public Class ListTests
         CloseList(list, "LST OHP")
     End Sub
 
-    ''' <summary>Job 102: the print preview of a list (no printer here: its pages drawn as pictures).</summary>
+    ''' <summary>The print preview of a list (no printer here: its pages drawn as pictures).</summary>
     <Fact>
     Public Sub PrintShowsThePreviewOfTheList()
         Dim list = OpenList("LST Meldingen")
@@ -324,7 +324,7 @@ Public Class ListTests
         CloseList(list, "LST Meldingen")
     End Sub
 
-    ''' <summary>Job 103: the passports of the rows that show, one PDF each, in the chosen folder.</summary>
+    ''' <summary>The passports of the rows that show, one PDF each, in the chosen folder.</summary>
     <Fact>
     Public Sub PassportsOfTheListGoToOnePdfEach()
         Dim folder = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N"))
@@ -347,7 +347,7 @@ Public Class ListTests
         CloseList(list, "LST Objecten")
     End Sub
 
-    ''' <summary>Job 104: a passport published as PDF from the object the list opens, shown in a tab of the program.</summary>
+    ''' <summary>A passport published as PDF from the object the list opens, shown in a tab of the program.</summary>
     <Fact>
     Public Sub PublishedReportIsSavedAndShownInATab()
         Dim file = Path.Combine(Path.GetTempPath, Guid.NewGuid.ToString("N") & ".pdf")

@@ -9,7 +9,7 @@ Imports Infragistics.Win.UltraWinExplorerBar
 Imports Infragistics.Win.UltraWinToolbars
 Imports Infragistics.Win.UltraWinTree
 
-''' <summary>Jobs 2 and 5-16: start offline, the main window's settings, ribbon, navigator, search, lists and tabs.</summary>
+''' <summary>Start offline, the main window's settings, ribbon, navigator, search, lists and tabs.</summary>
 <Collection("Programma")>
 Public Class MainWindowTests
     Implements IClassFixture(Of ProgramFixture)
@@ -312,7 +312,7 @@ Public Class MainWindowTests
         Assert.Empty(Tabs(main))
     End Sub
 
-    ''' <summary>Job 15: closing an object whose inspection is not saved asks once; answered No, the tab closes.</summary>
+    ''' <summary>Closing an object whose inspection is not saved asks once; answered No, the tab closes.</summary>
     <Fact>
     Public Sub ClosingAnObjectWithAnUnsavedInspectionAsksOnce()
         Dim main = MainWithObjects()
@@ -357,7 +357,7 @@ Public Class MainWindowTests
         _program.OnUi(main, Sub() main.windowContainer.CloseWindows(False))
     End Sub
 
-    ''' <summary>Job 8: the style libraries next to the program are listed for user 12 only, and one is loaded from the navigator.</summary>
+    ''' <summary>The style libraries next to the program are listed for user 12 only, and one is loaded from the navigator.</summary>
     <Fact>
     Public Sub StyleLibrariesAreListedForTheStyleUserOnly()
         Dim folder = IO.Path.Combine(IO.Path.GetDirectoryName(Application.ExecutablePath), "StyleLibraries")

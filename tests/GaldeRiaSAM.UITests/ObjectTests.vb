@@ -1,7 +1,7 @@
 Imports Galderia.SAM.Win.WinApp
 Imports Infragistics.Win.UltraWinTabControl
 
-''' <summary>Jobs 17-38: the passport of an object (Version 1 ObjectForm, Version 2 ObjectFormCiviel).</summary>
+''' <summary>The passport of an object (Version 1 ObjectForm, Version 2 ObjectFormCiviel).</summary>
 <Collection("Programma")>
 Public Class ObjectTests
     Implements IClassFixture(Of ProgramFixture), IDisposable
@@ -195,7 +195,7 @@ Public Class ObjectTests
         Assert.Equal("1", Field("SELECT COUNT(*) FROM TBU037 WHERE FLU001 = " & key & " AND FLU002 = 13002", "1"))
     End Sub
 
-    ''' <summary>Job 18 worked on the display as its user does: F4, Down and Enter in the empty kind take its first row; a kind
+    ''' <summary>Worked on the display as its user does: F4, Down and Enter in the empty kind take its first row; a kind
     ''' picked from its list with the mouse, then typing and clicking go on; the kind picked again with F4, Up and Enter, a type
     ''' with the mouse; the place typed after F4 and Escape; all saved.</summary>
     <Fact>
@@ -363,7 +363,7 @@ Public Class ObjectTests
         Assert.Equal("13002|Deur klemt", Field("SELECT FLU002 || '|' || FLU007 FROM TAB034 WHERE KEYID = 13001"))
     End Sub
 
-    ''' <summary>Jobs 22 and 23 on a passport with four components: the fourth condition row and the last component
+    ''' <summary>On a passport with four components: the fourth condition row and the last component
     ''' value lie past the first 82 pixels of their groups, are shown, the last with the bar scrolled down as far as it goes, and take an edit.</summary>
     <Fact>
     Public Sub ReachesAndEditsEveryRowOfALongPassport()

@@ -4,7 +4,7 @@ Imports Microsoft.Win32
 Imports Galderia.SAM.Win.WinApp
 
 ''' <summary>
-''' Jobs 105-112: offline inspections (prepare, work offline, return, reset), the i-View and AquaView
+''' Offline inspections (prepare, work offline, return, reset), the i-View and AquaView
 ''' tabs of an object and the outside web services that cannot be reached here.
 ''' </summary>
 <Collection("Programma")>
@@ -113,7 +113,7 @@ Public Class OfflineIViewTests
         Throw New TimeoutException("Geen voortgangsvenster; " & _program.AnswerMessage(1))
     End Function
 
-    ''' <summary>Puts the inspections in the offline file, as job 105 does.</summary>
+    ''' <summary>Puts the inspections in the offline file, as the list's action button does in PreparesInspectionsForOfflineUse.</summary>
     Private Function TakeOffline(ByVal main As FormMain, ByVal ParamArray inspections As Integer()) As String
         Registry.CurrentUser.CreateSubKey(OrgKey).SetValue("HasOfflineData", 0)
         _program.Press(main, Sub() InspectionModel.SaveInspectionsToOfflineMap(New ArrayList(inspections)))

@@ -1,4 +1,4 @@
-''' <summary>Jobs 1-3: log in (once with a wrong password) and the main window that opens.</summary>
+''' <summary>Log in (once with a wrong password) and the main window that opens.</summary>
 <Collection("Programma")>
 Public Class StartTests
     Implements IClassFixture(Of ProgramFixture)

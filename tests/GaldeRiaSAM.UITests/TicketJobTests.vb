@@ -1,6 +1,6 @@
 Imports Galderia.SAM.Win.WinApp
 
-''' <summary>Jobs 56-73: tickets, jobs, maintenance plan, meter readings, energy and failures of an object.</summary>
+''' <summary>Tickets, jobs, maintenance plan, meter readings, energy and failures of an object.</summary>
 <Collection("Programma")>
 Public Class TicketJobTests
     Implements IClassFixture(Of ProgramFixture)
@@ -214,7 +214,7 @@ Public Class TicketJobTests
         End Try
     End Sub
 
-    ''' <summary>Jobs 56, 60 and 62: a new ticket, job or V2 maintenance item without an Omschrijving gives the screen's message and saves nothing.</summary>
+    ''' <summary>A new ticket, job or V2 maintenance item without an Omschrijving gives the screen's message and saves nothing.</summary>
     <Fact>
     Public Sub TicketJobAndMaintenanceWithoutDescriptionAreRefused()
         Dim tickets = _program.Rows("SELECT KEYID FROM TBU038").Rows.Count
@@ -428,7 +428,7 @@ Public Class TicketJobTests
         End Try
     End Sub
 
-    ''' <summary>Job 64: with the state emptied, the batch says the state is required and changes no job.</summary>
+    ''' <summary>With the state emptied, the batch says the state is required and changes no job.</summary>
     <Fact>
     Public Sub JobStatusInBatchNeedsAState()
         Dim job = Add("TAB050", "T15-B3", "FLD_OM, FLD006, FLD050, FLU006", "'Batch drie', " & _object2 & ", '1', 1")
@@ -525,7 +525,7 @@ Public Class TicketJobTests
         End Try
     End Sub
 
-    ''' <summary>Job 67: an emptied interval leaves the item as it was.</summary>
+    ''' <summary>An emptied interval leaves the item as it was.</summary>
     <Fact>
     Public Sub MaintenancePlanItemKeepsItsIntervalWhenEmptied()
         Dim before = _program.Rows("SELECT FLU009, FLU006, FLU007 FROM TAB028 WHERE FLD_ID = 'T15'").Rows(0).ItemArray
