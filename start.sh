@@ -7,7 +7,7 @@ service=$!
 trap 'kill $service' EXIT
 sleep 2
 if [ -n "${DISPLAY:-}" ]; then
-    mono 002_GalderiaSAMWinWinApp/src/bin/Debug/net48/GaldeRiaSAM.exe
+    mono GalderiaSAMWinWinApp/src/bin/Debug/net48/GaldeRiaSAM.exe
 else
-    xvfb-run -a mono 002_GalderiaSAMWinWinApp/src/bin/Debug/net48/GaldeRiaSAM.exe
+    xvfb-run -a mono GalderiaSAMWinWinApp/src/bin/Debug/net48/GaldeRiaSAM.exe
 fi
