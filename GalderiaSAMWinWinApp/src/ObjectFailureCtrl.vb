@@ -332,18 +332,18 @@ Public Class ObjectFailureCtrl
         End If
 
         Me.Invoke(New MethodInvoker(Sub()
-        SWRecord1.PutField(txtDescription.Tag, txtDescription.Value)
-        SWRecord1.PutField(txtBy.Tag, txtBy.Value)
-        SWRecord1.PutField(txtCosts.Tag, txtCosts.Value)
-        SWRecord1.PutField(txtDate.Tag, txtDate.Value)
-        SWRecord1.PutField(txtHours.Tag, txtHours.Value)
-        SWRecord1.PutField(txtInternalCosts.Tag, txtInternalCosts.Value)
-        SWRecord1.PutField(txtRemarks.Tag, txtRemarks.Value)
-        SWRecord1.PutField(cmbStatus.Tag, cmbStatus.Value)
-        SWRecord1.PutField(cmbSupplier.Tag, cmbSupplier.Value)
-        SWRecord1.PutField(cmbProgressState.Tag, cmbProgressState.Value)
-        SWRecord1.PutField(cmbPump.Tag, cmbPump.Value)
-                                    End Sub))
+            SWRecord1.PutField(txtDescription.Tag, txtDescription.Value)
+            SWRecord1.PutField(txtBy.Tag, txtBy.Value)
+            SWRecord1.PutField(txtCosts.Tag, txtCosts.Value)
+            SWRecord1.PutField(txtDate.Tag, txtDate.Value)
+            SWRecord1.PutField(txtHours.Tag, txtHours.Value)
+            SWRecord1.PutField(txtInternalCosts.Tag, txtInternalCosts.Value)
+            SWRecord1.PutField(txtRemarks.Tag, txtRemarks.Value)
+            SWRecord1.PutField(cmbStatus.Tag, cmbStatus.Value)
+            SWRecord1.PutField(cmbSupplier.Tag, cmbSupplier.Value)
+            SWRecord1.PutField(cmbProgressState.Tag, cmbProgressState.Value)
+            SWRecord1.PutField(cmbPump.Tag, cmbPump.Value)
+        End Sub))
 
         If Not SWRecord1.Save(err) Then
             e.Result = err
