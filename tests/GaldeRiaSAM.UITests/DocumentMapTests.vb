@@ -126,6 +126,26 @@ Public Class DocumentMapTests
     End Sub
 
     <Fact>
+    Public Sub GeneralDocumentsShowAFirstUpload()
+        ' With no general document yet the window has no group: the first upload makes one.
+        Assert.True(_program.Data.ExecuteDB("UPDATE TBU013 SET FLU009 = '9' WHERE FLU009 = '2'", False))
+        Dim main = _program.MainWindow()
+        Try
+            Dim docs = OpenDocuments(main)
+            Dim upload = Path.Combine(NewFolder(), "Eerste.pdf")
+            IO.File.WriteAllText(upload, "%PDF-1.4")
+            _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
+            PickFiles(upload)
+            Assert.Contains("Er zijn 1 bestand(en) geupload.", _program.AnswerMessage())
+            Dim added = Count("SELECT MAX(KEYID) FROM TBU012")
+            WaitUntil(Function() _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Any(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = added)))
+        Finally
+            _program.Data.ExecuteDB("UPDATE TBU013 SET FLU009 = '2' WHERE FLU009 = '9'", False)
+            If _program.OnUi(main, Function() main.windowContainer.WindowExists("Docs")) Then CloseWindow(main, "Docs")
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UploadsFromTheMainWindowWithoutLinkingAndRefusesLargeFiles()
         ' The button stands in the group "Settings", which the main window shows in version 2 only.
         _program.Data.ExecuteDB("INSERT INTO UserRole ([User], [Role]) VALUES (2, 9302)", False)
