@@ -748,51 +748,7 @@ Public Class ListOHPCtrl
 
                                         If prevObjectID <> 0 Then
                                             cellRow = cellRow + 1
-
-                                            ' Label regions span the five columns left of the
-                                            ' first year column. At least five visible columns
-                                            ' must therefore precede it, or the start column
-                                            ' becomes negative.
-                                            With wsFile.MergedCellsRegions.Add(cellRow, iStartTotalByPrice - 5, cellRow, iStartTotalByPrice - 1)
-                                                .Value = "Totaal van " & prevPlaatsingScoreOmschrijving
-                                                With .CellFormat
-                                                    .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Left
-                                                    .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
-                                                    .FillPatternForegroundColor = Color.LightBlue
-                                                    .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                    .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                    .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                    .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                End With
-                                            End With
-
-                                            i = iStartTotalByPrice
-                                            ' Header row 4 is the column scan limit. Every year
-                                            ' loop runs from the first year column to the first
-                                            ' empty header cell, so the year captions must be
-                                            ' contiguous.
-                                            While wsFile.Rows(4).Cells(i).Value <> ""
-                                                ' R1C1 is 1-based, so iStartTotalByFilter + 1 and
-                                                ' cellRow cover the 0-based rows iStartTotalByFilter
-                                                ' through cellRow - 1. Example: object rows written
-                                                ' at 6 to 8 leave cellRow at 9, the break moves it
-                                                ' to 10, and the formula sums R7:R10, which is
-                                                ' 0-based rows 6 to 9.
-                                                Dim formula As Infragistics.Documents.Excel.Formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=SUBTOTAL(9;R{0}C{1}:R{2}C{3})", iStartTotalByFilter + 1, i + 1, cellRow, i + 1), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
-                                                formula.ApplyTo(wsFile.Rows(cellRow).Cells(i))
-
-                                                With wsFile.Rows(cellRow).Cells(i).CellFormat
-                                                    .FormatString = "_(€* #,##0_);_(€* (#,##0);_(€* ""-""??_);_(@_)"
-                                                    .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Right
-                                                    .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
-                                                    .FillPatternForegroundColor = Color.LightBlue
-                                                    .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                    .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                    .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                    .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                                                End With
-                                                i = i + 1
-                                            End While
+                                            addObjectSubtotal(wsFile, cellRow, iStartTotalByPrice, iStartTotalByFilter, prevPlaatsingScoreOmschrijving)
 
                                             ' One blank row is left after each subtotal before the
                                             ' next object's first row.
@@ -815,38 +771,7 @@ Public Class ListOHPCtrl
 
                 If prevObjectID <> 0 Then
                     cellRow = cellRow + 1
-
-                    With wsFile.MergedCellsRegions.Add(cellRow, iStartTotalByPrice - 5, cellRow, iStartTotalByPrice - 1)
-                        .Value = "Totaal van " & prevPlaatsingScoreOmschrijving
-                        With .CellFormat
-                            .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Left
-                            .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
-                            .FillPatternForegroundColor = Color.LightBlue
-                            .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                            .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                            .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                            .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                        End With
-                    End With
-
-                    i = iStartTotalByPrice
-                    While wsFile.Rows(4).Cells(i).Value <> ""
-                        Dim formula As Infragistics.Documents.Excel.Formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=SUBTOTAL(9;R{0}C{1}:R{2}C{3})", iStartTotalByFilter + 1, i + 1, cellRow, i + 1), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
-                        formula.ApplyTo(wsFile.Rows(cellRow).Cells(i))
-
-                        With wsFile.Rows(cellRow).Cells(i).CellFormat
-                            .FormatString = "_(€* #,##0_);_(€* (#,##0);_(€* ""-""??_);_(@_)"
-                            .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Right
-                            .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
-                            .FillPatternForegroundColor = Color.LightBlue
-                            .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                            .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                            .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                            .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
-                        End With
-                        i = i + 1
-                    End While
-
+                    addObjectSubtotal(wsFile, cellRow, iStartTotalByPrice, iStartTotalByFilter, prevPlaatsingScoreOmschrijving)
                     cellRow = cellRow + 1
                 End If
 
@@ -1199,6 +1124,58 @@ Public Class ListOHPCtrl
             End If
             MsgBox("Er is een foutmelding opgetreden tijdens de export naar Excel." & vbNewLine & "Foutmelding: " & ex.Message, MsgBoxStyle.Critical)
         End Try
+    End Sub
+
+    ''' <summary>
+    ''' Writes an object's subtotal row at cellRow: the "Totaal van" label and, per year column, the sum of
+    ''' the object's rows from iStartTotalByFilter.
+    ''' </summary>
+    Private Sub addObjectSubtotal(ByVal wsFile As Infragistics.Documents.Excel.Worksheet, ByVal cellRow As Integer, ByVal iStartTotalByPrice As Integer, ByVal iStartTotalByFilter As Integer, ByVal prevPlaatsingScoreOmschrijving As String)
+        Dim i As Integer
+        ' Label regions span the five columns left of the
+        ' first year column. At least five visible columns
+        ' must therefore precede it, or the start column
+        ' becomes negative.
+        With wsFile.MergedCellsRegions.Add(cellRow, iStartTotalByPrice - 5, cellRow, iStartTotalByPrice - 1)
+            .Value = "Totaal van " & prevPlaatsingScoreOmschrijving
+            With .CellFormat
+                .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Left
+                .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
+                .FillPatternForegroundColor = Color.LightBlue
+                .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+            End With
+        End With
+
+        i = iStartTotalByPrice
+        ' Header row 4 is the column scan limit. Every year
+        ' loop runs from the first year column to the first
+        ' empty header cell, so the year captions must be
+        ' contiguous.
+        While wsFile.Rows(4).Cells(i).Value <> ""
+            ' R1C1 is 1-based, so iStartTotalByFilter + 1 and
+            ' cellRow cover the 0-based rows iStartTotalByFilter
+            ' through cellRow - 1. Example: object rows written
+            ' at 6 to 8 leave cellRow at 9, the break moves it
+            ' to 10, and the formula sums R7:R10, which is
+            ' 0-based rows 6 to 9.
+            Dim formula As Infragistics.Documents.Excel.Formula = Infragistics.Documents.Excel.Formula.Parse(String.Format("=SUBTOTAL(9;R{0}C{1}:R{2}C{3})", iStartTotalByFilter + 1, i + 1, cellRow, i + 1), Infragistics.Documents.Excel.CellReferenceMode.R1C1)
+            formula.ApplyTo(wsFile.Rows(cellRow).Cells(i))
+
+            With wsFile.Rows(cellRow).Cells(i).CellFormat
+                .FormatString = "_(€* #,##0_);_(€* (#,##0);_(€* ""-""??_);_(@_)"
+                .Alignment = Infragistics.Documents.Excel.HorizontalCellAlignment.Right
+                .FillPattern = Infragistics.Documents.Excel.FillPatternStyle.Solid
+                .FillPatternForegroundColor = Color.LightBlue
+                .BottomBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                .LeftBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                .RightBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+                .TopBorderStyle = Infragistics.Documents.Excel.CellBorderLineStyle.Thin
+            End With
+            i = i + 1
+        End While
     End Sub
 #End Region
 
