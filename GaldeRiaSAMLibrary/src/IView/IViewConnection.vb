@@ -257,9 +257,9 @@ Namespace IView
 
             GetCurrentAlarm = Nothing
             ' Walks back from today one day at a time and stops after the first day that has
-            ' alarms. On that day the latest timestamp wins, since currentTimeStamp starts at
-            ' DateTime.MinValue.
-            Do While Not found
+            ' alarms, or after a year without any (Nothing). On that day the latest timestamp wins,
+            ' since currentTimeStamp starts at DateTime.MinValue.
+            Do While Not found AndAlso selectedDate >= Date.Today.AddYears(-1)
                 Dim als As iViewService.Alarm() = iView.GetAlarmsBySensor(_iViewKey, _prefix, oi.Key, si.Key, selectedDate.Day, selectedDate.Month, selectedDate.Year)
                 For Each al In als
                     If al.TimeStamp > currentTimeStamp Then
