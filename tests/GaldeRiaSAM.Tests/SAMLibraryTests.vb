@@ -22,6 +22,9 @@ Public Class SAMLibraryTests
         ' Out of the RD range after scaling: no conversion.
         Assert.False(PDOKBuilder.RD2WGS("155000", "700000", lat, lng))
 
+        ' A marker whose coordinates do not convert stays off the map.
+        builder.AddMarker(New PDOKMarker("155000", "700000", "Gemaal 2", "Buiten bereik", "FF0000", "G", "000000"))
+
         Dim html = builder.GetHTML
         Assert.StartsWith("<!DOCTYPE html>", html)
         Assert.Contains("""zoom"":8,", html)
@@ -30,6 +33,7 @@ Public Class SAMLibraryTests
         Assert.Contains("\u003cname\u003eGemaal 1\u003c/name\u003e", html)
         Assert.Contains("\u003ccoordinates\u003e5.38720", html)
         Assert.Contains("\u003cdescription\u003eHoofdgemaal\u003c/description\u003e", html)
+        Assert.DoesNotContain("Gemaal 2", html)
     End Sub
 
     <Fact>
@@ -89,6 +93,11 @@ Public Class SAMLibraryTests
             Dim offline As New AssetModel(assetXml)
             offline.Description.Value = "Gemaal Noord"
             Assert.Equal("Gemaal Centrum", New AssetModel(1, server).Description.Value)
+            ' Read from that XML and written out once more, the change stays pending.
+            Dim again As New Xml.XmlDocument
+            again.AppendChild(again.CreateElement("assets"))
+            Call New AssetModel(assetXml).Save2XML(again.DocumentElement)
+            Assert.True(New AssetModel(CType(again.SelectSingleNode("assets/asset"), Xml.XmlElement), server).Save(err))
             Assert.True(New AssetModel(assetXml, server).Save(err))
             Assert.Equal("Gemaal Noord", New AssetModel(1, server).Description.Value)
             ' A new empty record loads, and an asset loaded by id saves without a change.
@@ -96,6 +105,10 @@ Public Class SAMLibraryTests
             Assert.True(AssetModel.CreateAsset(server, created, err))
             Assert.Equal("", created.Key)
             Assert.False(New AssetModel(1, server).Save(err))
+            ' A database null clears a text field.
+            Dim cleared As New AssetModel(1, server)
+            cleared.Remarks.Value = DBNull.Value
+            Assert.Equal("", cleared.Remarks.ToString)
         End Using
     End Sub
 

@@ -291,8 +291,9 @@ Namespace PDOK
             End If
 
             If markers.Count > 0 Then
+                ' A marker whose coordinates did not convert has no position and is left off the map.
                 For Each marker In markers
-                    addMarker2KML(xmlFolderEle, marker)
+                    If marker.gpsx IsNot Nothing Then addMarker2KML(xmlFolderEle, marker)
                 Next
             End If
 

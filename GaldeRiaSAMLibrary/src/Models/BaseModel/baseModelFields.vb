@@ -108,6 +108,7 @@ Public Class baseModelField
         xmlParentElement.AppendChild(xmlField)
         xmlField.SetAttribute("name", _name)
         xmlField.SetAttribute("dbfield", _DBField)
+        If _isChanged Then xmlField.SetAttribute("changed", "1")
 
         ' value
         xmlValue = xmlField.OwnerDocument.CreateElement("value")
@@ -191,7 +192,8 @@ Public Class baseModelField
         oldValue = _value
         ' The comparison is against _oriValue, the last accepted value, not the current _value.
         ' Assigning the accepted value again raises no events and does not call the parent.
-        If value <> _oriValue Then ' If biffer from OriginalValue
+        ' The operator is not defined for DBNull, so a database null compares by reference.
+        If If(value Is DBNull.Value OrElse _oriValue Is DBNull.Value, value IsNot _oriValue, value <> _oriValue) Then ' If biffer from OriginalValue
             raiseBeforeValueChange(value, cancel)
             If Not cancel Then
                 _value = value
