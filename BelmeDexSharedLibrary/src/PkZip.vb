@@ -55,7 +55,7 @@ Public Class PkZip
         Return full.StartsWith(root, StringComparison.OrdinalIgnoreCase)
     End Function
 
-    Public Shared Function Unzip(ByVal zipFileName As String, ByRef stream As Stream, ByVal entry As Integer, Optional ByVal [error] As String = "") As Boolean
+    Public Shared Function Unzip(ByVal zipFileName As String, ByRef stream As Stream, ByVal entry As Integer, Optional ByRef [error] As String = "") As Boolean
 
         Try
             Using archive As ZipFile = ZipFile.Read(zipFileName)

@@ -603,7 +603,7 @@ Public Class SQLBuilder
             Select Case _type
                 Case SQLTypes.stSelect  'Select
 
-                    If _sqlFields = "*" Then
+                    If _sqlFields = "*" OrElse _sqlFields = "{0}.*" Then
                         _sqlFields = fieldName
                     Else
                         _sqlFields = _sqlFields & ", " & fieldName

@@ -81,10 +81,7 @@ Public Class Tokens
         Return _tokensString.GetFirstToken(_separator)
     End Function
     Public Function GetFirstToken(ByVal separator As Char) As String
-        ' This overwrites the instance separator, so later calls without a separator argument use
-        ' this one too.
-        _separator = separator
-        Return GetFirstToken()
+        Return _tokensString.GetFirstToken(separator)
     End Function
     Public Function GetFirstTokens(ByVal number As Integer) As String
         Return GetFirstTokens(number, _separator)
@@ -161,7 +158,7 @@ Public Class Tokens
         ' Split keeps empty entries, so "a;;b" yields three items and the middle one is "". The
         ' array is a snapshot, so later edits to the list do not change an enumeration already in
         ' progress.
-        Dim parts() As String = _tokensString.Split(New Char() {_separator})
+        Dim parts() As String = If(_tokensString Is Nothing, New String() {}, _tokensString.Split(New Char() {_separator}))
 
         Return New Tokens.TokenEnum(parts)
     End Function

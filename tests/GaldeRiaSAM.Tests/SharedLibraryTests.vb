@@ -41,6 +41,13 @@ Public Class SharedLibraryTests
         Assert.Equal("O''Brien", "O'Brien".Replace("'", "''"))
         Assert.Equal("'x'", "x".Quotes)
         Assert.Equal(3, "a;;b".CountTokens)
+
+        ' A token list: an empty one enumerates nothing, and reading with another separator keeps its own.
+        Dim list As New Tokens
+        Assert.Empty(list.Cast(Of String))
+        list.AddToken("a,b")
+        Assert.Equal("a", list.GetFirstToken(","c))
+        Assert.Equal("a,b;c", list.AddToken("c"))
     End Sub
 
     <Fact>
@@ -61,6 +68,8 @@ Public Class SharedLibraryTests
         sql.Table = "TBU001"
         sql.AddFilter("FLU060 = '1'")
         Assert.Equal("SELECT TBU001.* FROM TBU001 WHERE (FLU060 = '1')", sql.SQL.Trim)
+        sql.AddField("FLD_ID")
+        Assert.Equal("SELECT FLD_ID FROM TBU001 WHERE (FLU060 = '1')", sql.SQL.Trim)
 
         sql = New SQLBuilder
         sql.SQLType = SQLBuilder.SQLTypes.Insert
@@ -93,6 +102,10 @@ Public Class SharedLibraryTests
         Dim target = Path.Combine(folder, "uit")
         PkZip.Unzip(zipFile, target)
         Assert.Equal("Gemaal De Hoek", File.ReadAllText(Path.Combine(target, source.TrimStart("/"c))))
+        ' A missing archive: False, with the reason.
+        Dim message As String = ""
+        Assert.False(PkZip.Unzip(Path.Combine(folder, "weg.zip"), New MemoryStream, 0, message))
+        Assert.NotEqual("", message)
     End Sub
 
     <Fact>
