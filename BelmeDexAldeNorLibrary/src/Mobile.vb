@@ -202,7 +202,7 @@ Public Class Mobile
                 Next
 
                 If table.SaveData() Then
-                    keyId += 1
+                    keyId = table.GetField("KEYID")
 
                     [error] = keyId.ToString
 
