@@ -860,7 +860,7 @@ Public Class ListCtrl
         dlg.Show()
     End Sub
 
-    Protected Overridable Sub ToolClick(ByVal e As ToolClickEventArgs, ByVal cancel As Boolean)
+    Protected Overridable Sub ToolClick(ByVal e As ToolClickEventArgs, ByRef cancel As Boolean)
 
     End Sub
 

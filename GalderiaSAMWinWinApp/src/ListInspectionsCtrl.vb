@@ -18,7 +18,7 @@ Public Class ListInspectionsCtrl
         End If
     End Sub
 
-    Protected Overrides Sub ToolClick(ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs, ByVal cancel As Boolean)
+    Protected Overrides Sub ToolClick(ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs, ByRef cancel As Boolean)
         Dim toolName As String = e.Tool.Key
 
         Select Case toolName

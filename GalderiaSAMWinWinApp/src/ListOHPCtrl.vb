@@ -496,7 +496,7 @@ Public Class ListOHPCtrl
 
     Protected Overrides Sub ToolClick( _
         ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs, _
-        ByVal cancel As Boolean)
+        ByRef cancel As Boolean)
 
         Select Case e.Tool.Key
             Case "ltOHPYears"

@@ -18,7 +18,7 @@ Partial Public Class ListObjectsCtrl
 
     End Sub
 
-    Protected Overrides Sub ToolClick(ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs, cancel As Boolean)
+    Protected Overrides Sub ToolClick(ByVal e As Infragistics.Win.UltraWinToolbars.ToolClickEventArgs, ByRef cancel As Boolean)
         Select Case e.Tool.Key
             Case "PassportToPDF" : exportPassportsToPDF()
         End Select
