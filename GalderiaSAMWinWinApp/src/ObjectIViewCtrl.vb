@@ -546,7 +546,7 @@ Public Class ObjectIViewCtrl
         sw.PutField("FLU009", txtStoringsTekst.Value)
         sw.PutField("FLU012", cmbEenheid.Value)
         sw.PutField("FLU013", txtBeginStand.Value)
-        sw.PutField("FLU012", uccDatumBeginStand.Value)
+        sw.PutField("FLU014", uccDatumBeginStand.Value)
 
         If sw.Save(ms) = False Then
             MsgBox(ms, MsgBoxStyle.Critical, "Fout bij opslaan")

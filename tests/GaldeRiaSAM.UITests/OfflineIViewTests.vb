@@ -365,8 +365,11 @@ Public Class OfflineIViewTests
                                  OnUiFree(main, Sub() page.btnAddFromIView.PerformClick())
                                  SelectRow(page.ListCtrl1, "Niveau")
                                  Assert.Equal("1.25", _program.OnUi(main, Function() CStr(page.txtValue.Value)))
+                                 OnUiFree(main, Sub() page.uccDatumBeginStand.Value = New Date(2024, 3, 1))
                                  OnUiFree(main, Sub() page.btnSave.PerformClick())
                                  Dim sensor = Key("TBU020", "FLU003 = '2' AND FLU004 = " & objectKey)
+                                 ' The start reading's date has a field of its own.
+                                 Assert.Equal(New Date(2024, 3, 1), CDate(_program.Value("SELECT FLU014 FROM TBU020 WHERE KEYID = " & sensor)))
                                  Assert.Equal("3", _program.Value("SELECT FLU006 FROM TBU020 WHERE KEYID = " & sensor))
                                  Assert.Equal("Niveau", _program.Value("SELECT FLD_OM FROM TBU020 WHERE KEYID = " & sensor))
                                  ' Back to the linked sensors: the history since yesterday comes from i-View.
