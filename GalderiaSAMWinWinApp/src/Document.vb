@@ -197,9 +197,14 @@ Public Class Document
                     swRecordTBU012.PutField("FLD_OM", fileName.GetLastToken("\"c)) 'omschrijving uit TBU012
                     swRecordTBU012.PutField("FLU003", fileName) 'filename uit TBU012
 
-                    swRecordTBU012.Save()
+                    If Not swRecordTBU012.Save(sCon) Then
+                        RaiseEvent ErrorDuringUploading(sCon, fileName)
+                    Else
+                        Return True
+                    End If
+                Else
+                    RaiseEvent ErrorDuringUploading("Het document kon niet worden toegevoegd.", fileName)
                 End If
-                Return True
             End If
         End If
 

@@ -217,6 +217,15 @@ Public Class DocumentMapTests
         Assert.Equal("2", Field("TBU012", added, "FLU001"))
         Assert.Equal(1, Count("SELECT COUNT(*) FROM TBU013 WHERE FLU003 = 9103 AND FLU001 = " & added))
         WaitUntil(Function() _program.OnUi(main, Function() FindAll(Of Infragistics.Win.Misc.UltraButton)(docs).Any(Function(b) b.Tag IsNot Nothing AndAlso CInt(b.Tag) = added)))
+        ' A document whose properties cannot be saved is reported, not counted as uploaded.
+        Assert.True(_program.Data.ExecuteDB("CREATE TRIGGER Geweigerd BEFORE UPDATE ON TBU012 BEGIN SELECT RAISE(ABORT, 'geweigerd'); END", False))
+        Try
+            _program.Press(main, Sub() docs.btnAddDocument.PerformClick())
+            PickFiles(upload)
+            Assert.Contains("geweigerd", _program.AnswerMessage())
+        Finally
+            _program.Data.ExecuteDB("DROP TRIGGER Geweigerd", False)
+        End Try
         CloseWindow(main, "O9103")
     End Sub
 
