@@ -407,11 +407,14 @@ Public Class ConfigForm
     End Sub
 
     ''' <summary>
-    ''' All tabs start hidden in the designer. This only switches on the tabs that belong to the
-    ''' group. A group not listed here, such as ConfigurationGroups.General's neighbours outside the
-    ''' Select, gets no tab switched on.
+    ''' All tabs start hidden in the designer and are hidden again here, so only the tabs that
+    ''' belong to the group are switched on. A group not listed here, such as
+    ''' ConfigurationGroups.General's neighbours outside the Select, gets no tab switched on.
     ''' </summary>
     Private Sub loadTabPages()
+        For Each tab As UltraTab In MainTabStrip.Tabs
+            tab.Visible = False
+        Next
         Select Case configID
             ' GenerateJobs and BatchJobs are explicitly hidden here, in case a Jobs group shown
             ' earlier made them visible.

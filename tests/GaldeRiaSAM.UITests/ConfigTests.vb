@@ -122,6 +122,11 @@ Public Class ConfigTests
             Assert.Equal({sections(group.Key)}, _program.OnUi(config, Function() settings.UltraExplorerBar1.Groups.Cast(Of Infragistics.Win.UltraWinExplorerBar.UltraExplorerBarGroup).Where(Function(g) g.Visible).Select(Function(g) g.Key).ToArray))
             CloseGroup(group.Key)
         Next
+        ' A window loaded again with another group shows only that group's tabs.
+        Dim reused = OpenGroup(1)
+        _program.OnUi(reused, Sub() reused.loadData(ConfigurationGroups.Addresses))
+        Assert.Equal(expected(2).Skip(1).OrderBy(Function(k) k), _program.OnUi(reused, Function() reused.MainTabStrip.Tabs.Cast(Of Infragistics.Win.UltraWinTabControl.UltraTab).Where(Function(t) t.Visible).Select(Function(t) t.Key).OrderBy(Function(k) k).ToList))
+        CloseGroup(1)
     End Sub
 
     <Fact>
